@@ -1,0 +1,20 @@
+Imports System.Drawing.Printing
+
+Partial Public Class cls_TextTranslation
+
+    Friend Shared htFormsText As Hashtable
+
+
+    Public Sub New()
+    End Sub
+    Friend Shared Function ArabizingFormText(ByVal frm As String, ByVal textID As Integer)
+        Try
+            ' Key is language_form_textID; a missing key yields Nothing, not the empty fallback.
+            Return htFormsText(cls_Globals.language & "_" & frm & "_" & textID)
+        Catch ex As Exception
+            cls_Globals.ErrorLog(ex)
+        End Try
+        Return ""
+    End Function
+
+End Class
