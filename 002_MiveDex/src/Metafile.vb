@@ -482,7 +482,7 @@ Public Class Metafile
             ' a volume of 1000 becomes 2000. This changes pending quotes only, not records
             ' already in the file, and takes effect on disk only through Save.
             For Each lngdate In Me.QuoteData.Keys
-                quoteDt = Me.QuoteData.Item(lngdate).QDate()
+                quoteDt = Me.QuoteData.Item(lngdate).QDate
                 If quoteDt < splitDate Then
                     With QuoteData.Item(lngdate)
                         .QOpen = .QOpen / splitRatio
