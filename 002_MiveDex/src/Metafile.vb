@@ -617,7 +617,7 @@ Public Class Metafile
             End Try
         Else
             Dim xmndx As New XMasterFileDescriptor()
-            timeMasterAddress = ((recordIndex + 1) * xmndx.MASTER_RECORD_LENGTH) + xmndx.LAST_DATE_0 + 1
+            timeMasterAddress = ((recordIndex + 1) * xmndx.MASTER_RECORD_LENGTH) + xmndx.FIRST_DATE_0 + 1
             timeEMasterAddress = ((recordIndex + 1) * xmndx.MASTER_RECORD_LENGTH) + xmndx.LAST_DATE_0 + 1
             Dim fstDate As Integer = -1
             Dim lstDate As Integer = -1
@@ -640,9 +640,6 @@ Public Class Metafile
             Dim blockXMaster As New Mutex(False, "XMaster")
             blockXMaster.WaitOne()
             WriteTo(newSymFirst, IO.Path.GetDirectoryName(FileIn), "XMASTER", timeMasterAddress, False)
-            ' The last date goes to the LLAST_DATE_0 field. The address computed earlier for
-            ' it is replaced here.
-            timeEMasterAddress = ((recordIndex + 1) * xmndx.MASTER_RECORD_LENGTH) + xmndx.LLAST_DATE_0 + 1
             WriteTo(newSymLast, IO.Path.GetDirectoryName(FileIn), "XMASTER", timeEMasterAddress, False)
 
             ' Three bytes are written but only the first two carry recordIndex + 1, low byte
