@@ -133,6 +133,25 @@ Partial Public Class ColorMenuStripItem
 
     End Sub
 
+    ''' <summary>
+    ''' Lays out the swatches: the five preset rows and a grey ramp from white to black under them,
+    ''' centred, with the custom colour button below the grid. Mouse input and the button work from
+    ''' then on.
+    ''' </summary>
+    Private Sub StartThread()
+        Dim rows As New List(Of Drawing.Color())(colors)
+        rows.Add(CreateColorTrasition(Drawing.Color.White, Drawing.Color.Black, colors(0).Length))
+        Dim cell As Integer = colorBoxSize + colorPadding
+        Dim left As Integer = (Width - (colors(0).Length * cell - colorPadding)) \ 2
+        For r As Integer = 0 To rows.Count - 1
+            For c As Integer = 0 To rows(r).Length - 1
+                colorsBoxs.Add(New ColorBox(rows(r)(c), left + c * cell, colorPadding + r * cell, colorBoxSize, colorBoxSize))
+            Next
+        Next
+        customRect = New Rectangle(colorPadding, colorPadding + rows.Count * cell, Width - colorPadding * 2, 23)
+        booting = False
+    End Sub
+
     Private Function CreateColorTrasition(ByVal fromColor As System.Drawing.Color, ByVal toColor As System.Drawing.Color, ByVal steps As Integer) As System.Drawing.Color()
         Try
             Dim transitionColors(steps - 1) As System.Drawing.Color

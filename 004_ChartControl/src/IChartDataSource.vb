@@ -11,4 +11,8 @@ Public Interface IChartDataSource
     Function GetMarketLastTradingDate(ByVal symbol As String) As Double
 
     Sub OnMouseMoveChartValues(ByVal companyName As String, ByVal chartData As String)
+
+    Property CompanyID() As Integer
+
+    Property CompanyPeriod() As cls_Globals.EnumPeriods
 End Interface

@@ -80,7 +80,7 @@ Partial Public Class TickerChartChartControl
                 Return New Double(1)() {newIndexClose, newIndexHigh}
             End If
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
         End Try
         Return New Double(1)() {New Double() {}, New Double() {}}
 
@@ -126,7 +126,7 @@ Partial Public Class TickerChartChartControl
                 ChartWinControl1.NeedRedraw()
             End If
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
     End Sub
@@ -156,7 +156,7 @@ Partial Public Class TickerChartChartControl
             AnimatedMaximize(Nothing, Nothing)
 
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
     End Sub
@@ -193,7 +193,7 @@ Partial Public Class TickerChartChartControl
             lastCalcualtedAreaHeights.Clear()
             isDragging = False
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
 
@@ -265,7 +265,7 @@ Partial Public Class TickerChartChartControl
             If m_MinMaxdAreaIndex = 0 Then lastCalcualtedAreaHeights.Clear()
             isDragging = False
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
 
@@ -298,7 +298,7 @@ Partial Public Class TickerChartChartControl
             Next
             ChartWinControl1.NeedRedraw()
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
 
@@ -385,7 +385,7 @@ Partial Public Class TickerChartChartControl
                     ChartWinControl1.StartTime = latestMarketDate.AddYears(-100)
             End Select
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
 
@@ -424,7 +424,7 @@ Partial Public Class TickerChartChartControl
                     ChartWinControl1.AfterBars = 1
             End Select
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
 
@@ -446,7 +446,7 @@ Partial Public Class TickerChartChartControl
                 ChartWinControl1.Chart.XCursorFormat = "yyyy-MM-dd dddd"
             End If
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
 
@@ -483,7 +483,7 @@ Partial Public Class TickerChartChartControl
             ' An unmatched interval passes on the control's existing cycle.
             ChartWinControl1.Chart.DataProvider.DataCycle = ChartWinControl1.CurrentDataCycle
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
     End Sub
@@ -500,7 +500,7 @@ Partial Public Class TickerChartChartControl
                 Provider = RalreVel.DataProvider.CommonDataProvider.Empty
                 Return Provider
             Catch ex As Exception
-                RalreVel.cls_Globals.ErrorLog(ex)
+                cls_Globals.ErrorLog(ex)
 
             End Try
             Return Provider
@@ -516,7 +516,7 @@ Partial Public Class TickerChartChartControl
         Try
             ChartWinControl1.NeedRefresh()
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
     End Sub
@@ -535,7 +535,7 @@ Partial Public Class TickerChartChartControl
             If ExtendRatio < 0 Then ExtendRatio = 0
             LoadFuturData(True, Nothing)
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
     End Sub
@@ -547,7 +547,7 @@ Partial Public Class TickerChartChartControl
             If ExtendRatio > 5 Then ExtendRatio = 5
             LoadFuturData(True, Nothing)
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
     End Sub
@@ -577,7 +577,7 @@ Partial Public Class TickerChartChartControl
             ChartWinControl1.AutoScaleAxisY()
             ChartWinControl1.NeedRefresh()
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
     End Sub
@@ -605,7 +605,7 @@ Partial Public Class TickerChartChartControl
             End If
 
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
     End Sub
@@ -620,10 +620,74 @@ Partial Public Class TickerChartChartControl
             ' starts from them.
             m_AreaPercent = ChartWinControl1.AreaPercent
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
 
         End Try
     End Sub
+    Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ChartWinControl1.MouseMove, lblCompanySymbol.MouseMove
+        Try
+            ' The context menu, the properties dialogs and the drawing operations act on the last
+            ' point the pointer was seen at.
+            contextMenuPosition = e.Location
+            If sender IsNot ChartWinControl1 Then Return
+
+            ' While a splitter is dragged, the cached area heights follow the new layout.
+            If isResizingArea Then RecalculateLastHeights()
+
+            ' A repaint when an area toolbar button changes its highlight or the pointer enters
+            ' another area, so NativePaint draws the toolbar on the area under the pointer.
+            Dim hitInfo As FormulaHitInfo = ChartWinControl1.Chart.GetHitInfo(e.X, e.Y)
+            If Not m_areaBarDrawer.OnMouseMove(e.Location).IsEmpty OrElse hitInfo.Area IsNot lastHitArea Then
+                lastHitArea = hitInfo.Area
+                ChartWinControl1.NeedRedraw()
+            End If
+
+            ' A hand over the area toolbar; the cursor found on entering it comes back on leaving.
+            If m_areaBarDrawer.Visible AndAlso m_areaBarDrawer.ContainesPoint(e.Location) Then
+                If myCursor Is Nothing Then
+                    myCursor = ChartWinControl1.Cursor
+                    ChartWinControl1.Cursor = Cursors.Hand
+                End If
+            ElseIf myCursor IsNot Nothing Then
+                ChartWinControl1.Cursor = myCursor
+                myCursor = Nothing
+            End If
+
+            ' A split or dividend sign shows its text in the balloon tooltip.
+            Dim sign As BaseObject = omDynamic.GetObjectAt(e.X, e.Y)
+            If sign IsNot Nothing AndAlso toolTipString.ContainsKey(sign) Then
+                If Not isToolTipVisible Then
+                    Dim tip() As String = CStr(toolTipString(sign)).Split("|"c)
+                    TT1.ToolTipTitle = tip(0)
+                    TT1.Show(String.Join(vbNewLine, tip, 1, tip.Length - 1), ChartWinControl1, e.X + 10, e.Y + 10)
+                    isToolTipVisible = True
+                End If
+            ElseIf isToolTipVisible Then
+                TT1.Hide(ChartWinControl1)
+                isToolTipVisible = False
+            End If
+
+            ' The bar under the pointer goes to the program's chart values window.
+            Dim cursorPos As Integer = hitInfo.CursorPos
+            Dim provider As IDataProvider = ChartWinControl1.Chart.DataProvider
+            If m_DataSourceManager IsNot Nothing AndAlso cursorPos >= 0 AndAlso cursorPos < provider.Count Then
+                RefreshChartData("Date=" & provider("DATE")(cursorPos) & ";Open=" & provider("OPEN")(cursorPos) & ";High=" & provider("HIGH")(cursorPos) & _
+                                 ";Low=" & provider("LOW")(cursorPos) & ";Close=" & provider("CLOSE")(cursorPos) & ";Volume=" & provider("VOLUME")(cursorPos), cursorPos)
+            End If
+
+            ' The series under the pointer shows its values in the chart tooltip.
+            Dim toolTipData As Dictionary(Of String, Object) = Nothing
+            If CheckBeforeShow() Then toolTipData = GetToolTipData(hitInfo)
+            If toolTipData IsNot Nothing Then
+                ShowToolTip(toolTipData)
+            ElseIf CustomToolTip.GlobalForm.IsShown Then
+                m_Syncronizer.ScheduleToHide(CustomToolTip.GlobalForm)
+            End If
+        Catch ex As Exception
+            cls_Globals.ErrorLog(ex)
+        End Try
+    End Sub
+
 
 #End Region
 #Region "Default Template"
@@ -635,7 +699,7 @@ Partial Public Class TickerChartChartControl
             ' not raised to the caller.
             ChartWinControl1.BindData()
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
         End Try
     End Sub
     Public Sub SaveChartTemplate(ByVal templatePath As String)
@@ -643,7 +707,7 @@ Partial Public Class TickerChartChartControl
 
             m_TempalateManager.SaveTemplate(templatePath, Me, m_IndicatorManager)
         Catch ex As Exception
-            RalreVel.cls_Globals.ErrorLog(ex)
+            cls_Globals.ErrorLog(ex)
         End Try
     End Sub
 #End Region

@@ -453,6 +453,13 @@ Partial Public Class TickerChartChartControl
   ''' </summary>
   Public Sub New(Optional ByVal pass As String = "1x1")
     If Not CheckPassword(pass) Then Return
+    BuildControl()
+  End Sub
+
+  ''' <summary>
+  ''' Everything the constructor does once the password has been accepted.
+  ''' </summary>
+  Private Sub BuildControl()
     Try
 
       InitializeComponent()

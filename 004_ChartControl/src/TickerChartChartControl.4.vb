@@ -119,6 +119,53 @@ Partial Public Class TickerChartChartControl
 
 
     End Sub
+
+    ''' <summary>
+    ''' Adds the sign of one corporate action to omDynamic at the split date, raised above any sign
+    ''' already standing at the same point, with tip ("label|date|value") as its balloon text. The
+    ''' sign shows the resource image named after the kind; kinds with no image of their own show
+    ''' the bonus shares image.
+    ''' </summary>
+    Private Sub DrawSplitSign(ByVal kind As String, ByVal tip As String, ByVal splitDate As Double, ByVal y As Double)
+        Try
+            UpdateObject_Y_Position(omDynamic, splitDate, y)
+            Dim kindImage As Image = CType(My.Resources.ResourceManager.GetObject(kind, My.Resources.Culture), Image)
+            Dim sign As New SplitSignObject(If(kindImage, My.Resources.BonusShares))
+            sign.ControlPoints(0) = New RalreVel.ObjectPoint(splitDate, y)
+            omDynamic.AddObject(sign)
+            toolTipString(sign) = tip
+        Catch ex As Exception
+            ErrorLog(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Split or dividend sign: its image centred above its one control point.
+    ''' </summary>
+    Private Class SplitSignObject
+        Inherits RalreVel.TickerDrawing.BaseObject
+
+        Private ReadOnly m_Image As Image
+
+        Public Sub New(ByVal signImage As Image)
+            m_Image = signImage
+            ControlPoints = New RalreVel.ObjectPoint(0) {}
+        End Sub
+
+        Private Function Bounds() As RectangleF
+            Dim p As PointF = ToPointF(ControlPoints(0))
+            Return New RectangleF(p.X - m_Image.Width / 2.0F, p.Y - m_Image.Height, m_Image.Width, m_Image.Height)
+        End Function
+
+        Public Overrides Function InObject(ByVal X As Integer, ByVal Y As Integer) As Boolean
+            Return Bounds().Contains(X, Y)
+        End Function
+
+        Public Overrides Sub Draw(ByVal g As Graphics)
+            g.DrawImage(m_Image, Bounds())
+        End Sub
+    End Class
+
     Public Sub Chart_ZoomIn()
         Try
             ' Scaling is skipped when no bars are loaded.

@@ -535,4 +535,55 @@ Public Class cls_ChartControlProperties
         End Get
     End Property
 
+    ''' <summary>
+    ''' Grid line weights as stored in X_Axis_Grid_Weight and Y_Axis_Grid_Weight: the index in the
+    ''' weight combo, drawn 1 to 5 pixels wide.
+    ''' </summary>
+    Public Enum LineWidthOptions
+        UltraThin
+        Thin
+        Medium
+        Thick
+        UltraThick
+    End Enum
+
+    ''' <summary>
+    ''' Grid line styles as stored in X_Axis_Grid_Style and Y_Axis_Grid_Style, numbered as DashStyle.
+    ''' </summary>
+    Public Enum DashStyleOptions
+        Solid
+        Dash
+        Dot
+        DashDot
+        DashDotDot
+    End Enum
+
+End Class
+
+''' <summary>
+''' Volume bar weights as stored in VolumeBarWeight: the index in the volume bars combo.
+''' </summary>
+Public Enum StockRenderWeight
+    Thin
+    Regular
+    Thick
+End Enum
+
+''' <summary>
+''' Price styles stored in Chart_PriceStyle_Type, the value handed to the chart's StockRenderType.
+''' </summary>
+Public Enum ePriceStyleType
+    Candle = RalreVel.StockRenderType.Candle
+End Enum
+
+''' <summary>
+''' Holds the price styles the program checks Chart_PriceStyle_Type against.
+''' </summary>
+Public Class ChartProperties
+    Public Enum ChartPriceStyleType
+        CandleStick = RalreVel.StockRenderType.CandleStick
+        OHLC = RalreVel.StockRenderType.OHLC
+        HLC = RalreVel.StockRenderType.HLC
+        Line = RalreVel.StockRenderType.Line
+    End Enum
 End Class

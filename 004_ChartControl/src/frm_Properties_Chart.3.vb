@@ -230,6 +230,23 @@ Partial Public Class frm_Properties_Chart
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Draws the preview's adjustment marks, the objects of Object_Manager, over the first preview
+    ''' while the adjustment marks option is on, as the chart control draws its own.
+    ''' </summary>
+    Private Sub ChartWinControl2_NativePaint(ByVal sender As Object, ByVal e As RalreVel.NativePaintArgs) Handles ChartWinControl2.NativePaint
+        Try
+            If Object_Manager Is Nothing OrElse Object_Manager.Objects Is Nothing Then Exit Sub
+            If Not m_ChartProperties.Chart_Options_ShowAdjustmentMarks Then Exit Sub
+
+            For Each obj As RalreVel.TickerDrawing.BaseObject In Object_Manager.Objects
+                obj.Draw(e.Graphics)
+            Next
+        Catch ex As Exception
+            ErrorLog(ex)
+        End Try
+    End Sub
+
 #End Region
 
 #Region "Chart tabpage"

@@ -3,7 +3,6 @@ Partial Public Class frm_Properties_Chart
 
 #Region " General "
 
-    Public Property ChartProperties() As cls_ChartControlProperties
 
 #End Region
 

@@ -481,7 +481,7 @@ Public Class frm_QuickDrawingsPropertiesEditor
     End Sub
 
 
-    Private Sub lwbLinePenWidth_LineSizeChanged(ByVal sender As Object, ByVal e As RalreVel.TickerDrawing.ComboItem) Handles cmboLineSize.ItemSelected
+    Private Sub lwbLinePenWidth_LineSizeChanged(ByVal sender As Object, ByVal e As ComboItem) Handles cmboLineSize.ItemSelected
         If m_drawing Is Nothing Then Exit Sub
         ' This is the reverse of LoadDrawing's mapping: index 2 gives a pen width of 3.
         m_drawing.LinePen.Width = cmboLineSize.SelectedIndex + 1
@@ -573,7 +573,7 @@ Public Class frm_QuickDrawingsPropertiesEditor
 
     End Sub
 
-    Private Sub cmboLineStyle_ItemSelected(ByVal sender As Object, ByVal selectedItem As RalreVel.TickerDrawing.ComboItem) Handles cmboLineStyle.ItemSelected
+    Private Sub cmboLineStyle_ItemSelected(ByVal sender As Object, ByVal selectedItem As ComboItem) Handles cmboLineStyle.ItemSelected
         Try
             If m_drawing Is Nothing Then Exit Sub
             Select Case cmboLineStyle.SelectedIndex

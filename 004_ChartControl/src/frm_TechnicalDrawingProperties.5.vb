@@ -191,6 +191,24 @@ Partial Public Class frm_TechnicalDrawingProperties
     End Sub
 
     ''' <summary>
+    ''' Restacks each tab page's controls in the order they were added, each 7 px below the one
+    ''' before, as the setup steps place the groups they stack themselves. Groups placed from the
+    ''' designer, or that changed height after being placed, then neither overlap nor leave gaps. The
+    ''' first control on a page keeps its position.
+    ''' </summary>
+    Private Sub ReArrangeControls()
+        Try
+            For Each tp As System.Windows.Forms.TabPage In Me.tabBackSettings.TabPages
+                For i As Integer = 1 To tp.Controls.Count - 1
+                    tp.Controls(i).Top = tp.Controls(i - 1).Bottom + 7
+                Next
+            Next
+        Catch ex As Exception
+            cls_Globals.ErrorLog(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' The panel height is the lowest bottom edge across all tab pages plus 50. The buttons sit 10
     ''' px below the panel, and the form ends 10 px below the buttons. For example, a content bottom
     ''' of 300 gives a panel height of 350. Errors are logged, not rethrown.

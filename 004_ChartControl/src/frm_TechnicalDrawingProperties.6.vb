@@ -15,7 +15,6 @@ Imports System.ComponentModel
 Partial Public Class frm_TechnicalDrawingProperties
     Inherits System.Windows.Forms.Form
     Implements ISyncronizable
-    Private Declare Function CreateRoundRectRgn Lib "Gdi32.dll" (ByVal nLeftRect As Integer, ByVal nTopRect As Integer, ByVal nRightRect As Integer, ByVal nBottomRect As Integer, ByVal nWidthEllipse As Integer, ByVal nHeightEllipse As Integer) As IntPtr
 
 
     Private Sub CreateBooleansController(ByVal dic As Dictionary(Of System.Reflection.PropertyInfo, String))
