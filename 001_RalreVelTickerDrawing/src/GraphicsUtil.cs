@@ -346,7 +346,7 @@ namespace RalreVel.TickerDrawing
             /// Perpendicular distance from C to line AB; with isSegment, points past either end
             /// measure to that end instead. A and B must differ.
             /// </summary>
-            public static double LineToPointDistance2D(PointF pointA, PointF pointB, PointF pointC, bool isSegment)
+            public static double LineToPointDistance2D(PointF pointA, PointF pointB, PointF pointC, bool isSegment = false)
             {
                  double dist = CrossProduct(pointA, pointB, pointC) / GraphicsUtil.Distance(pointA, pointB);
                  if (isSegment)

@@ -100,7 +100,7 @@ namespace RalreVel.TickerDrawing {
         }        
 
         public override void Draw(Graphics g) {
-            g.SmoothingMode = SmoothingMode.HighQuality;
+            g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality;
 
             PointF pointA = ToPointF(ControlPoints[0]);
             PointF pointB = ToPointF(ControlPoints[1]);

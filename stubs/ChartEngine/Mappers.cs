@@ -1,0 +1,108 @@
+// Plain stand-in for the maker's chart engine (not in the project; no registry serves it): the value types
+// the drawings are made of - ObjectPoint (OLE date, price), PenMapper, BrushMapper, FontMapper and the small
+// enums. Written from their callers in 001/004; it makes real pens, brushes and fonts.
+using System.Drawing;
+using System.Drawing.Drawing2D;
+
+namespace RalreVel
+{
+    /// <summary>A point of a drawing in chart terms: X is an OLE automation date, Y a price.</summary>
+    public struct ObjectPoint
+    {
+        public static readonly ObjectPoint Empty = new ObjectPoint();
+
+        public ObjectPoint(double x, double y)
+        {
+            X = x;
+            Y = y;
+        }
+
+        public double X { get; set; }
+        public double Y { get; set; }
+    }
+
+    public enum SnapType { None, Price }
+
+    public enum ObjectSmoothingMode { Default, AntiAlias }
+
+    public enum BrushMapperStyle { Solid, None, Empty, Hollow, Picture, ForwardDiagonal }
+
+    public class PenMapper
+    {
+        public PenMapper() : this(Color.Black, 1) { }
+        public PenMapper(Color color) : this(color, 1) { }
+        public PenMapper(Color color, float width)
+        {
+            Color = color;
+            Width = width;
+            Alpha = 255;
+        }
+
+        public Color Color { get; set; }
+        public float Width { get; set; }
+        public DashStyle DashStyle { get; set; }
+        /// <summary>0 (invisible) to 255 (opaque), applied over Color.</summary>
+        public int Alpha { get; set; }
+
+        public Pen GetPen()
+        {
+            return new Pen(Color.FromArgb(Alpha, Color), Width) { DashStyle = DashStyle };
+        }
+    }
+
+    public class BrushMapper
+    {
+        public BrushMapper() : this(Color.Black) { }
+        public BrushMapper(Color color)
+        {
+            Color = color;
+            Alpha = 255;
+        }
+
+        public Color Color { get; set; }
+        /// <summary>Background of a hatched brush; transparent while empty.</summary>
+        public Color Color2 { get; set; }
+        public int Alpha { get; set; }
+        public BrushMapperStyle BrushStyle { get; set; }
+
+        public Brush GetBrush()
+        {
+            Color fore = Color.FromArgb(Alpha, Color);
+            switch (BrushStyle)
+            {
+                case BrushMapperStyle.Solid:
+                    return new SolidBrush(fore);
+                case BrushMapperStyle.ForwardDiagonal:
+                    return new HatchBrush(HatchStyle.ForwardDiagonal, fore, Color2.IsEmpty ? Color.Transparent : Color.FromArgb(Alpha, Color2));
+                default:
+                    return new SolidBrush(Color.Transparent);
+            }
+        }
+    }
+
+    public class FontMapper
+    {
+        public FontMapper(string family, float size)
+        {
+            TextFont = new Font(family, size);
+            TextBrush = new BrushMapper(Color.Black);
+        }
+
+        public Font TextFont { get; set; }
+        public BrushMapper TextBrush { get; set; }
+        public StringAlignment Alignment { get; set; }
+        public StringAlignment LineAlignment { get; set; }
+
+        public SizeF Measure(Graphics g, string text)
+        {
+            return g.MeasureString(text, TextFont);
+        }
+
+        public void DrawString(string text, Graphics g, RectangleF rect)
+        {
+            using (var format = new StringFormat { Alignment = Alignment, LineAlignment = LineAlignment })
+            using (var brush = TextBrush.GetBrush())
+                g.DrawString(text, TextFont, brush, rect, format);
+        }
+    }
+}
