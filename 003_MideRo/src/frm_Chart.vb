@@ -69,8 +69,8 @@ Partial Public Class frm_Chart
 
 #Region "Properties"
     Private m_CompanyID As Integer
-    Private m_CompanyPeriod As cls_Globals.EnumPeriods
-    Private m_CompanyInterval As cls_Globals.EnumIntervals
+    Private m_CompanyPeriod As ChartControl.cls_Globals.EnumPeriods
+    Private m_CompanyInterval As ChartControl.cls_Globals.EnumIntervals
     Private m_formulaUpColorPicker As OfficeColorPicker
     Private m_formulaDownColorPicker As OfficeColorPicker
     Private m_colorPicker As OfficeColorPicker
@@ -88,7 +88,7 @@ Partial Public Class frm_Chart
     ''' This is a String while m_CompanyID is an Integer, so comparing the two needs a conversion.
     ''' </summary>
     Dim m_PreCompanyID As String
-    Dim m_PreCompanyInterval As cls_Globals.EnumIntervals
+    Dim m_PreCompanyInterval As ChartControl.cls_Globals.EnumIntervals
     Dim m_Open() As Double
     Dim m_High() As Double
     Dim m_Low() As Double

@@ -18,7 +18,6 @@ Partial Public Class frm_Main
 
 #Region "Vars"
 
-  Private Const SW_SHOWDEFAULT As Integer = 10
 
 #End Region
 

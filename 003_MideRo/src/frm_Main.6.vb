@@ -18,7 +18,6 @@ Imports TD.SandDock
 Partial Class frm_Main
     Inherits System.Windows.Forms.Form
 
-    Public Shared Property DrawingToolStrip As ChartControl.DrawingsQuickAccessToolBar
     ''' <summary>
     ''' Save the default page by looping for all opened charts And Get its properties Then translate It To String 
     ''' Also for Selected indicators And all chart specifiec properties like numberof samples, chart value ... etc

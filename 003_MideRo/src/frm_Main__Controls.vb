@@ -10,7 +10,6 @@ Imports RalreVel.TickerForm.Controls
 Partial Public Class frm_Main
     Inherits System.Windows.Forms.Form
 
-        Private Const SW_SHOWDEFAULT As Integer = 10
 
         Public Sub FillMarketAnnouncements(ByVal caller As String)
             Try
