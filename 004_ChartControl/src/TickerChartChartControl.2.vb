@@ -11,7 +11,6 @@ Imports System.Threading
 Imports SandBar
 Imports System.Text
 Imports System.Security.Cryptography
-Imports RalreVel.TickerForm.ChartWinControl
 
 
 #End Region

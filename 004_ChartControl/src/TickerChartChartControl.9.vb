@@ -280,7 +280,7 @@ Partial Public Class TickerChartChartControl
                 End If
                 Me.lblCompanySymbol.TextAlign = ChartProperties.Chart_Area_Title_Alignment
                 Me.lblCompanySymbol.Font = New Font(ChartProperties.Chart_Area_Title_FontFamily _
-                             , ChartProperties.Chart_Area_Title_Font_Size, ChartProperties.Chart_Area_Title_Font_Style)
+                             , ChartProperties.Chart_Area_Title_Font_Size, CType(ChartProperties.Chart_Area_Title_Font_Style, System.Drawing.FontStyle))
 
                 ChartWinControl1.StockRenderType = ChartProperties.Chart_PriceStyle_Type
                 ' BarPens and BarBrushes slot 0 hold the up colour and slot 2 holds the down
@@ -324,7 +324,7 @@ Partial Public Class TickerChartChartControl
                     formXAxis.Back.BackGround.Color = ChartProperties.X_AXis_Area_Background
                     formXAxis.LabelBrush.Color = ChartProperties.X_AXis_Area_Foreground
 
-                    formXAxis.LabelFont = New Font(ChartProperties.X_Axis_Area_Font_FontFamily, ChartProperties.X_Axis_Area_Font_Size, ChartProperties.X_Axis_Area_Font_Style)
+                    formXAxis.LabelFont = New Font(ChartProperties.X_Axis_Area_Font_FontFamily, CSng(ChartProperties.X_Axis_Area_Font_Size), CType(ChartProperties.X_Axis_Area_Font_Style, System.Drawing.FontStyle))
 
                     formXAxis.MajorTick.ShowLine = ChartProperties.X_Axis_Grid_ShowGrid
                     formXAxis.MajorTick.LinePen.Color = ChartProperties.X_Axis_Grid_Color
@@ -385,7 +385,7 @@ Partial Public Class TickerChartChartControl
                     formYAxis.Back.BackGround.Color = ChartProperties.Y_Axis_Area_Background
                     formYAxis.LabelBrush.Color = ChartProperties.Y_Axis_Area_Foreground
                     formYAxis.LabelFont = New Font(ChartProperties.Y_Axis_Area_Font_FontFamily,
-                        ChartProperties.Y_Axis_Area_Font_Size, ChartProperties.Y_Axis_Area_Font_Style)
+                        CSng(ChartProperties.Y_Axis_Area_Font_Size), CType(ChartProperties.Y_Axis_Area_Font_Style, System.Drawing.FontStyle))
                 Next
 
                 ' Grid settings apply only to the first Y axis, while labels apply to all of them.

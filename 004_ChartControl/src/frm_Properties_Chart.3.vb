@@ -429,7 +429,7 @@ Partial Public Class frm_Properties_Chart
             Dim MyFontDialog As New FontDialog
             ' The Font constructor throws when the stored size is zero or negative. The exception
             ' is logged here, and the dialog is not shown.
-            MyFontDialog.Font = New System.Drawing.Font(m_ChartProperties.X_Axis_Area_Font_FontFamily, m_ChartProperties.X_Axis_Area_Font_Size, m_ChartProperties.X_Axis_Area_Font_Style)
+            MyFontDialog.Font = New System.Drawing.Font(m_ChartProperties.X_Axis_Area_Font_FontFamily, CSng(m_ChartProperties.X_Axis_Area_Font_Size), CType(m_ChartProperties.X_Axis_Area_Font_Style, System.Drawing.FontStyle))
             ' If the dialog is cancelled, the stored font and the previews stay unchanged.
             If (MyFontDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK) Then
                 ' Only the family name, size and style are kept, so the whole font can be rebuilt
