@@ -2214,50 +2214,47 @@ Public Class cls_DatabaseOperation
             ' Periods not listed below keep 365 days.
             Dim iDays As Integer = 365
             Select Case companyPeriod
-                Case ChartControl.cls_Globals.EnumPeriods.Day
+                Case ChartControl.cls_Globals.EnumPeriods.OneDay
                     iDays = 1
                 Case ChartControl.cls_Globals.EnumPeriods.OneWeek
                     iDays = 2
                 Case ChartControl.cls_Globals.EnumPeriods.OneMonth
                     iDays = 3
-                Case ChartControl.cls_Globals.EnumPeriods._1W
+                Case ChartControl.cls_Globals.EnumPeriods.OneWeek
                     iDays = 7
-                Case ChartControl.cls_Globals.EnumPeriods._2W
+                Case ChartControl.cls_Globals.EnumPeriods.TwoWeeks
                     iDays = 14
-                Case ChartControl.cls_Globals.EnumPeriods._1M
+                Case ChartControl.cls_Globals.EnumPeriods.OneMonth
                     iDays = 31
-                Case ChartControl.cls_Globals.EnumPeriods._2M
+                Case ChartControl.cls_Globals.EnumPeriods.TwoMonths
                     iDays = 62
-                Case ChartControl.cls_Globals.EnumPeriods._3M
+                Case ChartControl.cls_Globals.EnumPeriods.ThreeMonths
                     iDays = 93
-                Case ChartControl.cls_Globals.EnumPeriods._6M
+                Case ChartControl.cls_Globals.EnumPeriods.SixMonths
                     iDays = 186
-                Case ChartControl.cls_Globals.EnumPeriods._1Y
+                Case ChartControl.cls_Globals.EnumPeriods.OneYear
                     iDays = 365
-                Case ChartControl.cls_Globals.EnumPeriods.YTD, ChartControl.cls_Globals.EnumPeriods._2Y
+                Case ChartControl.cls_Globals.EnumPeriods.YTD, ChartControl.cls_Globals.EnumPeriods.TwoYears
                     iDays = 730
-                Case ChartControl.cls_Globals.EnumPeriods._3Y
+                Case ChartControl.cls_Globals.EnumPeriods.ThreeYears
                     iDays = 1095
-                Case ChartControl.cls_Globals.EnumPeriods._5Y
+                Case ChartControl.cls_Globals.EnumPeriods.FiveYears
                     iDays = 1825
-                Case ChartControl.cls_Globals.EnumPeriods._10Y
+                Case ChartControl.cls_Globals.EnumPeriods.TenYears
                     iDays = 3650
             End Select
 
             ' Intervals of three months or longer widen the span to at least 730 days. Longer
             ' periods stay as set.
-            If companyInterval = ChartControl.cls_Globals.EnumIntervals.EveryThreeMonths OrElse _
-               companyInterval = ChartControl.cls_Globals.EnumIntervals.EverySixMonth OrElse _
-               companyInterval = ChartControl.cls_Globals.EnumIntervals.EveryYear OrElse _
-               companyInterval = ChartControl.cls_Globals.EnumIntervals.TwoYears OrElse _
-               companyInterval = ChartControl.cls_Globals.EnumIntervals.ThreeYear Then
+            If companyInterval = ChartControl.cls_Globals.EnumIntervals.Quarterly OrElse _
+               companyInterval = ChartControl.cls_Globals.EnumIntervals.Yearly Then
                 If iDays < 730 Then
                     iDays = 730
                 End If
             End If
 
             ' All and NoZoom pass -1 as the start date instead of a computed one.
-            If (companyPeriod = ChartControl.cls_Globals.EnumPeriods.All) Or (companyPeriod = ChartControl.cls_Globals.EnumPeriods.NoZoom) Then
+            If (companyPeriod = ChartControl.cls_Globals.EnumPeriods.All) Or (companyPeriod = ChartControl.cls_Globals.EnumPeriods.WithoutPeriod) Then
                 iDays = -1
             End If
 
@@ -2340,17 +2337,17 @@ Public Class cls_DatabaseOperation
                 ' Daily and longer intervals are returned as read. Intervals not listed here also
                 ' keep loopFactor 1 and are not grouped.
                 Select Case companyInterval
-                    Case ChartControl.cls_Globals.EnumIntervals.Daily, ChartControl.cls_Globals.EnumIntervals.Weekly, ChartControl.cls_Globals.EnumIntervals.EveryThreeMonths, ChartControl.cls_Globals.EnumIntervals.EverySixMonth, ChartControl.cls_Globals.EnumIntervals.EveryYear, ChartControl.cls_Globals.EnumIntervals.TwoYears, ChartControl.cls_Globals.EnumIntervals.ThreeYear
+                    Case ChartControl.cls_Globals.EnumIntervals.Daily, ChartControl.cls_Globals.EnumIntervals.Weekly, ChartControl.cls_Globals.EnumIntervals.Quarterly, ChartControl.cls_Globals.EnumIntervals.Yearly
                         loopFactor = 1
-                    Case ChartControl.cls_Globals.EnumIntervals.Every5Minutes
+                    Case ChartControl.cls_Globals.EnumIntervals.FiveMinutes
                         loopFactor = 5
-                    Case ChartControl.cls_Globals.EnumIntervals.Every10Minutes
+                    Case ChartControl.cls_Globals.EnumIntervals.TenMinutes
                         loopFactor = 10
-                    Case ChartControl.cls_Globals.EnumIntervals.Every20Minutes
+                    Case ChartControl.cls_Globals.EnumIntervals.TwentyMinutes
                         loopFactor = 20
                     Case ChartControl.cls_Globals.EnumIntervals.HalfHour
                         loopFactor = 30
-                    Case ChartControl.cls_Globals.EnumIntervals.SixtyMinutes
+                    Case ChartControl.cls_Globals.EnumIntervals.Hourly
                         loopFactor = 60
                 End Select
 

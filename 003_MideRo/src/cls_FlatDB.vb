@@ -389,53 +389,53 @@ Public Class cls_FlatDB
         Try
             Dim strInterval As String = "q_dy"
             Select Case interval
-                Case ChartControl.cls_Globals.EnumIntervals.OneMin
+                Case ChartControl.cls_Globals.EnumIntervals.OneMinute
                     strInterval = "q_mn"
                     ' The requested count is multiplied by the factor of each case. For example,
                     ' 100 with FiveMin reads at least 500 records from the file. A count of -1
                     ' reads the whole file.
                     minRetrivedRecordsCount *= 1
-                Case ChartControl.cls_Globals.EnumIntervals.FiveMin
+                Case ChartControl.cls_Globals.EnumIntervals.FiveMinutes
                     strInterval = "q_5n"
                     minRetrivedRecordsCount *= 5
 
-                Case ChartControl.cls_Globals.EnumIntervals.TenMin
+                Case ChartControl.cls_Globals.EnumIntervals.TenMinutes
                     strInterval = "q_hr"
                     minRetrivedRecordsCount *= 10
 
-                Case ChartControl.cls_Globals.EnumIntervals.FourHour
+                Case ChartControl.cls_Globals.EnumIntervals.TwentyMinutes
                     strInterval = "q_4h"
                     minRetrivedRecordsCount *= 20
 
-                Case ChartControl.cls_Globals.EnumIntervals.FifteenMin
+                Case ChartControl.cls_Globals.EnumIntervals.FifteenMinutes
                     strInterval = "q_qh"
                     minRetrivedRecordsCount *= 1
 
-                Case ChartControl.cls_Globals.EnumIntervals.ThirtyMin
+                Case ChartControl.cls_Globals.EnumIntervals.HalfHour
                     strInterval = "q_2h"
                     minRetrivedRecordsCount *= 2
 
-                Case ChartControl.cls_Globals.EnumIntervals.OneHour
+                Case ChartControl.cls_Globals.EnumIntervals.Hourly
                     strInterval = "q_hr"
                     minRetrivedRecordsCount *= 4
 
-                Case ChartControl.cls_Globals.EnumIntervals.OneDay
+                Case ChartControl.cls_Globals.EnumIntervals.Daily
                     strInterval = "q_dy"
                     minRetrivedRecordsCount *= 1
 
-                Case ChartControl.cls_Globals.EnumIntervals.FiveDay
+                Case ChartControl.cls_Globals.EnumIntervals.Weekly
                     strInterval = "q_5d"
                     minRetrivedRecordsCount *= 5
 
-                Case ChartControl.cls_Globals.EnumIntervals.OneMonth
+                Case ChartControl.cls_Globals.EnumIntervals.Monthly
                     strInterval = "q_mn"
                     minRetrivedRecordsCount = -1
 
-                Case ChartControl.cls_Globals.EnumIntervals.ThreeMonth
+                Case ChartControl.cls_Globals.EnumIntervals.Quarterly
                     strInterval = "q_3m"
                     minRetrivedRecordsCount = -1
 
-                Case ChartControl.cls_Globals.EnumIntervals.OneYear
+                Case ChartControl.cls_Globals.EnumIntervals.Yearly
                     strInterval = "q_yr"
                     minRetrivedRecordsCount = -1
 

@@ -213,20 +213,18 @@ Public Class cls_LiveClient
             Dim baseInterval As String = clsData.COP_Subscribe_Selected_Company_Company_Real_Time
             Select Case companyInterval
                 Case ChartControl.cls_Globals.EnumIntervals.hourly, _
-                    ChartControl.cls_Globals.EnumIntervals.TwoHours, _
-                    ChartControl.cls_Globals.EnumIntervals.OneMin, _
-                    ChartControl.cls_Globals.EnumIntervals.FiveMin, _
-                    ChartControl.cls_Globals.EnumIntervals.TenMin, _
-                    ChartControl.cls_Globals.EnumIntervals.fifteenMin, _
-                    ChartControl.cls_Globals.EnumIntervals.ThirtyMin
+                    ChartControl.cls_Globals.EnumIntervals.OneMinute, _
+                    ChartControl.cls_Globals.EnumIntervals.FiveMinutes, _
+                    ChartControl.cls_Globals.EnumIntervals.TenMinutes, _
+                    ChartControl.cls_Globals.EnumIntervals.FifteenMinutes, _
+                    ChartControl.cls_Globals.EnumIntervals.HalfHour
 
                     baseInterval = clsData.COP_Subscribe_Selected_Company_Full_Minute
 
                 Case ChartControl.cls_Globals.EnumIntervals.Daily, _
                     ChartControl.cls_Globals.EnumIntervals.weekly, _
                     ChartControl.cls_Globals.EnumIntervals.monthly, _
-                    ChartControl.cls_Globals.EnumIntervals.quarterly, _
-                    ChartControl.cls_Globals.EnumIntervals.YTD
+                    ChartControl.cls_Globals.EnumIntervals.quarterly
 
                     baseInterval = clsData.COP_Subscribe_Selected_Company_Full_Day
 
@@ -300,20 +298,18 @@ Public Class cls_LiveClient
             Dim baseInterval As String = clsData.COP_Unsubscribe_Selected_Company_Company_Real_Time
             Select Case companyInterval
                 Case ChartControl.cls_Globals.EnumIntervals.hourly, _
-                    ChartControl.cls_Globals.EnumIntervals.TwoHours, _
-                    ChartControl.cls_Globals.EnumIntervals.OneMin, _
-                    ChartControl.cls_Globals.EnumIntervals.FiveMin, _
-                    ChartControl.cls_Globals.EnumIntervals.TenMin, _
-                    ChartControl.cls_Globals.EnumIntervals.fifteenMin, _
-                    ChartControl.cls_Globals.EnumIntervals.ThirtyMin
+                    ChartControl.cls_Globals.EnumIntervals.OneMinute, _
+                    ChartControl.cls_Globals.EnumIntervals.FiveMinutes, _
+                    ChartControl.cls_Globals.EnumIntervals.TenMinutes, _
+                    ChartControl.cls_Globals.EnumIntervals.FifteenMinutes, _
+                    ChartControl.cls_Globals.EnumIntervals.HalfHour
 
                     baseInterval = clsData.COP_Unsubscribe_Selected_Company_Full_Minute
 
                 Case ChartControl.cls_Globals.EnumIntervals.Daily, _
                     ChartControl.cls_Globals.EnumIntervals.weekly, _
                     ChartControl.cls_Globals.EnumIntervals.monthly, _
-                    ChartControl.cls_Globals.EnumIntervals.quarterly, _
-                    ChartControl.cls_Globals.EnumIntervals.YTD
+                    ChartControl.cls_Globals.EnumIntervals.quarterly
 
                     baseInterval = clsData.COP_Unsubscribe_Selected_Company_Full_Day
 
@@ -753,8 +749,7 @@ Public Class cls_LiveClient
             If companyInterval = ChartControl.cls_Globals.EnumIntervals.Daily _
             OrElse companyInterval = ChartControl.cls_Globals.EnumIntervals.weekly _
             OrElse companyInterval = ChartControl.cls_Globals.EnumIntervals.monthly _
-            OrElse companyInterval = ChartControl.cls_Globals.EnumIntervals.quarterly _
-            OrElse companyInterval = ChartControl.cls_Globals.EnumIntervals.YTD Then
+            OrElse companyInterval = ChartControl.cls_Globals.EnumIntervals.quarterly Then
                 marketMinute = "full day"
             End If
             If marketMinute = "full day" Then
@@ -797,27 +792,23 @@ Public Class cls_LiveClient
             Dim newInterval As ChartControl.cls_Globals.EnumIntervals
             Select Case interval
                 Case "1min"
-                    newInterval = ChartControl.cls_Globals.EnumIntervals.OneMin
+                    newInterval = ChartControl.cls_Globals.EnumIntervals.OneMinute
                 Case "5min"
-                    newInterval = ChartControl.cls_Globals.EnumIntervals.FiveMin
+                    newInterval = ChartControl.cls_Globals.EnumIntervals.FiveMinutes
                 Case "10min"
-                    newInterval = ChartControl.cls_Globals.EnumIntervals.TenMin
+                    newInterval = ChartControl.cls_Globals.EnumIntervals.TenMinutes
                 Case "15min"
-                    newInterval = ChartControl.cls_Globals.EnumIntervals.fifteenMin
+                    newInterval = ChartControl.cls_Globals.EnumIntervals.FifteenMinutes
                 Case "30min"
-                    newInterval = ChartControl.cls_Globals.EnumIntervals.ThirtyMin
+                    newInterval = ChartControl.cls_Globals.EnumIntervals.HalfHour
                 Case "60min"
                     newInterval = ChartControl.cls_Globals.EnumIntervals.hourly
-                Case "120min"
-                    newInterval = ChartControl.cls_Globals.EnumIntervals.TwoHours
                 Case "daily"
                     newInterval = ChartControl.cls_Globals.EnumIntervals.Daily
                 Case "weekly"
                     newInterval = ChartControl.cls_Globals.EnumIntervals.weekly
                 Case "monthly"
                     newInterval = ChartControl.cls_Globals.EnumIntervals.monthly
-                Case "YTD"
-                    newInterval = ChartControl.cls_Globals.EnumIntervals.YTD
                 Case "quarterly"
                     newInterval = ChartControl.cls_Globals.EnumIntervals.quarterly
             End Select
@@ -825,37 +816,35 @@ Public Class cls_LiveClient
             Dim newPeriod As ChartControl.cls_Globals.EnumPeriods
             Select Case period
                 Case "1D"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.ONED
+                    newPeriod = ChartControl.cls_Globals.EnumPeriods.OneDay
                 Case "3D"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.THREED
+                    newPeriod = ChartControl.cls_Globals.EnumPeriods.ThreeDays
                 Case "1W"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.ONEW
+                    newPeriod = ChartControl.cls_Globals.EnumPeriods.OneWeek
                 Case "1M"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.ONEM
+                    newPeriod = ChartControl.cls_Globals.EnumPeriods.OneMonth
                 Case "3M"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.THREEM
+                    newPeriod = ChartControl.cls_Globals.EnumPeriods.ThreeMonths
                 Case "6M"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.SIXM
+                    newPeriod = ChartControl.cls_Globals.EnumPeriods.SixMonths
                 Case "1Y"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.ONEY
+                    newPeriod = ChartControl.cls_Globals.EnumPeriods.OneYear
                 Case "2Y"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.TWOY
+                    newPeriod = ChartControl.cls_Globals.EnumPeriods.TwoYears
                 Case "2YW"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.TWOYW
+                    newPeriod = ChartControl.cls_Globals.EnumPeriods.TwoYears
                 Case "3Y"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.THREEY
-                Case "4Y"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.FOURY
+                    newPeriod = ChartControl.cls_Globals.EnumPeriods.ThreeYears
                 Case "5Y"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.FIVEY
+                    newPeriod = ChartControl.cls_Globals.EnumPeriods.FiveYears
                 Case "ALLM"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.ALLM
+                    newPeriod = ChartControl.cls_Globals.EnumPeriods.All
                 Case "ALL"
                     newPeriod = ChartControl.cls_Globals.EnumPeriods.ALL
                 Case "Max"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.Max
+                    newPeriod = ChartControl.cls_Globals.EnumPeriods.All
                 Case "MAX"
-                    newPeriod = ChartControl.cls_Globals.EnumPeriods.Max
+                    newPeriod = ChartControl.cls_Globals.EnumPeriods.All
                 Case "YTD"
                     newPeriod = ChartControl.cls_Globals.EnumPeriods.YTD
             End Select

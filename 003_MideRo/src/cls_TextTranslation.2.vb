@@ -54,34 +54,12 @@ Partial Public Class cls_TextTranslation
                     Return ArabizingFormText("752", 196)
 
 
-                Case EnumIntervals.ThirtyMinutes
+                Case EnumIntervals.HalfHour
                     Return ArabizingFormText("753", 197)
-
-
-                Case EnumIntervals.FourtyfiveMinutes
-                    Return ArabizingFormText("754", 198)
 
 
                 Case EnumIntervals.Hourly
                     Return ArabizingFormText("755", 119)
-
-                Case EnumIntervals.TwoHours
-                    Return ArabizingFormText("756", 120)
-
-                Case EnumIntervals.ThreeHours
-                    Return ArabizingFormText("757", 121)
-
-
-                Case EnumIntervals.FourHours
-                    Return ArabizingFormText("758", 122)
-
-
-                Case EnumIntervals.FiveHours
-                    Return ArabizingFormText("759", 123)
-
-                Case EnumIntervals.SixHours
-                    Return ArabizingFormText("760", 124)
-
 
                 Case EnumIntervals.Daily
                     Return ArabizingFormText("761", 125)
@@ -102,7 +80,7 @@ Partial Public Class cls_TextTranslation
     Friend Shared Function ArabizingPeriod(ByVal value As ChartControl.cls_Globals.EnumPeriods) As String
         Try
             Select Case value
-                Case EnumPeriods.Daily
+                Case EnumPeriods.OneDay
                     ' Keys continue from the interval list (762 to 778), and the numbers are again
                     ' paired per case rather than sequential.
                     Return ArabizingFormText("762", 126)
@@ -132,34 +110,8 @@ Partial Public Class cls_TextTranslation
                 Case EnumPeriods.FiveYears
                     Return ArabizingFormText("770", 130)
 
-                Case EnumPeriods.SevenYears
-                    Return ArabizingFormText("771", 131)
-
-
                 Case EnumPeriods.TenYears
                     Return ArabizingFormText("772", 132)
-
-                Case EnumPeriods.TwentyYears
-                    Return ArabizingFormText("773", 133)
-
-                Case EnumPeriods.ThirtyYears
-                    Return ArabizingFormText("774", 134)
-
-                Case EnumPeriods.FortyYears
-                    Return ArabizingFormText("775", 135)
-
-                Case EnumPeriods.FiftyYears
-                    Return ArabizingFormText("776", 136)
-
-
-                Case EnumPeriods.SixtyYears
-                    Return ArabizingFormText("777", 137)
-
-
-                Case EnumPeriods.SeventyYears
-                    Return ArabizingFormText("778", 138)
-
-
 
             End Select
         Catch ex As Exception

@@ -426,19 +426,19 @@ Public Class cls_TickerChart_MetaStock
                 lastRecordDate = CType(metaFileToUpdate.LastRecordDate, Integer)
             End If
 
-            Dim eiInterval As ChartControl.cls_Globals.EnumIntervals = ChartControl.cls_Globals.EnumIntervals.interval_15
+            Dim eiInterval As ChartControl.cls_Globals.EnumIntervals = ChartControl.cls_Globals.EnumIntervals.FifteenMinutes
             Select Case dataType
                 Case "1440"
-                    eiInterval = ChartControl.cls_Globals.EnumIntervals.interval_15
+                    eiInterval = ChartControl.cls_Globals.EnumIntervals.FifteenMinutes
 
                 Case "1800"
-                    eiInterval = ChartControl.cls_Globals.EnumIntervals.interval_30
+                    eiInterval = ChartControl.cls_Globals.EnumIntervals.HalfHour
 
                 Case "900"
-                    eiInterval = ChartControl.cls_Globals.EnumIntervals.interval_1h
+                    eiInterval = ChartControl.cls_Globals.EnumIntervals.Hourly
 
                 Case "60"
-                    eiInterval = ChartControl.cls_Globals.EnumIntervals.interval_1m
+                    eiInterval = ChartControl.cls_Globals.EnumIntervals.OneMinute
             End Select
 
             ' Arrays 0 to 4 hold the values passed as open, high, low, close and volume, and array

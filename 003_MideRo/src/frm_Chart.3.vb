@@ -53,19 +53,15 @@ Partial Public Class frm_Chart
 
             'choose URLinterval
             Select Case interval
-                Case ChartControl.cls_Globals.EnumIntervals.Secondly
-                    intervalURLarg = "&FutureTimeLine=" + "&FrequencyType=Seconds"
-                Case ChartControl.cls_Globals.EnumIntervals.Minute_1
+                Case ChartControl.cls_Globals.EnumIntervals.OneMinute
                     intervalURLarg = "&FutureTimeLine=" + "&FrequencyType=Minutely"
-                Case ChartControl.cls_Globals.EnumIntervals.Minute_2
+                Case ChartControl.cls_Globals.EnumIntervals.FiveMinutes
                     intervalURLarg = "&FutureTimeLine=" + "&FrequencyType=Minutely"
-                Case ChartControl.cls_Globals.EnumIntervals.Minute_5
-                    intervalURLarg = "&FutureTimeLine=" + "&FrequencyType=Minutely"
-                Case ChartControl.cls_Globals.EnumIntervals.Minute_15
+                Case ChartControl.cls_Globals.EnumIntervals.FifteenMinutes
                     intervalURLarg = "&FutureTimeLine=" + "&FrequencyType=Quarterly"
-                Case ChartControl.cls_Globals.EnumIntervals.Minute_30
+                Case ChartControl.cls_Globals.EnumIntervals.HalfHour
                     intervalURLarg = "&FutureTimeLine=" + "&FrequencyType=Quarterly"
-                Case ChartControl.cls_Globals.EnumIntervals.Minute_60
+                Case ChartControl.cls_Globals.EnumIntervals.Hourly
                     intervalURLarg = "&FutureTimeLine=" + "&FrequencyType=Quarterly"
                 Case ChartControl.cls_Globals.EnumIntervals.Daily
                     intervalURLarg = "&FutureTimeLine=" + "&FrequencyType=Daily"
@@ -80,40 +76,28 @@ Partial Public Class frm_Chart
             End Select
             'choose URLPeriod
             Select Case period
-                Case ChartControl.cls_Globals.EnumPeriods._all_
+                Case ChartControl.cls_Globals.EnumPeriods.All
                     periodURLarg = ""
-                Case ChartControl.cls_Globals.EnumPeriods._10_Day_
-                    periodURLarg = "&Range=" & "10|d"
-                Case ChartControl.cls_Globals.EnumPeriods._1_month_
+                Case ChartControl.cls_Globals.EnumPeriods.OneMonth
                     periodURLarg = "&Range=" & "1|m"
-                Case ChartControl.cls_Globals.EnumPeriods._2_month_
+                Case ChartControl.cls_Globals.EnumPeriods.TwoMonths
                     periodURLarg = "&Range=" & "2|m"
-                Case ChartControl.cls_Globals.EnumPeriods._3_month_
+                Case ChartControl.cls_Globals.EnumPeriods.ThreeMonths
                     periodURLarg = "&Range=" & "3|m"
-                Case ChartControl.cls_Globals.EnumPeriods._6_month_
+                Case ChartControl.cls_Globals.EnumPeriods.SixMonths
                     periodURLarg = "&Range=" & "6|m"
-                Case ChartControl.cls_Globals.EnumPeriods._1_year_
+                Case ChartControl.cls_Globals.EnumPeriods.OneYear
                     periodURLarg = "&Range=" & "1|y"
-                Case ChartControl.cls_Globals.EnumPeriods._2_year_
+                Case ChartControl.cls_Globals.EnumPeriods.TwoYears
                     periodURLarg = "&Range=" & "2|y"
-                Case ChartControl.cls_Globals.EnumPeriods._3_year_
+                Case ChartControl.cls_Globals.EnumPeriods.ThreeYears
                     periodURLarg = "&Range=" & "3|y"
-                Case ChartControl.cls_Globals.EnumPeriods._5_year_
+                Case ChartControl.cls_Globals.EnumPeriods.FiveYears
                     periodURLarg = "&Range=" & "5|y"
-                Case ChartControl.cls_Globals.EnumPeriods._10_year_
+                Case ChartControl.cls_Globals.EnumPeriods.TenYears
                     periodURLarg = "&Range=" & "10|y"
-                Case ChartControl.cls_Globals.EnumPeriods._ytd_
+                Case ChartControl.cls_Globals.EnumPeriods.YTD
                     periodURLarg = "&Range=" & "1|yr"
-                Case ChartControl.cls_Globals.EnumPeriods._mtd_
-                    periodURLarg = "&Range=" & "1|ms"
-                Case ChartControl.cls_Globals.EnumPeriods._y2d_
-                    periodURLarg = "&Range=" & "2|yr"
-                Case ChartControl.cls_Globals.EnumPeriods._y3d_
-                    periodURLarg = "&Range=" & "3|yr"
-                Case ChartControl.cls_Globals.EnumPeriods._y5d_
-                    periodURLarg = "&Range=" & "5|yr"
-                Case ChartControl.cls_Globals.EnumPeriods._y10d_
-                    periodURLarg = "&Range=" & "10|yr"
             End Select
 
             Dim historicalPricesHT As Hashtable = RegistryManger.HistoricalPricesHashTable

@@ -27,9 +27,9 @@ Partial Public Class frm_Chart
             lngTime = 0
 
             Select Case interval
-                Case ChartControl.cls_Globals.EnumIntervals.Minutes1_Local
+                Case ChartControl.cls_Globals.EnumIntervals.OneMinute
                     Return dtData.ToOADate
-                Case ChartControl.cls_Globals.EnumIntervals.Minutes5
+                Case ChartControl.cls_Globals.EnumIntervals.FiveMinutes
                     ' Worked example for Minutes5: 10:03 becomes 10:02, so m = 2, plus 3 minutes
                     ' gives 10:05:00.002. An exact 10:05 stays in its own bar (10:05:00.004).
                     ' 10:06 moves on to 10:10.
@@ -38,25 +38,25 @@ Partial Public Class frm_Chart
                     dtData = dtData.AddMinutes(5 - (lngTime Mod 5))
                     dtData = dtData.AddMilliseconds(lngTime)
                     Return dtData.ToOADate
-                Case ChartControl.cls_Globals.EnumIntervals.Minutes10
+                Case ChartControl.cls_Globals.EnumIntervals.TenMinutes
                     dtData = dtData.AddMinutes(-1)
                     lngTime = dtData.TimeOfDay.Minutes
                     dtData = dtData.AddMinutes(10 - (lngTime Mod 10))
                     dtData = dtData.AddMilliseconds(lngTime)
                     Return dtData.ToOADate
-                Case ChartControl.cls_Globals.EnumIntervals.Minutes15
+                Case ChartControl.cls_Globals.EnumIntervals.FifteenMinutes
                     dtData = dtData.AddMinutes(-1)
                     lngTime = dtData.TimeOfDay.Minutes
                     dtData = dtData.AddMinutes(15 - (lngTime Mod 15))
                     dtData = dtData.AddMilliseconds(lngTime)
                     Return dtData.ToOADate
-                Case ChartControl.cls_Globals.EnumIntervals.Minutes30
+                Case ChartControl.cls_Globals.EnumIntervals.HalfHour
                     dtData = dtData.AddMinutes(-1)
                     lngTime = dtData.TimeOfDay.Minutes
                     dtData = dtData.AddMinutes(30 - (lngTime Mod 30))
                     dtData = dtData.AddMilliseconds(lngTime)
                     Return dtData.ToOADate
-                Case ChartControl.cls_Globals.EnumIntervals.Minutes60
+                Case ChartControl.cls_Globals.EnumIntervals.Hourly
                     dtData = dtData.AddMinutes(-1)
                     lngTime = dtData.TimeOfDay.Minutes
                     dtData = dtData.AddMinutes(60 - (lngTime Mod 60))
@@ -379,32 +379,32 @@ Partial Public Class frm_Chart
                     If baseInterval = "Minutes1_Local" Then
                         Dim lngTime As Integer = 0
                         Select Case m_CompanyInterval
-                            Case ChartControl.cls_Globals.EnumIntervals.Minutes5
+                            Case ChartControl.cls_Globals.EnumIntervals.FiveMinutes
                                 tmpDateTime = tmpDateTime.AddMinutes(-1)
                                 lngTime = tmpDateTime.TimeOfDay.Minutes
                                 tmpDateTime = tmpDateTime.AddMinutes(5 - (lngTime Mod 5))
                                 tmpDateTime = tmpDateTime.AddMilliseconds(lngTime)
-                            Case ChartControl.cls_Globals.EnumIntervals.Minutes10
+                            Case ChartControl.cls_Globals.EnumIntervals.TenMinutes
                                 tmpDateTime = tmpDateTime.AddMinutes(-1)
                                 lngTime = tmpDateTime.TimeOfDay.Minutes
                                 tmpDateTime = tmpDateTime.AddMinutes(10 - (lngTime Mod 10))
                                 tmpDateTime = tmpDateTime.AddMilliseconds(lngTime)
-                            Case ChartControl.cls_Globals.EnumIntervals.Minutes15
+                            Case ChartControl.cls_Globals.EnumIntervals.FifteenMinutes
                                 tmpDateTime = tmpDateTime.AddMinutes(-1)
                                 lngTime = tmpDateTime.TimeOfDay.Minutes
                                 tmpDateTime = tmpDateTime.AddMinutes(15 - (lngTime Mod 15))
                                 tmpDateTime = tmpDateTime.AddMilliseconds(lngTime)
-                            Case ChartControl.cls_Globals.EnumIntervals.Minutes20
+                            Case ChartControl.cls_Globals.EnumIntervals.TwentyMinutes
                                 tmpDateTime = tmpDateTime.AddMinutes(-1)
                                 lngTime = tmpDateTime.TimeOfDay.Minutes
                                 tmpDateTime = tmpDateTime.AddMinutes(20 - (lngTime Mod 20))
                                 tmpDateTime = tmpDateTime.AddMilliseconds(lngTime)
-                            Case ChartControl.cls_Globals.EnumIntervals.Minutes30
+                            Case ChartControl.cls_Globals.EnumIntervals.HalfHour
                                 tmpDateTime = tmpDateTime.AddMinutes(-1)
                                 lngTime = tmpDateTime.TimeOfDay.Minutes
                                 tmpDateTime = tmpDateTime.AddMinutes(30 - (lngTime Mod 30))
                                 tmpDateTime = tmpDateTime.AddMilliseconds(lngTime)
-                            Case ChartControl.cls_Globals.EnumIntervals.Minutes60
+                            Case ChartControl.cls_Globals.EnumIntervals.Hourly
                                 tmpDateTime = tmpDateTime.AddMinutes(-1)
                                 lngTime = tmpDateTime.TimeOfDay.Minutes
                                 tmpDateTime = tmpDateTime.AddMinutes(60 - (lngTime Mod 60))

@@ -141,34 +141,34 @@ Partial Public Class frm_Chart
             IntervalToolStripMenuItem.DropDownItems.Clear()
             Dim menttem As ToolStripMenuItem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&5 Minutes", 194)), System.Windows.Forms.ToolStripMenuItem)
 
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.Minutes5
+            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.FiveMinutes
             AddHandler menttem.Click, AddressOf TSI_Interval
             Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
-            If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.Minutes5) Then
+            If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.FiveMinutes) Then
                 menttem.Checked = True
             End If
 
             menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&10 Minutes", 195)), System.Windows.Forms.ToolStripMenuItem)
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.Minutes10
+            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.TenMinutes
             AddHandler menttem.Click, AddressOf TSI_Interval
             Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
-            If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.Minutes10) Then
+            If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.TenMinutes) Then
                 menttem.Checked = True
             End If
 
             menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&15 Minutes", 196)), System.Windows.Forms.ToolStripMenuItem)
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.Minutes15
+            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.FifteenMinutes
             AddHandler menttem.Click, AddressOf TSI_Interval
             Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
-            If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.Minutes15) Then
+            If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.FifteenMinutes) Then
                 menttem.Checked = True
             End If
 
             menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&20 Minutes", 197)), System.Windows.Forms.ToolStripMenuItem)
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.Minutes20
+            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.TwentyMinutes
             AddHandler menttem.Click, AddressOf TSI_Interval
             Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
-            If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.Minutes20) Then
+            If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.TwentyMinutes) Then
                 menttem.Checked = True
             End If
 
@@ -180,29 +180,8 @@ Partial Public Class frm_Chart
                 menttem.Checked = True
             End If
 
-            menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("2 &Hour", 119)), System.Windows.Forms.ToolStripMenuItem)
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.Hour2
-            AddHandler menttem.Click, AddressOf TSI_Interval
-            Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
-            If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.Hour2) Then
-                menttem.Checked = True
-            End If
 
-            menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("3 H&our", 120)), System.Windows.Forms.ToolStripMenuItem)
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.Hour3
-            AddHandler menttem.Click, AddressOf TSI_Interval
-            Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
-            If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.Hour3) Then
-                menttem.Checked = True
-            End If
 
-            menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&4 Hour", 121)), System.Windows.Forms.ToolStripMenuItem)
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.Hour4
-            AddHandler menttem.Click, AddressOf TSI_Interval
-            Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
-            If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.Hour4) Then
-                menttem.Checked = True
-            End If
 
             menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&Daily", 122)), System.Windows.Forms.ToolStripMenuItem)
             menttem.Tag = ChartControl.cls_Globals.EnumIntervals.Daily

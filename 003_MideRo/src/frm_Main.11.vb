@@ -15,7 +15,7 @@ Partial Public Class frm_Main
     <Runtime.CompilerServices.MethodImplAttribute(Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
     Private Sub FillPeriods()
         Try
-            Dim p As EnumPeriods = EnumPeriods.month6Days
+            Dim p As EnumPeriods = EnumPeriods.SixMonths
             Dim dtPeriods As New DataTable("Periods")
             Dim dcDisplayMemeber As New DataColumn("Period", GetType(EnumPeriods))
             Dim dcValueMemeber As New DataColumn("PeriodDisplay", GetType(String))
@@ -23,50 +23,45 @@ Partial Public Class frm_Main
             ' Reads the interval combo, so the interval must already be selected before this is
             ' called.
             Dim Interval As EnumIntervals = CType(cmboIntervals.ComboBox.SelectedValue, EnumIntervals)
-            If Interval = EnumIntervals.min1 Or _
-                Interval = EnumIntervals.min2 Or _
-                Interval = EnumIntervals.min3 Or _
-                Interval = EnumIntervals.min4 Then
-                dtPeriods.Rows.Add(EnumPeriods.day, cls_TextTranslation.ArabizingFormText("1D_P-1D", 127))
-                dtPeriods.Rows.Add(EnumPeriods.week, cls_TextTranslation.ArabizingFormText("1W_P-1W", 128))
-                dtPeriods.Rows.Add(EnumPeriods.month, cls_TextTranslation.ArabizingFormText("1M_P-1M", 129))
-                dtPeriods.Rows.Add(EnumPeriods.month3, cls_TextTranslation.ArabizingFormText("3M_P-3M_NameValue", 218))
-                dtPeriods.Rows.Add(EnumPeriods.month6, cls_TextTranslation.ArabizingFormText("6M_P-6M", 130))
-                dtPeriods.Rows.Add(EnumPeriods.months9, cls_TextTranslation.ArabizingFormText("9M_P-9M", 131))
-                dtPeriods.Rows.Add(EnumPeriods.year1, cls_TextTranslation.ArabizingFormText("1yr_P-1yr", 132))
-                dtPeriods.Rows.Add(EnumPeriods.year2, cls_TextTranslation.ArabizingFormText("2yrs_P-2yrs", 133))
-                dtPeriods.Rows.Add(EnumPeriods.year5, cls_TextTranslation.ArabizingFormText("5yrs_P-5yrs", 134))
-                p = EnumPeriods.day
-            ElseIf Interval = EnumIntervals.min5 Or _
-                Interval = EnumIntervals.min10 Or _
-                Interval = EnumIntervals.min15 Or _
-                Interval = EnumIntervals.min30 Or _
-                Interval = EnumIntervals.min60 Then
-                dtPeriods.Rows.Add(EnumPeriods.day, cls_TextTranslation.ArabizingFormText("1D_P-1D", 127))
-                dtPeriods.Rows.Add(EnumPeriods.week, cls_TextTranslation.ArabizingFormText("1W_P-1W", 128))
-                dtPeriods.Rows.Add(EnumPeriods.month, cls_TextTranslation.ArabizingFormText("1M_P-1M", 129))
-                dtPeriods.Rows.Add(EnumPeriods.month3, cls_TextTranslation.ArabizingFormText("3M_P-3M_NameValue", 218))
-                dtPeriods.Rows.Add(EnumPeriods.month6, cls_TextTranslation.ArabizingFormText("6M_P-6M", 130))
-                dtPeriods.Rows.Add(EnumPeriods.months9, cls_TextTranslation.ArabizingFormText("9M_P-9M", 131))
-                dtPeriods.Rows.Add(EnumPeriods.year1, cls_TextTranslation.ArabizingFormText("1yr_P-1yr", 132))
-                dtPeriods.Rows.Add(EnumPeriods.year2, cls_TextTranslation.ArabizingFormText("2yrs_P-2yrs", 133))
-                dtPeriods.Rows.Add(EnumPeriods.year5, cls_TextTranslation.ArabizingFormText("5yrs_P-5yrs", 134))
-                dtPeriods.Rows.Add(EnumPeriods.Month6Back, cls_TextTranslation.ArabizingFormText("6MBack_P-6MBack", 135))
-                dtPeriods.Rows.Add(EnumPeriods.Year1Back, cls_TextTranslation.ArabizingFormText("1yrBack_P-1yrBack", 136))
-                dtPeriods.Rows.Add(EnumPeriods.Year2Back, cls_TextTranslation.ArabizingFormText("2yrsBack_P-2yrsBack", 137))
-                dtPeriods.Rows.Add(EnumPeriods.year5Back, cls_TextTranslation.ArabizingFormText("5yrsBack_P-5yrsBack", 138))
-                p = EnumPeriods.month
+            If Interval = EnumIntervals.OneMinute Then
+                dtPeriods.Rows.Add(EnumPeriods.OneDay, cls_TextTranslation.ArabizingFormText("1D_P-1D", 127))
+                dtPeriods.Rows.Add(EnumPeriods.OneWeek, cls_TextTranslation.ArabizingFormText("1W_P-1W", 128))
+                dtPeriods.Rows.Add(EnumPeriods.OneMonth, cls_TextTranslation.ArabizingFormText("1M_P-1M", 129))
+                dtPeriods.Rows.Add(EnumPeriods.ThreeMonths, cls_TextTranslation.ArabizingFormText("3M_P-3M_NameValue", 218))
+                dtPeriods.Rows.Add(EnumPeriods.SixMonths, cls_TextTranslation.ArabizingFormText("6M_P-6M", 130))
+                dtPeriods.Rows.Add(EnumPeriods.OneYear, cls_TextTranslation.ArabizingFormText("1yr_P-1yr", 132))
+                dtPeriods.Rows.Add(EnumPeriods.TwoYears, cls_TextTranslation.ArabizingFormText("2yrs_P-2yrs", 133))
+                dtPeriods.Rows.Add(EnumPeriods.FiveYears, cls_TextTranslation.ArabizingFormText("5yrs_P-5yrs", 134))
+                p = EnumPeriods.OneDay
+            ElseIf Interval = EnumIntervals.FiveMinutes Or _
+                Interval = EnumIntervals.TenMinutes Or _
+                Interval = EnumIntervals.FifteenMinutes Or _
+                Interval = EnumIntervals.HalfHour Or _
+                Interval = EnumIntervals.Hourly Then
+                dtPeriods.Rows.Add(EnumPeriods.OneDay, cls_TextTranslation.ArabizingFormText("1D_P-1D", 127))
+                dtPeriods.Rows.Add(EnumPeriods.OneWeek, cls_TextTranslation.ArabizingFormText("1W_P-1W", 128))
+                dtPeriods.Rows.Add(EnumPeriods.OneMonth, cls_TextTranslation.ArabizingFormText("1M_P-1M", 129))
+                dtPeriods.Rows.Add(EnumPeriods.ThreeMonths, cls_TextTranslation.ArabizingFormText("3M_P-3M_NameValue", 218))
+                dtPeriods.Rows.Add(EnumPeriods.SixMonths, cls_TextTranslation.ArabizingFormText("6M_P-6M", 130))
+                dtPeriods.Rows.Add(EnumPeriods.OneYear, cls_TextTranslation.ArabizingFormText("1yr_P-1yr", 132))
+                dtPeriods.Rows.Add(EnumPeriods.TwoYears, cls_TextTranslation.ArabizingFormText("2yrs_P-2yrs", 133))
+                dtPeriods.Rows.Add(EnumPeriods.FiveYears, cls_TextTranslation.ArabizingFormText("5yrs_P-5yrs", 134))
+                dtPeriods.Rows.Add(EnumPeriods.SixMonths, cls_TextTranslation.ArabizingFormText("6MBack_P-6MBack", 135))
+                dtPeriods.Rows.Add(EnumPeriods.OneYear, cls_TextTranslation.ArabizingFormText("1yrBack_P-1yrBack", 136))
+                dtPeriods.Rows.Add(EnumPeriods.TwoYears, cls_TextTranslation.ArabizingFormText("2yrsBack_P-2yrsBack", 137))
+                dtPeriods.Rows.Add(EnumPeriods.FiveYears, cls_TextTranslation.ArabizingFormText("5yrsBack_P-5yrsBack", 138))
+                p = EnumPeriods.OneMonth
             Else
-                dtPeriods.Rows.Add(EnumPeriods.month6Days, cls_TextTranslation.ArabizingFormText("6Mdate_P-6Mdate", 199))
-                dtPeriods.Rows.Add(EnumPeriods.Year1Days, cls_TextTranslation.ArabizingFormText("1yrdate_P-1yrdate", 200))
-                dtPeriods.Rows.Add(EnumPeriods.Year2Days, cls_TextTranslation.ArabizingFormText("2yrsdate_P-2yrsdate", 201))
-                dtPeriods.Rows.Add(EnumPeriods.day, cls_TextTranslation.ArabizingFormText("1D_P-1D", 127))
-                dtPeriods.Rows.Add(EnumPeriods.week, cls_TextTranslation.ArabizingFormText("1W_P-1W", 128))
-                dtPeriods.Rows.Add(EnumPeriods.month, cls_TextTranslation.ArabizingFormText("1M_P-1M", 129))
-                dtPeriods.Rows.Add(EnumPeriods.month3, cls_TextTranslation.ArabizingFormText("3M_P-3M_NameValue", 218))
-                dtPeriods.Rows.Add(EnumPeriods.month6, cls_TextTranslation.ArabizingFormText("6M_P-6M", 130))
+                dtPeriods.Rows.Add(EnumPeriods.SixMonths, cls_TextTranslation.ArabizingFormText("6Mdate_P-6Mdate", 199))
+                dtPeriods.Rows.Add(EnumPeriods.OneYear, cls_TextTranslation.ArabizingFormText("1yrdate_P-1yrdate", 200))
+                dtPeriods.Rows.Add(EnumPeriods.TwoYears, cls_TextTranslation.ArabizingFormText("2yrsdate_P-2yrsdate", 201))
+                dtPeriods.Rows.Add(EnumPeriods.OneDay, cls_TextTranslation.ArabizingFormText("1D_P-1D", 127))
+                dtPeriods.Rows.Add(EnumPeriods.OneWeek, cls_TextTranslation.ArabizingFormText("1W_P-1W", 128))
+                dtPeriods.Rows.Add(EnumPeriods.OneMonth, cls_TextTranslation.ArabizingFormText("1M_P-1M", 129))
+                dtPeriods.Rows.Add(EnumPeriods.ThreeMonths, cls_TextTranslation.ArabizingFormText("3M_P-3M_NameValue", 218))
+                dtPeriods.Rows.Add(EnumPeriods.SixMonths, cls_TextTranslation.ArabizingFormText("6M_P-6M", 130))
 
-                p = EnumPeriods.month6Days
+                p = EnumPeriods.SixMonths
             End If
             dtPeriods.AcceptChanges()
             cmboPeriods.ComboBox.DisplayMember = "PeriodDisplay"
@@ -116,62 +111,47 @@ Partial Public Class frm_Main
             ' (3) and months gives week (4). min1 and min2 give month (2), min3 gives month3 (3)
             ' and min4 gives month6 (4). min5 to min30 give months9 (5) and min60 gives year5 (8).
             ' Reordering FillPeriods rows changes these picks.
-            If Interval = EnumIntervals.days Then
+            If Interval = EnumIntervals.Daily Then
                 cmboPeriods.ComboBox.SelectedValue = Period
                 If cmboPeriods.ComboBox.SelectedValue <> Period Then
                     cmboPeriods.ComboBox.SelectedIndex = 1
                 End If
-            ElseIf Interval = EnumIntervals.weeks Then
+            ElseIf Interval = EnumIntervals.Weekly Then
                 cmboPeriods.ComboBox.SelectedValue = Period
                 If cmboPeriods.ComboBox.SelectedValue <> Period Then
                     cmboPeriods.ComboBox.SelectedIndex = 3
                 End If
-            ElseIf Interval = EnumIntervals.months Then
+            ElseIf Interval = EnumIntervals.Monthly Then
                 cmboPeriods.ComboBox.SelectedValue = Period
                 If cmboPeriods.ComboBox.SelectedValue <> Period Then
                     cmboPeriods.ComboBox.SelectedIndex = 4
                 End If
-            ElseIf Interval = EnumIntervals.min1 Then
+            ElseIf Interval = EnumIntervals.OneMinute Then
                 cmboPeriods.ComboBox.SelectedValue = Period
                 If cmboPeriods.ComboBox.SelectedValue <> Period Then
                     cmboPeriods.ComboBox.SelectedIndex = 2
                 End If
-            ElseIf Interval = EnumIntervals.min2 Then
-                cmboPeriods.ComboBox.SelectedValue = Period
-                If cmboPeriods.ComboBox.SelectedValue <> Period Then
-                    cmboPeriods.ComboBox.SelectedIndex = 2
-                End If
-            ElseIf Interval = EnumIntervals.min3 Then
-                cmboPeriods.ComboBox.SelectedValue = Period
-                If cmboPeriods.ComboBox.SelectedValue <> Period Then
-                    cmboPeriods.ComboBox.SelectedIndex = 3
-                End If
-            ElseIf Interval = EnumIntervals.min4 Then
-                cmboPeriods.ComboBox.SelectedValue = Period
-                If cmboPeriods.ComboBox.SelectedValue <> Period Then
-                    cmboPeriods.ComboBox.SelectedIndex = 4
-                End If
-            ElseIf Interval = EnumIntervals.min5 Then
+            ElseIf Interval = EnumIntervals.FiveMinutes Then
                 cmboPeriods.ComboBox.SelectedValue = Period
                 If cmboPeriods.ComboBox.SelectedValue <> Period Then
                     cmboPeriods.ComboBox.SelectedIndex = 5
                 End If
-            ElseIf Interval = EnumIntervals.min10 Then
+            ElseIf Interval = EnumIntervals.TenMinutes Then
                 cmboPeriods.ComboBox.SelectedValue = Period
                 If cmboPeriods.ComboBox.SelectedValue <> Period Then
                     cmboPeriods.ComboBox.SelectedIndex = 5
                 End If
-            ElseIf Interval = EnumIntervals.min15 Then
+            ElseIf Interval = EnumIntervals.FifteenMinutes Then
                 cmboPeriods.ComboBox.SelectedValue = Period
                 If cmboPeriods.ComboBox.SelectedValue <> Period Then
                     cmboPeriods.ComboBox.SelectedIndex = 5
                 End If
-            ElseIf Interval = EnumIntervals.min30 Then
+            ElseIf Interval = EnumIntervals.HalfHour Then
                 cmboPeriods.ComboBox.SelectedValue = Period
                 If cmboPeriods.ComboBox.SelectedValue <> Period Then
                     cmboPeriods.ComboBox.SelectedIndex = 5
                 End If
-            ElseIf Interval = EnumIntervals.min60 Then
+            ElseIf Interval = EnumIntervals.Hourly Then
                 cmboPeriods.ComboBox.SelectedValue = Period
                 If cmboPeriods.ComboBox.SelectedValue <> Period Then
                     cmboPeriods.ComboBox.SelectedIndex = 8

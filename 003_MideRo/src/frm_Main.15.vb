@@ -81,7 +81,7 @@ Partial Public Class frm_Main
             companyID = nextCompanyID
             cmboIntervals.ComboBox.SelectedValue = ChartControl.cls_Globals.EnumIntervals.Daily
 
-            cmboPeriods.ComboBox.SelectedValue = ChartControl.cls_Globals.EnumPeriods.At3Years
+            cmboPeriods.ComboBox.SelectedValue = ChartControl.cls_Globals.EnumPeriods.ThreeYears
 
           End If
 

@@ -202,17 +202,17 @@ Partial Public Class frm_Main
 
 
             newChart.CompanyID = rows(0)("CompanyID")
-            newChart.CompanyInterval = ChartControl.cls_Globals.EnumIntervals.OneMin
-            newChart.CompanyPeriod = ChartControl.cls_Globals.EnumPeriods.Max
+            newChart.CompanyInterval = ChartControl.cls_Globals.EnumIntervals.OneMinute
+            newChart.CompanyPeriod = ChartControl.cls_Globals.EnumPeriods.All
             isBooting = True
 
             ' The period list is refilled after the interval is set and before a period is chosen,
             ' so the period selection applies to the refilled list. isBooting is True only while
             ' these combos are changed.
-            cmboIntervals.ComboBox.SelectedValue = ChartControl.cls_Globals.EnumIntervals.OneMin
+            cmboIntervals.ComboBox.SelectedValue = ChartControl.cls_Globals.EnumIntervals.OneMinute
             FillPeriods()
 
-            cmboPeriods.ComboBox.SelectedValue = ChartControl.cls_Globals.EnumPeriods.Max
+            cmboPeriods.ComboBox.SelectedValue = ChartControl.cls_Globals.EnumPeriods.All
             isBooting = False
 
             Dim d As TD.SandDock.TabbedDocument = New TD.SandDock.TabbedDocument(Me.ChartDockManager1, newChart, "Chart")

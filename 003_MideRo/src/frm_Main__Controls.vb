@@ -206,18 +206,16 @@ Partial Public Class frm_Main
                     ' minutes are offered. With neither, only daily and longer intervals appear.
                     If DB_Manager.AnyMarketHasOneMinuteData Then
                         '1 minutes
-                        .Add(EnumIntervals.OneMin, ArabizingFormText("1 min", 194))
-                        .Add(EnumIntervals.FiveMin, ArabizingFormText("5 min", 195))
-                        .Add(EnumIntervals.TenMin, ArabizingFormText("10 min", 196))
-                        .Add(EnumIntervals.FifteenMin, ArabizingFormText("15 min", 197))
-                        .Add(EnumIntervals.ThirtyMin, ArabizingFormText("30 min", 198))
-                        .Add(EnumIntervals.OneHour, ArabizingFormText("1 hour", 119))
-                        .Add(EnumIntervals.FourHour, ArabizingFormText("4 Hours", 120))
+                        .Add(EnumIntervals.OneMinute, ArabizingFormText("1 min", 194))
+                        .Add(EnumIntervals.FiveMinutes, ArabizingFormText("5 min", 195))
+                        .Add(EnumIntervals.TenMinutes, ArabizingFormText("10 min", 196))
+                        .Add(EnumIntervals.FifteenMinutes, ArabizingFormText("15 min", 197))
+                        .Add(EnumIntervals.HalfHour, ArabizingFormText("30 min", 198))
+                        .Add(EnumIntervals.Hourly, ArabizingFormText("1 hour", 119))
 
                     ElseIf DB_Manager.AnyMarketHasFifteenMinutesData Then
-                        .Add(EnumIntervals.FifteenMin, ArabizingFormText("15 min", 197))
-                        .Add(EnumIntervals.OneHour, ArabizingFormText("1 hour", 119))
-                        .Add(EnumIntervals.FourHour, ArabizingFormText("4 Hours", 120))
+                        .Add(EnumIntervals.FifteenMinutes, ArabizingFormText("15 min", 197))
+                        .Add(EnumIntervals.Hourly, ArabizingFormText("1 hour", 119))
 
                     End If
                     ' Daily and longer intervals are always listed.
@@ -225,7 +223,6 @@ Partial Public Class frm_Main
                     .Add(EnumIntervals.Weekly, ArabizingFormText("Weekly", 122))
                     .Add(EnumIntervals.Monthly, ArabizingFormText("Monthly", 123))
                     .Add(EnumIntervals.Quarterly, ArabizingFormText("Quarterly", 124))
-                    .Add(EnumIntervals.SemiAnnually, ArabizingFormText("Semi Annually", 125))
                 End With
 
                 dtIntervals.AcceptChanges()
@@ -237,7 +234,7 @@ Partial Public Class frm_Main
                 cmboIntervals.ComboBox.DataSource = dtIntervals
                 ' One minute is the default, but it is in the list only when one-minute data
                 ' exists.
-                cmboIntervals.ComboBox.SelectedValue = EnumIntervals.OneMin
+                cmboIntervals.ComboBox.SelectedValue = EnumIntervals.OneMinute
 
             Catch ex As Exception
                 ErrorLog(ex)

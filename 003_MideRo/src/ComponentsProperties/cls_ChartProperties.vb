@@ -50,7 +50,7 @@ Namespace ComponentsProperties
         End Property
 
         Private m_Interval As ChartControl.cls_Globals.EnumIntervals =  _
-            ChartControl.cls_Globals.EnumIntervals.Day
+            ChartControl.cls_Globals.EnumIntervals.Daily
         Public Property Interval() As ChartControl.cls_Globals.EnumIntervals
             Get
                 Return m_Interval
