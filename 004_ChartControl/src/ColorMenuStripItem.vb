@@ -134,13 +134,13 @@ Partial Public Class ColorMenuStripItem
     End Sub
 
     ''' <summary>
-    ''' Lays out the swatches: the five preset rows and a grey ramp from white to black under them,
+    ''' Lays out the swatches: the five preset rows and a grey ramp from black to white under them,
     ''' centred, with the custom colour button below the grid. Mouse input and the button work from
     ''' then on.
     ''' </summary>
     Private Sub StartThread()
         Dim rows As New List(Of Drawing.Color())(colors)
-        rows.Add(CreateColorTrasition(Drawing.Color.White, Drawing.Color.Black, colors(0).Length))
+        rows.Add(CreateColorTrasition(Drawing.Color.Black, Drawing.Color.White, colors(0).Length))
         Dim cell As Integer = colorBoxSize + colorPadding
         Dim left As Integer = (Width - (colors(0).Length * cell - colorPadding)) \ 2
         For r As Integer = 0 To rows.Count - 1

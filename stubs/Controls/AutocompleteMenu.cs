@@ -50,7 +50,7 @@ namespace AutocompleteMenuNS
     public class AutocompleteMenu : Component
     {
         private readonly List<AutocompleteItem> items = new List<AutocompleteItem>();
-        private readonly ToolStripDropDown popup = new ToolStripDropDown { AutoClose = false };
+        private ToolStripDropDown popup;
         private Control target;
         private int highlighted = -1;
         private bool choosing;
@@ -62,8 +62,8 @@ namespace AutocompleteMenuNS
         public Size MaximumSize { get; set; } = new Size(180, 200);
         public ImageList ImageList { get; set; }
         public object TargetControlWrapper { get; set; }
-        public Font Font { get { return popup.Font; } set { popup.Font = value; } }
-        public RightToLeft RightToLeft { get { return popup.RightToLeft; } set { popup.RightToLeft = value; } }
+        public Font Font { get; set; }
+        public RightToLeft RightToLeft { get; set; }
 
         public IEnumerable<string> Items
         {
@@ -94,15 +94,16 @@ namespace AutocompleteMenuNS
 
         public void Close()
         {
-            popup.Close();
+            popup?.Close();
             highlighted = -1;
         }
 
         private void TargetTextChanged(object sender, EventArgs e)
         {
             Close();
-            popup.Items.Clear();
             if (choosing) return;
+            if (popup == null) popup = new ToolStripDropDown { AutoClose = false };
+            popup.Items.Clear();
             var fragment = target.Text;
             if (fragment.Length < MinFragmentLength || !target.Focused) return;
             foreach (var item in items)
@@ -114,12 +115,14 @@ namespace AutocompleteMenuNS
             }
             if (popup.Items.Count == 0) return;
             popup.MaximumSize = MaximumSize;
+            popup.RightToLeft = RightToLeft;
+            if (Font != null) popup.Font = Font;
             popup.Show(target, new Point(0, target.Height));
         }
 
         private void TargetKeyDown(object sender, KeyEventArgs e)
         {
-            if (!popup.Visible) return;
+            if (popup == null || !popup.Visible) return;
             switch (e.KeyCode)
             {
                 case Keys.Down:
@@ -149,7 +152,7 @@ namespace AutocompleteMenuNS
 
         protected override void Dispose(bool disposing)
         {
-            if (disposing) popup.Dispose();
+            if (disposing) popup?.Dispose();
             base.Dispose(disposing);
         }
     }
