@@ -205,13 +205,13 @@ namespace RalreVel.TickerDrawing
         public override ObjectInit[] RegObject()
         {
             ObjectInit[] os = new ObjectInit[7];
-            os[0] = new ObjectInit("ArrowUp", typeof(NumbersCircleObject), "InitArrowUp", "Circle", "CircleM");
-            os[1] = new ObjectInit("ArrowDown", typeof(NumbersCircleObject), "InitArrowDown", "Circle", "CircleM");
-            os[2] = new ObjectInit("ArrowRight", typeof(NumbersCircleObject), "InitArrowRight", "Circle", "CircleM");
-            os[3] = new ObjectInit("ArrowLeft", typeof(NumbersCircleObject), "InitArrowLeft", "Circle", "CircleM");
-            os[4] = new ObjectInit("ThumUp", typeof(NumbersCircleObject), "InitThumUp", "Circle", "CircleM");
-            os[5] = new ObjectInit("ThumDown", typeof(NumbersCircleObject), "InitThumDown", "Circle", "CircleM");
-            os[6] = new ObjectInit("Flag", typeof(NumbersCircleObject), "InitFlag", "Circle", "CircleM");
+            os[0] = new ObjectInit("ArrowUp", typeof(ArrowsObject), "InitArrowUp", "Circle", "CircleM");
+            os[1] = new ObjectInit("ArrowDown", typeof(ArrowsObject), "InitArrowDown", "Circle", "CircleM");
+            os[2] = new ObjectInit("ArrowRight", typeof(ArrowsObject), "InitArrowRight", "Circle", "CircleM");
+            os[3] = new ObjectInit("ArrowLeft", typeof(ArrowsObject), "InitArrowLeft", "Circle", "CircleM");
+            os[4] = new ObjectInit("ThumUp", typeof(ArrowsObject), "InitThumUp", "Circle", "CircleM");
+            os[5] = new ObjectInit("ThumDown", typeof(ArrowsObject), "InitThumDown", "Circle", "CircleM");
+            os[6] = new ObjectInit("Flag", typeof(ArrowsObject), "InitFlag", "Circle", "CircleM");
             return os;
         }
     }

@@ -86,7 +86,7 @@ namespace RalreVel.TickerDrawing
             return new Elmevia.ObjectInit[]{
                 new ObjectInit(
                     "CountCandles", 
-                    typeof(ABCDPatternObject),
+                    typeof(CountCandlesObject),
                     "InitCount","Patterns", "CircleM")};
         }
 

@@ -177,12 +177,12 @@ namespace RalreVel.TickerDrawing
         }
 
         /// <summary>
-        /// The entry registers FiboChannelObject rather than this class.
+        /// Registers the widget with the object manager.
         /// </summary>
         public override ObjectInit[] RegObject()
         {
             return new ObjectInit[]{
-                new ObjectInit("Fibo Channel", typeof(FiboChannelObject),
+                new ObjectInit("Fibo Widget", typeof(FiboWidgetObject),
                     "InitFibo","Circle","FibLine")
                 };
         }

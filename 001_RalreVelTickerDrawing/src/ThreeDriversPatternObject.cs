@@ -109,7 +109,7 @@ namespace RalreVel.TickerDrawing
         }
         public override ObjectInit[] RegObject()
         {
-            return new ObjectInit[]{new ObjectInit("3DriversPattern", typeof(ABCDPatternObject), "InitPattern", "Patterns", "CircleM")};
+            return new ObjectInit[]{new ObjectInit("3DriversPattern", typeof(ThreeDriversPatternObject), "InitPattern", "Patterns", "CircleM")};
         }
     }
 }

@@ -199,12 +199,13 @@ namespace RalreVel.TickerDrawing
             fib.InitFibo();
             // Split and Pens are array references, so the new object shares them with this
             // placeholder.
-            fib.Split = split;
-            fib.Pens = pens;
+            fib.Split = split ?? fib.Split;
+            fib.Pens = pens ?? fib.Pens;
             fib.LinePen = TrendPen;
             fib.Transparet = Transparet;
             fib.Price = Price;
             fib.Levels = Levels;
+            fib.ControlPoints = ControlPoints; fib.Area = Area; fib.AreaName = AreaName;
             // Inserting at the old index keeps this tool's place in drawing order.
             int index = Manager.Objects.IndexOf(this);
             Manager.Objects.Remove(this);
@@ -237,8 +238,8 @@ namespace RalreVel.TickerDrawing
             ObjectInit[] ar = new ObjectInit[4];
             
             ar[0] = new ObjectInit("Fibonacci Line", typeof(TickerFibonacciLineObject), "InitFibonacci", "Circle", "FibLine");
-            ar[1] = new ObjectInit("Percentage Line", typeof(TickerFibonacciLineObject), "InitFibonacciA", "Circle", "PercentLine");
-            ar[2] = new ObjectInit("Fibonacci Line A", typeof(TickerFibonacciLineObject), "InitPercent", "Circle", "FibLineA");
+            ar[1] = new ObjectInit("Percentage Line", typeof(TickerFibonacciLineObject), "InitPercent", "Circle", "PercentLine");
+            ar[2] = new ObjectInit("Fibonacci Line A", typeof(TickerFibonacciLineObject), "InitFibonacciA", "Circle", "FibLineA");
             ar[3] = new ObjectInit("Percentage Line A", typeof(TickerFibonacciLineObject), "InitPercentA", "Circle", "PercentLineA");
             return ar;
         }

@@ -188,12 +188,13 @@ namespace RalreVel.TickerDrawing
             if (fibonnaciType == "PercentP")
                 fib = new TickerPercentProjectionObject();
             fib.InitFibo();
-            fib.Split = split;
-            fib.Pens = pens;
+            fib.Split = split ?? fib.Split;
+            fib.Pens = pens ?? fib.Pens;
             fib.LinePen = TrendPen;
             fib.Transparet = Transparet;
             fib.Price = Price;
             fib.Levels = Levels;
+            fib.ControlPoints = ControlPoints; fib.Area = Area; fib.AreaName = AreaName;
             // Replacement keeps the same list position, so z-order among chart objects is
             // unchanged.
             int index = Manager.Objects.IndexOf(this);
