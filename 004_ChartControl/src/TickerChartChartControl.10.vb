@@ -670,7 +670,7 @@ Partial Public Class TickerChartChartControl
             ' The bar under the pointer goes to the program's chart values window.
             Dim cursorPos As Integer = hitInfo.CursorPos
             Dim provider As IDataProvider = ChartWinControl1.Chart.DataProvider
-            If m_DataSourceManager IsNot Nothing AndAlso cursorPos >= 0 AndAlso cursorPos < provider.Count Then
+            If m_DataSourceManager IsNot Nothing AndAlso provider IsNot Nothing AndAlso cursorPos >= 0 AndAlso cursorPos < provider.Count Then
                 RefreshChartData("Date=" & provider("DATE")(cursorPos) & ";Open=" & provider("OPEN")(cursorPos) & ";High=" & provider("HIGH")(cursorPos) & _
                                  ";Low=" & provider("LOW")(cursorPos) & ";Close=" & provider("CLOSE")(cursorPos) & ";Volume=" & provider("VOLUME")(cursorPos), cursorPos)
             End If
