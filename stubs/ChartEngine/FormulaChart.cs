@@ -267,9 +267,9 @@ namespace RalreVel
         }
     }
 
-    public class FormulaDataArrayCollection : List<FormulaData> { }
+    public partial class FormulaDataArrayCollection : List<FormulaData> { }
 
-    public class FormulaHitInfo
+    public partial class FormulaHitInfo
     {
         /// <summary>The bar under the point, kept within the data.</summary>
         public int CursorPos { get; set; }
@@ -278,7 +278,7 @@ namespace RalreVel
     }
 
     /// <summary>What the drawings paint on: the chart, the control showing it and its whole rectangle.</summary>
-    public class ChartCanvas
+    public partial class ChartCanvas
     {
         internal ChartCanvas(FormulaChart chart, Control designer)
         {

@@ -27,7 +27,7 @@ namespace RalreVel
 
     public enum BrushMapperStyle { Solid, None, Empty, Hollow, Picture, ForwardDiagonal }
 
-    public class PenMapper
+    public partial class PenMapper
     {
         public PenMapper() : this(Color.Black, 1) { }
         public PenMapper(Color color) : this(color, 1) { }
@@ -50,7 +50,7 @@ namespace RalreVel
         }
     }
 
-    public class BrushMapper
+    public partial class BrushMapper
     {
         public BrushMapper() : this(Color.Black) { }
         public BrushMapper(Color color)
@@ -80,7 +80,7 @@ namespace RalreVel
         }
     }
 
-    public class FontMapper
+    public partial class FontMapper
     {
         public FontMapper(string family, float size)
         {

@@ -11,7 +11,7 @@ using RalreVel.TickerForm;
 
 namespace RalreVel.TickerDrawing
 {
-    public class ObjectInit
+    public partial class ObjectInit
     {
         public ObjectInit(string name, Type baseType, string initMethod)
         {

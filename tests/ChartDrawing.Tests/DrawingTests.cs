@@ -19,6 +19,14 @@ namespace ChartDrawing.Tests
     {
         static readonly DateTime Day0 = new DateTime(2024, 1, 1);
 
+        static DrawingTests()
+        {
+            // 004 hands the like mark its image; here a blue square.
+            ImagedMarkObject.LikeImage = new Bitmap(16, 16);
+            using (Graphics g = Graphics.FromImage(ImagedMarkObject.LikeImage))
+                g.Clear(Color.Blue);
+        }
+
         static ChartWinControl NewChart(out ObjectManager manager)
         {
             const int n = 60;
@@ -150,9 +158,6 @@ namespace ChartDrawing.Tests
         [MemberData(nameof(Families))]
         public void D1_DrawingPaintsWhereItsPointsMap(Type type, string init, double[] barPrice)
         {
-            ImagedMarkObject.LikeImage = new Bitmap(16, 16);
-            using (Graphics g = Graphics.FromImage(ImagedMarkObject.LikeImage))
-                g.Clear(Color.Blue);
             BaseObject o = Create(type, init, barPrice);
             var pixels = Draw(o);
             foreach (ObjectPoint p in o.ControlPoints)
