@@ -361,6 +361,9 @@ namespace RalreVel.TickerDrawing
         }
     }
 
+    /// <summary>Held: whether an image keeps its size (Fixed) or follows the chart's scale.</summary>
+    public enum ImageType { Fixed, InScale }
+
     /// <summary>An image file drawn at its point at its own size, Alpha (0-255) opaque; a frame while there is none.</summary>
     public class ImageObject : BaseObject
     {
@@ -378,6 +381,13 @@ namespace RalreVel.TickerDrawing
         }
 
         public int Alpha { get; set; }
+        public ImageType ImageType { get; set; }
+
+        /// <summary>Init method of the fixed image entry.</summary>
+        public void FixedImage()
+        {
+            ImageType = ImageType.Fixed;
+        }
 
         public string ImageFile
         {

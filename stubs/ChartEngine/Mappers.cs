@@ -25,7 +25,7 @@ namespace RalreVel
 
     public enum ObjectSmoothingMode { Default, AntiAlias }
 
-    public enum BrushMapperStyle { Solid, None, Empty, Hollow, Picture, ForwardDiagonal }
+    public enum BrushMapperStyle { Solid, None, Empty, Hollow, Picture, ForwardDiagonal, Clear }
 
     public partial class PenMapper
     {
@@ -82,6 +82,8 @@ namespace RalreVel
 
     public partial class FontMapper
     {
+        public FontMapper() : this("Tahoma", 9) { }
+
         public FontMapper(string family, float size)
         {
             TextFont = new Font(family, size);
