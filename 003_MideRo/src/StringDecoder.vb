@@ -7,3 +7,10 @@ Public Class StringDecoder
         Return CmD6QmcsgiPn76lhP6.LSH1IvEDia2sKbWgPr.ySdEOnZ47(n)
     End Function
 End Class
+
+''' <summary>The same hidden strings under the name frm_Chart reads them by.</summary>
+Public Class EncryptedStrings
+    Public Shared Function Decrypt(ByVal n As Integer) As String
+        Return CmD6QmcsgiPn76lhP6.LSH1IvEDia2sKbWgPr.ySdEOnZ47(n)
+    End Function
+End Class

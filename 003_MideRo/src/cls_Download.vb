@@ -253,7 +253,7 @@ Public Class cls_Download
                 End If
                 Dim destFilInfo As New FileInfo(destURL)
                 If Directory.Exists(destFilInfo.DirectoryName) = False Then Directory.CreateDirectory(destFilInfo.DirectoryName)
-                wc.Headers.Add(HttpRequestHeader.KeepAlive, cls_Globals.downloadFileTimeOut)
+                wc.Headers.Add(HttpRequestHeader.KeepAlive, CStr(cls_Globals.downloadFileTimeOut))
                 wc.DownloadFile(New Uri(sourceURL), destURL)
             Catch ex As Exception
                 cls_Globals.ErrorLog(ex)
@@ -274,7 +274,7 @@ Public Class cls_Download
                     If (Not IsNumeric(cls_Globals.RegistryManger.ProxyServerPort)) Then _
                                         cls_Globals.RegistryManger.ProxyServerPort = 0
 
-                    Dim objIProxy As New WebProxy(cls_Globals.RegistryManger.ProxyServerName, cls_Globals.RegistryManger.ProxyServerPort)
+                    Dim objIProxy As New WebProxy(cls_Globals.RegistryManger.ProxyServerName, CInt(cls_Globals.RegistryManger.ProxyServerPort))
                     objIProxy.Credentials = New NetworkCredential(cls_Globals.RegistryManger.ProxyServerUserName, cls_Globals.RegistryManger.ProxyServerPassword)
                     iProxy = objIProxy
                 End If

@@ -204,7 +204,7 @@ Partial Public Class frm_Chart
                     .CheckPathExists = True
                     .ValidateNames = True
                     .DereferenceLinks = True
-                    .InitialDirectory = TickerChart_Directory
+                    .InitialDirectory = pathTickerChart
                 End With
                 If tmpPicture.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                     imgObject.Alpha = 255

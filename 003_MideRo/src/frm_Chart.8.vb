@@ -123,7 +123,7 @@ Partial Public Class frm_Chart
 
 
             ' Reports the chosen style to the server by its enum name.
-            ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.Candlestick.ToString(), "")
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.Candlestick.ToString(), "")
 
         Catch ex As Exception
             ErrorLog(ex)
@@ -140,7 +140,7 @@ Partial Public Class frm_Chart
             HighLowCloseToolStripMenuItem.Checked = False
             LineToolStripMenuItem1.Checked = False
 
-            ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.OHLC.ToString(), "")
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.OHLC.ToString(), "")
         Catch ex As Exception
             ErrorLog(ex)
         End Try
@@ -156,7 +156,7 @@ Partial Public Class frm_Chart
             HighLowCloseToolStripMenuItem.Checked = True
             LineToolStripMenuItem1.Checked = False
 
-            ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.HLC.ToString(), "")
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.HLC.ToString(), "")
         Catch ex As Exception
             ErrorLog(ex)
         End Try
@@ -173,7 +173,7 @@ Partial Public Class frm_Chart
             HighLowCloseToolStripMenuItem.Checked = False
             LineToolStripMenuItem1.Checked = True
 
-            ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.Line.ToString(), "")
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.Line.ToString(), "")
 
         Catch ex As Exception
             ErrorLog(ex)

@@ -112,7 +112,7 @@ Partial Public Class frm_Main
          AddOtherIndicator("", "", My.Resources.Indicator, 0)
          ' The callback is assigned only after every entry above has been added, so it is not in
          ' place while the list is being filled.
-         IndicatorsUsage.OnClickAdded = AddressOf IndicatorClickAdded
+         IndicatorsUsage.OnClickAdded = AddressOf RefreshMostUsedIndics
          ' Runs last, once both the usage history and the full list exist.
          MostUsedIndicsLoaded()
       Catch ex As Exception

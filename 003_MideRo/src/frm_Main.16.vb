@@ -401,7 +401,7 @@ Partial Public Class frm_Main
     Private Sub ShrinkToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShrinkToolStripButton.Click
         Try
 
-            ServerLogger.SendLog(LogMessage.chartcenter_remove_extra_space, "", "")
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_remove_extra_space, "", "")
 
             m_ActiveChartControl.TickerChartChartControl1.ExpandChart()
 
@@ -413,7 +413,7 @@ Partial Public Class frm_Main
     Private Sub ExpandToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExpandToolStripButton.Click
         Try
 
-            ServerLogger.SendLog(LogMessage.chartcenter_add_extra_space, "", "")
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_add_extra_space, "", "")
 
             m_ActiveChartControl.TickerChartChartControl1.ShrinkChart()
 

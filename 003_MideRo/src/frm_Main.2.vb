@@ -126,7 +126,7 @@ Partial Public Class frm_Main
 
             MetaStockManager = New cls_TickerChart_MetaStock
 
-            ServerLogger = RalreVel.ServerLogger.Instance()
+            cls_Globals.ServerLogger = ServerLogger.Instance()
             DrawingToolStrip = DrawingsQuickAccessToolStrip
             DrawingToolStrip.InitDrawings(language)
 

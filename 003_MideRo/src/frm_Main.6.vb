@@ -237,7 +237,7 @@ Partial Class frm_Main
         Try
             If dockWatchList.IsOpen Then
                 dockWatchList.Close()
-                ServerLogger.SendLog(LogMessage.companies_panel_hide, "", "")
+                cls_Globals.ServerLogger.SendLog(LogMessage.companies_panel_hide, "", "")
             Else
                 ' When announcements are open, the watch list opens above them. Otherwise it docks
                 ' on the side that matches the language.
@@ -248,7 +248,7 @@ Partial Class frm_Main
                 Else
                     dockWatchList.OpenDocked(ContainerDockLocation.Right)
                 End If
-                ServerLogger.SendLog(LogMessage.companies_panel_show, "", "")
+                cls_Globals.ServerLogger.SendLog(LogMessage.companies_panel_show, "", "")
             End If
         Catch ex As Exception
             ErrorLog(ex)
@@ -302,7 +302,7 @@ Partial Class frm_Main
             End If
 
             ' The log is sent on both opening and closing.
-            ServerLogger.SendLog(LogMessage.chartcenter_data_box, "", "")
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_data_box, "", "")
         Catch ex As Exception
             ErrorLog(ex)
         End Try
@@ -322,14 +322,14 @@ Partial Class frm_Main
                 ChartValuesScreen.StartPosition = FormStartPosition.CenterScreen
                 ChartValuesScreen.Show(Me)
             End If
-            ServerLogger.SendLog(LogMessage.chartceter_chart_values, "", "")
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartceter_chart_values, "", "")
         Catch ex As Exception
             ErrorLog(ex)
         End Try
     End Sub
 
     Private Sub dockWatchList_Closing(ByVal sender As System.Object, ByVal e As TD.SandDock.DockControlClosingEventArgs) Handles dockWatchList.Closing
-        ServerLogger.SendLog(LogMessage.companies_panel_hide, "", "")
+        cls_Globals.ServerLogger.SendLog(LogMessage.companies_panel_hide, "", "")
 
     End Sub
     Private Sub dockWatchlist_VisibleChanged(sender As System.Object, e As System.EventArgs) Handles dockWatchList.VisibleChanged

@@ -189,7 +189,7 @@ Partial Public Class frm_Main
 
     Private Sub SaveChartTemplateAsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveChartTemplateAsToolStripMenuItem.Click
         Try
-            ServerLogger.SendLog(LogMessage.chartcenter_save_template_as)
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_save_template_as)
             Dim FileDialog1 As New System.Windows.Forms.SaveFileDialog()
             FileDialog1.InitialDirectory = pathTemplates
             FileDialog1.Filter = "Chart Templates (*.ttc)|*.ttc"
@@ -299,7 +299,7 @@ Partial Public Class frm_Main
         Try
             ' Cleared slots carry a Nothing tag, so clicking one does nothing.
             If Not CType(sender, ToolStripMenuItem).Tag Is Nothing Then
-                ServerLogger.SendLog(LogMessage.chartcenter_open_recent_template)
+                cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_open_recent_template)
                 m_ActiveChartControl.TickerChartChartControl1.OpenChartTemplate(CType(sender, ToolStripMenuItem).Tag)
                 m_CurrentChartTemplatePath = CType(sender, ToolStripMenuItem).Tag
                 If Not Trim(m_CurrentChartTemplatePath) = "" Then
@@ -344,7 +344,7 @@ Partial Public Class frm_Main
         Try
             ' This log is sent before the credentials check, so it is sent even when the login
             ' dialog is shown instead.
-            ServerLogger.SendLog(LogMessage.chartcenter_load_data_from_file)
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_load_data_from_file)
             Dim UserName As String = RegistryManger.UserName
             Dim UserPassword As String = RegistryManger.UserPassword
             If UserName Is Nothing OrElse UserPassword Is Nothing OrElse Trim(UserName) = "" OrElse Trim(UserPassword) = "" Then

@@ -177,7 +177,7 @@ Partial Class frm_Main
         Me.RemoteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator34 = New System.Windows.Forms.ToolStripSeparator
         Me.WhatsNewToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.AboutCalsaNorToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.AboutTickerChartToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip
         Me.SBIUserName = New System.Windows.Forms.ToolStripStatusLabel
         Me.SBISubscriptionExpire = New System.Windows.Forms.ToolStripStatusLabel
@@ -1486,7 +1486,7 @@ Partial Class frm_Main
         '
         'HelpToolStripMenuItem
         '
-        Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ContentToolStripMenuItem, Me.ToolStripSeparator33, Me.RemoteToolStripMenuItem, Me.ToolStripSeparator34, Me.WhatsNewToolStripMenuItem, Me.AboutCalsaNorToolStripMenuItem})
+        Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ContentToolStripMenuItem, Me.ToolStripSeparator33, Me.RemoteToolStripMenuItem, Me.ToolStripSeparator34, Me.WhatsNewToolStripMenuItem, Me.AboutTickerChartToolStripMenuItem})
         Me.HelpToolStripMenuItem.Name = "HelpToolStripMenuItem"
         Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(44, 20)
         Me.HelpToolStripMenuItem.Text = "Help"
@@ -1526,10 +1526,10 @@ Partial Class frm_Main
         '
         'AboutCalsaNorToolStripMenuItem
         '
-        Me.AboutCalsaNorToolStripMenuItem.Image = CType(resources.GetObject("AboutCalsaNorToolStripMenuItem.Image"), System.Drawing.Image)
-        Me.AboutCalsaNorToolStripMenuItem.Name = "AboutCalsaNorToolStripMenuItem"
-        Me.AboutCalsaNorToolStripMenuItem.Size = New System.Drawing.Size(209, 22)
-        Me.AboutCalsaNorToolStripMenuItem.Text = "About CalsaNor"
+        Me.AboutTickerChartToolStripMenuItem.Image = CType(resources.GetObject("AboutCalsaNorToolStripMenuItem.Image"), System.Drawing.Image)
+        Me.AboutTickerChartToolStripMenuItem.Name = "AboutCalsaNorToolStripMenuItem"
+        Me.AboutTickerChartToolStripMenuItem.Size = New System.Drawing.Size(209, 22)
+        Me.AboutTickerChartToolStripMenuItem.Text = "About CalsaNor"
         '
         'StatusStrip1
         '

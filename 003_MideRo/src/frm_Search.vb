@@ -206,7 +206,7 @@ Public Class frm_Search
                 m_SortingColumn.Text = ChrW(9660) & " " & m_SortingColumn.Text
             End If
             If Not sortDir = SortOrder.None Then
-                Dim comparer As cls_ListViewComparer = New cls_ListViewComparer(e.Column, sortDir, False)
+                Dim comparer As ChartControl.cls_ListViewComparer = New ChartControl.cls_ListViewComparer(e.Column, sortDir, False)
 
                 lstvCompanies.ListViewItemSorter = comparer
                 lstvCompanies.Sort()

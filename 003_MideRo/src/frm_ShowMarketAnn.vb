@@ -94,7 +94,7 @@ Public Class frm_ShowMarketAnn
                 important = "Y"
             End If
 
-            Dim html As String = Resources.ann_layout
+            Dim html As String = My.Resources.ann_layout
 
             html = html.Replace("@@IsImportant", important)
             html = html.Replace("@@Subject", System.Net.WebUtility.HtmlEncode(CStr(row("Subject"))))

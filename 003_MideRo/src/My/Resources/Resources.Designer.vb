@@ -1979,5 +1979,13 @@ Namespace My.Resources
                 Return CType(obj,System.Drawing.Bitmap)
             End Get
         End Property
+        '''<summary>
+        '''  The page frm_ShowMarketAnn fills with an announcement (@@Subject, @@Body, ...).
+        '''</summary>
+        Friend ReadOnly Property ann_layout() As String
+            Get
+                Return ResourceManager.GetString("ann_layout", resourceCulture)
+            End Get
+        End Property
     End Module
 End Namespace
