@@ -38,7 +38,7 @@ Partial Public Class frm_Chart
             End If
             ' The ticker's own price series gets no context menu, even when a drawing is also
             ' selected.
-            If fd IsNot Nothing AndAlso fd.FormulaType = FormulaType.Ticker_Actual_Price Then
+            If fd IsNot Nothing AndAlso fd.FormulaType = FormulaType.System Then
 
                 e.Cancel = True
                 Exit Sub

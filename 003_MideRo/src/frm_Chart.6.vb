@@ -61,16 +61,16 @@ Partial Public Class frm_Chart
 
                     ' HitType holds a single value, so at most one of these three menus opens. Any
                     ' other hit type leaves the main menu open.
-                    If hitInfo.HitType = FormulaHitType.TimeAxis Then
+                    If hitInfo.HitType = FormulaHitType.AxisX Then
                         e.Cancel = True
                         X_Axis_ContextMenuStrip.Show(TickerChartChartControl1, TickerChartChartControl1.ChartContextMenuPosition.X, TickerChartChartControl1.ChartContextMenuPosition.Y)
                     End If
 
-                    If hitInfo.HitType = FormulaHitType.PriceAxis Then
+                    If hitInfo.HitType = FormulaHitType.AxisY Then
                         e.Cancel = True
                         Y_Axis_ContextMenuStrip.Show(TickerChartChartControl1, TickerChartChartControl1.ChartContextMenuPosition.X, TickerChartChartControl1.ChartContextMenuPosition.Y)
                     End If
-                    If hitInfo.HitType = FormulaHitType.CompanyName Then
+                    If hitInfo.HitType = FormulaHitType.htTitle Then
                         e.Cancel = True
                         lblCompanyContextMenuStrip.Show(TickerChartChartControl1, TickerChartChartControl1.ChartContextMenuPosition.X, TickerChartChartControl1.ChartContextMenuPosition.Y)
                     End If

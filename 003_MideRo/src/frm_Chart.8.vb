@@ -148,7 +148,7 @@ Partial Public Class frm_Chart
     Private Sub HighLowCloseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HighLowCloseToolStripMenuItem.Click
         Try
 
-            TickerChartChartControl1.ChartProperties.Chart_PriceStyle_Type = StockRenderType.HLC
+            TickerChartChartControl1.ChartProperties.Chart_PriceStyle_Type = StockRenderType.BarChart
             TickerChartChartControl1.SetChartProperties()
 
             CandlestickToolStripMenuItem.Checked = False
@@ -156,7 +156,7 @@ Partial Public Class frm_Chart
             HighLowCloseToolStripMenuItem.Checked = True
             LineToolStripMenuItem1.Checked = False
 
-            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.HLC.ToString(), "")
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.BarChart.ToString(), "")
         Catch ex As Exception
             ErrorLog(ex)
         End Try
@@ -165,7 +165,7 @@ Partial Public Class frm_Chart
     Private Sub LineToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LineToolStripMenuItem1.Click
         Try
 
-            TickerChartChartControl1.ChartProperties.Chart_PriceStyle_Type = StockRenderType.Line
+            TickerChartChartControl1.ChartProperties.Chart_PriceStyle_Type = StockRenderType.CloseLine
             TickerChartChartControl1.SetChartProperties()
 
             CandlestickToolStripMenuItem.Checked = False
@@ -173,7 +173,7 @@ Partial Public Class frm_Chart
             HighLowCloseToolStripMenuItem.Checked = False
             LineToolStripMenuItem1.Checked = True
 
-            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.Line.ToString(), "")
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.CloseLine.ToString(), "")
 
         Catch ex As Exception
             ErrorLog(ex)

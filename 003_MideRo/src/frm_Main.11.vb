@@ -233,13 +233,13 @@ Partial Public Class frm_Main
                 item.Checked = False
             Next
             Select Case style
-                Case StockRenderType.Line
+                Case StockRenderType.CloseLine
                     LineToolStripMenuItem.Checked = True
-                Case StockRenderType.HighLowCloseBars
+                Case StockRenderType.BarChart
                     HighLowCloseToolStripMenuItem.Checked = True
-                Case StockRenderType.OpenHighLowCloseBars
+                Case StockRenderType.OHLC
                     OpenHighLowCloseToolStripMenuItem.Checked = True
-                Case StockRenderType.CandlestickBars
+                Case StockRenderType.CandleStick
                     CandlestickToolStripMenuItem.Checked = True
             End Select
     End Sub
@@ -247,13 +247,13 @@ Partial Public Class frm_Main
     <Runtime.CompilerServices.MethodImplAttribute(Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
     Private Sub LineToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LineToolStripMenuItem.Click
         Try
-            m_ActiveChartControl.TickerChartChartControl1.ChartProperties.Chart_PriceStyle_Type = StockRenderType.Line
+            m_ActiveChartControl.TickerChartChartControl1.ChartProperties.Chart_PriceStyle_Type = StockRenderType.CloseLine
             m_ActiveChartControl.TickerChartChartControl1.SetChartProperties()
 
             ' Runs only after SetChartProperties returns, so a failure there leaves the previous
             ' style's check mark in place.
             CheckPriceStyleItem(sender)
-            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.Line.ToString, "")
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.CloseLine.ToString, "")
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try
@@ -261,11 +261,11 @@ Partial Public Class frm_Main
     <Runtime.CompilerServices.MethodImplAttribute(Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
     Private Sub HighLowCloseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HighLowCloseToolStripMenuItem.Click
         Try
-            m_ActiveChartControl.TickerChartChartControl1.ChartProperties.Chart_PriceStyle_Type = StockRenderType.HighLowCloseBars
+            m_ActiveChartControl.TickerChartChartControl1.ChartProperties.Chart_PriceStyle_Type = StockRenderType.BarChart
             m_ActiveChartControl.TickerChartChartControl1.SetChartProperties()
 
             CheckPriceStyleItem(sender)
-            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.HighLowCloseBars.ToString, "")
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.BarChart.ToString, "")
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try
@@ -273,11 +273,11 @@ Partial Public Class frm_Main
     <Runtime.CompilerServices.MethodImplAttribute(Runtime.CompilerServices.MethodImplOptions.NoInlining)> _
     Private Sub OpenHighLowCloseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OpenHighLowCloseToolStripMenuItem.Click
         Try
-            m_ActiveChartControl.TickerChartChartControl1.ChartProperties.Chart_PriceStyle_Type = StockRenderType.OpenHighLowCloseBars
+            m_ActiveChartControl.TickerChartChartControl1.ChartProperties.Chart_PriceStyle_Type = StockRenderType.OHLC
             m_ActiveChartControl.TickerChartChartControl1.SetChartProperties()
 
             CheckPriceStyleItem(sender)
-            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.OpenHighLowCloseBars.ToString, "")
+            cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_price_stylee, StockRenderType.OHLC.ToString, "")
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try
