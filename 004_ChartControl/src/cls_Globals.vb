@@ -138,7 +138,13 @@ Public Class cls_Globals
     ''' True when any window of this process is in front, not only MainFormReference.
     ''' </summary>
     Friend Shared Function IamIActive() As Boolean
-        Dim handle As IntPtr = GetForegroundWindow()
+        Dim handle As IntPtr
+        Try
+            handle = GetForegroundWindow()
+        Catch ex As EntryPointNotFoundException
+            ' Mono has no user32.dll: there, a window of this process is in front when one is active.
+            Return Form.ActiveForm IsNot Nothing
+        End Try
         If handle = IntPtr.Zero Then
             Return False
         End If

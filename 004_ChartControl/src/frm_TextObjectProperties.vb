@@ -390,7 +390,12 @@ Public Class frm_TextObjectProperties
         MyBase.OnShown(e)
 
         ' The region is built from the size at show time, with 5 px rounded corners.
-        Me.Region = Region.FromHrgn(CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 5, 5))
+        Try
+            Me.Region = Region.FromHrgn(CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 5, 5))
+        Catch ex As Exception
+            ' As in the other rounded dialogs: without Gdi32.dll (Mono) the form keeps square corners.
+            cls_Globals.ErrorLog(ex)
+        End Try
         UserTextTextBox.Focus()
     End Sub
 #End Region

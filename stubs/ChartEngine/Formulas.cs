@@ -137,8 +137,11 @@ namespace RalreVel
                 for (int i = 0; i < args.Length; i++)
                     f.Params.Add(new FormulaParam("P" + (i + 1), 0, double.MinValue, double.MaxValue));
             for (int i = 0; i < args.Length && i < f.Params.Count; i++)
+            {
+                int named = args[i].IndexOf(":=", StringComparison.Ordinal);
                 if (args[i].Length > 0)
-                    f.Params[i].Value = args[i].Substring(args[i].IndexOf(":=", StringComparison.Ordinal) + (args[i].Contains(":=") ? 2 : 0)).Trim();
+                    f.Params[i].Value = (named < 0 ? args[i] : args[i].Substring(named + 2)).Trim();
+            }
             return f;
         }
 

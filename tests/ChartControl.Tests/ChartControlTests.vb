@@ -1,0 +1,214 @@
+Imports RalreVel.TickerDrawing
+Imports RalreVel.TickerForm
+
+''' <summary>
+''' The chart control (004) on the engine stand-in: built behind its licence check, bound to 120 daily bars.
+''' Errors the control swallows go to ChartErrors.log beside the runner, so each job also asks that nothing new
+''' was written there.
+''' </summary>
+Public Class ChartControlTests
+
+    ''' <summary>The program's side: 120 daily bars from 2024-01-01, and the last chart values handed back.</summary>
+    Private Class DataSource
+        Implements IChartDataSource
+        Public ChartValues As String
+
+        Public Function CompanyName(ByVal symbol As String) As String Implements IChartDataSource.CompanyName
+            Return "Test " & symbol
+        End Function
+
+        Public Function GetCompanySectorData(ByVal symbol As String) As Double()() Implements IChartDataSource.GetCompanySectorData
+            Return Nothing
+        End Function
+
+        Public Function GetCompanyGeneralIndexData(ByVal symbol As String) As Double()() Implements IChartDataSource.GetCompanyGeneralIndexData
+            Return Nothing
+        End Function
+
+        Public Function GetMarketLastTradingDate(ByVal symbol As String) As Double Implements IChartDataSource.GetMarketLastTradingDate
+            Return Day0.AddDays(Bars - 1).ToOADate()
+        End Function
+
+        Public Sub OnMouseMoveChartValues(ByVal companyName As String, ByVal chartData As String) Implements IChartDataSource.OnMouseMoveChartValues
+            ChartValues = companyName & "|" & chartData
+        End Sub
+
+        Public Property CompanyID As Integer Implements IChartDataSource.CompanyID
+        Public Property CompanyPeriod As cls_Globals.EnumPeriods Implements IChartDataSource.CompanyPeriod
+    End Class
+
+    Private Shared ReadOnly Day0 As New Date(2024, 1, 1)
+    Private Const Bars As Integer = 120
+    ''' <summary>Where the test forms stand: away from the pointer at the middle of the screen, so no tooltip pops up.</summary>
+    Private Shared ReadOnly Away As New Point(700, 600)
+    Private Shared ReadOnly LogFile As String = Application.StartupPath & "\ChartErrors.log"
+
+    Private Shared Function LogLength() As Long
+        Return If(IO.File.Exists(LogFile), New IO.FileInfo(LogFile).Length, 0)
+    End Function
+
+    ''' <summary>What the control logged since the given length of the log, but for the rounded dialogs' Gdi32.dll, which Mono lacks.</summary>
+    Private Shared Function LoggedSince(ByVal length As Long) As String
+        If Not IO.File.Exists(LogFile) Then Return ""
+        Dim entries() As String = IO.File.ReadAllText(LogFile).Substring(CInt(length)).Split({vbCrLf & vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+        Return String.Join(vbLf, entries.Where(Function(e) Not e.Contains("Gdi32.dll")))
+    End Function
+
+    Private Shared Function Invoke(ByVal target As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
+    End Function
+
+    ''' <summary>A private field or Friend property of a form.</summary>
+    Private Shared Function Member(ByVal target As Object, ByVal name As String) As Object
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim p As PropertyInfo = target.GetType().GetProperty(name, flags)
+        Return If(p IsNot Nothing, p.GetValue(target, Nothing), target.GetType().GetField(name, flags).GetValue(target))
+    End Function
+
+    ''' <summary>Open, high, low, close and volume of a bar: rising on even bars, falling on odd ones.</summary>
+    Private Shared Function Price(ByVal i As Integer) As Double()
+        Dim c As Double = 100 + 10 * Math.Sin(i / 8.0), o As Double = c + If(i Mod 2 = 0, -2, 2)
+        Return {o, Math.Max(o, c) + 1, Math.Min(o, c) - 1, c, 1000 + i}
+    End Function
+
+    ''' <summary>A control made with a wrong password, built behind the check, in a shown form, bound to the bars.</summary>
+    Private Shared Function NewBoundControl(ByVal source As DataSource) As TickerChartChartControl
+        Dim control As New TickerChartChartControl("any password")
+        Invoke(control, "BuildControl")
+        control.Size = New Size(900, 600)
+        Dim host As New Form With {.Size = New Size(920, 640), .StartPosition = FormStartPosition.Manual, .Location = Away}
+        host.Controls.Add(control)
+        host.Show()
+        control.DataSourceManager = source
+        control.ChartProperties.Chart_PriceStyle_Upoutline = Color.Lime
+        control.ChartProperties.Chart_PriceStyle_Downoutline = Color.Red
+        Dim bar() As Integer = Enumerable.Range(0, Bars).ToArray()
+        control.HistoricalData("TST", cls_Globals.EnumIntervals.Daily, cls_Globals.EnumPeriods.ThreeMonths, bar.Select(Function(i) Day0.AddDays(i).ToOADate()).ToArray(),
+                               bar.Select(Function(i) Price(i)(0)).ToArray(), bar.Select(Function(i) Price(i)(1)).ToArray(), bar.Select(Function(i) Price(i)(2)).ToArray(),
+                               bar.Select(Function(i) Price(i)(3)).ToArray(), bar.Select(Function(i) Price(i)(4)).ToArray(), Nothing)
+        Application.DoEvents()
+        Return control
+    End Function
+
+    Private Shared Function Render(ByVal chart As Control) As Bitmap
+        Dim bitmap As New Bitmap(chart.Width, chart.Height)
+        chart.DrawToBitmap(bitmap, chart.ClientRectangle)
+        Return bitmap
+    End Function
+
+    Private Shared Function CountPixels(ByVal bitmap As Bitmap, ByVal rect As Rectangle, ByVal color As Color) As Integer
+        Dim count As Integer = 0
+        For x As Integer = rect.Left To rect.Right - 1
+            For y As Integer = rect.Top To rect.Bottom - 1
+                If bitmap.GetPixel(x, y).ToArgb() = color.ToArgb() Then count += 1
+            Next
+        Next
+        Return count
+    End Function
+
+    ''' <summary>A sample value for a constructor parameter of a form or control.</summary>
+    Private Shared Function Sample(ByVal type As Type, ByVal control As TickerChartChartControl, ByVal drawing As BaseObject) As Object
+        If type Is GetType(String) Then Return "new"
+        If type Is GetType(cls_ChartControlProperties) Then Return New cls_ChartControlProperties
+        If type Is GetType(TickerChartChartControl) Then Return control
+        If type Is GetType(ChartWinControl) Then Return control.Chart
+        If type Is GetType(BaseObject) OrElse type Is GetType(Object) Then Return drawing
+        If type Is GetType(Color) Then Return Color.Red
+        If type Is GetType(Image) Then Return New Bitmap(16, 16)
+        If type Is GetType(ToolStrip) Then Return New ToolStrip
+        If type.IsValueType Then Return Activator.CreateInstance(type)
+        Return Nothing
+    End Function
+
+    <Fact>
+    Public Sub EveryFormAndControlIsCreatedAndShown()
+        Dim control As TickerChartChartControl = NewBoundControl(New DataSource)
+        Dim drawing As New LineObject With {.ControlPoints = {New ObjectPoint(Day0.AddDays(100).ToOADate(), 95), New ObjectPoint(Day0.AddDays(110).ToOADate(), 105)}}
+        control.ObjectManager.AddObject(drawing)
+        Dim before As Long = LogLength()
+        Dim failed As New List(Of String)
+        For Each type As Type In GetType(TickerChartChartControl).Assembly.GetTypes()
+            ' Controls, tool strip items and the SandBar item that holds a text box.
+            If type.IsAbstract OrElse Not (GetType(Control).IsAssignableFrom(type) OrElse GetType(ToolStripItem).IsAssignableFrom(type) OrElse type.GetProperty("ContainedControl") IsNot Nothing) Then Continue For
+            Try
+                Dim ctor As ConstructorInfo = type.GetConstructors().OrderBy(Function(k) k.GetParameters().Length).First()
+                Dim made As Object = ctor.Invoke(ctor.GetParameters().Select(Function(p) Sample(If(p.ParameterType.IsByRef, p.ParameterType.GetElementType(), p.ParameterType), control, drawing)).ToArray())
+                If type.GetProperty("IndicatorName") IsNot Nothing Then made.IndicatorName = "RSI(14)"
+                Dim host As Form = TryCast(made, Form)
+                If host Is Nothing Then
+                    host = New Form
+                    If TypeOf made Is ToolStripItem Then
+                        host.Controls.Add(New ToolStrip(New ToolStripItem() {made}))
+                    ElseIf Not TypeOf made Is Control Then
+                        host.Controls.Add(made.ContainedControl)
+                    Else
+                        host.Controls.Add(made)
+                    End If
+                End If
+                host.Show()
+                Application.DoEvents()
+                host.Hide()
+            Catch ex As Exception
+                failed.Add(type.Name & ": " & ex.ToString())
+            End Try
+        Next
+        Assert.True(failed.Count = 0, String.Join(vbLf, failed))
+    End Sub
+
+    <Fact>
+    Public Sub HistoricalDataBindsTheBarsAndPaintsThePeriod()
+        Dim before As Long = LogLength()
+        Dim chart As ChartWinControl = NewBoundControl(New DataSource).Chart
+        ' Four empty bars follow the data; three months back from the last trading day (2024-04-29) start at bar 28.
+        Assert.Equal(Bars + 4, chart.Chart.GetTotalBars())
+        Assert.Equal(28, chart.Chart.StartBar)
+        Dim main As FormulaArea = chart.Chart.MainArea
+        Dim bitmap As Bitmap = Render(chart)
+        Dim barColumns = Enumerable.Range(main.Rect.Left + 1, main.Rect.Width - 2).Where(
+            Function(x) Enumerable.Range(main.Rect.Top + 1, main.Rect.Height - 2).Any(
+                Function(y) bitmap.GetPixel(x, y).ToArgb() = Color.Lime.ToArgb() OrElse bitmap.GetPixel(x, y).ToArgb() = Color.Red.ToArgb()))
+        Assert.True(barColumns.Count() >= Bars - 28, barColumns.Count() & " columns of bars")
+        Assert.Equal("", LoggedSince(before))
+    End Sub
+
+    <Fact>
+    Public Sub MouseMoveHandsTheBarToTheChartValuesWindow()
+        Dim source As New DataSource
+        Dim control As TickerChartChartControl = NewBoundControl(source)
+        Dim main As FormulaArea = control.Chart.Chart.MainArea
+        Dim p As New Point(main.Rect.Left + main.Rect.Width \ 2, main.Rect.Top + 5)
+        Dim before As Long = LogLength()
+        Invoke(control.Chart, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, p.X, p.Y, 0))
+        Assert.Equal(p, control.ChartContextMenuPosition)
+        Dim i As Integer = control.Chart.Chart.GetHitInfo(p.X, p.Y).CursorPos
+        Dim v() As Double = Price(i)
+        Assert.Equal("Test TST|Date=" & Day0.AddDays(i).ToString("yyyy-MM-dd") & ";Open=" & v(0) & ";High=" & v(1) & ";Low=" & v(2) & ";Close=" & v(3) & ";Volume=" & v(4), source.ChartValues)
+        Assert.Equal("", LoggedSince(before))
+    End Sub
+
+    ''' <summary>Counts its paints; the preview paints it itself and, with adjustment marks on, its NativePaint handler again.</summary>
+    Private Class CountingMark
+        Inherits BaseObject
+        Public Paints As Integer
+
+        Public Overrides Sub Draw(ByVal g As Graphics)
+            Paints += 1
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub PropertiesPreviewDrawsAdjustmentMarksInItsNativePaint()
+        Dim form As New frm_Properties_Chart(New cls_ChartControlProperties)
+        Dim properties As cls_ChartControlProperties = form.ChartProperties
+        Dim preview As ChartWinControl = Member(form, "ChartWinControl2")
+        Dim mark As New CountingMark With {.ControlPoints = {New ObjectPoint(Date.Today.ToOADate(), 50)}}
+        CType(Member(form, "Object_Manager"), ObjectManager).AddObject(mark)
+        properties.Chart_Options_ShowAdjustmentMarks = False
+        preview.GetBitmap(False, True)
+        Assert.Equal(1, mark.Paints)
+        properties.Chart_Options_ShowAdjustmentMarks = True
+        preview.GetBitmap(False, True)
+        Assert.Equal(3, mark.Paints)
+    End Sub
+
+End Class
