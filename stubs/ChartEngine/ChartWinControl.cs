@@ -64,7 +64,20 @@ namespace RalreVel.TickerForm
         /// <summary>The first ObjectManager made for this control: its drawings are painted and made by mouse.</summary>
         internal ObjectManager ObjectManager { get; set; }
 
-        public DataManagerBase DataManager { get; set; }
+        DataManagerBase dataManager;
+
+        /// <summary>Where BindData takes the symbol's data; a new one given to a bound chart is bound at once.</summary>
+        public DataManagerBase DataManager
+        {
+            get { return dataManager; }
+            set
+            {
+                dataManager = value;
+                if (Chart.DataProvider != null)
+                    BindData();
+            }
+        }
+
         public string Symbol { get; set; }
         /// <summary>How many bars a data manager is asked for.</summary>
         public int StockBars { get; set; }
@@ -285,7 +298,7 @@ namespace RalreVel.TickerForm
         void PaintAll(Graphics g, bool drawings)
         {
             Chart.Paint(g, ClientRectangle);
-            if (Chart.DataProvider != null && drawings && ObjectManager != null)
+            if (Chart.GetTotalBars() > 0 && drawings && ObjectManager != null)
                 ObjectManager.Paint(g);
             if (ShowCrossCursor && mouse != null)
             {

@@ -44,7 +44,19 @@ namespace RalreVel
         public double[] Data { get; set; }
         public FormulaRenderType RenderType { get; set; }
         public FormulaType FormulaType { get; set; }
-        public FormulaBase ParentFormula { get; set; }
+        FormulaBase parentFormula;
+
+        /// <summary>The formula the series belongs to; a level given to a formula gets a value at each of its bars.</summary>
+        public FormulaBase ParentFormula
+        {
+            get { return parentFormula; }
+            set
+            {
+                parentFormula = value;
+                if (Data.Length == 1 && value != null && value.DOUBLEDATE.Length > 1)
+                    Data = Enumerable.Repeat(Data[0], value.DOUBLEDATE.Length).ToArray();
+            }
+        }
         public Color FormulaUpColor { get; set; }
         public Color FormulaDownColor { get; set; }
         public bool SameColor { get; set; }
