@@ -4,7 +4,8 @@
 // AfterApplySkin and AfterBindData; StartTime/EndTime, ScaleChart and MoveChartXBars set the visible window
 // and raise ViewChanged. A paint draws the chart, the drawings of the first ObjectManager made for it, the
 // cross cursor, then raises NativePaint. A click selects the area and series under it; a splitter between
-// two areas can be dragged. Settings the engine only shows (statistics, top line, labels) are held.
+// two areas can be dragged. Settings the engine only shows (statistics, top line, labels) are held, and so
+// is the path PluginManager is given for the maker's plug-in, which there is not.
 using System;
 using System.Drawing;
 using System.Globalization;
@@ -351,6 +352,20 @@ namespace RalreVel.TickerForm
         {
             splitter = -1;
             base.OnMouseUp(e);
+        }
+    }
+}
+
+namespace RalreVel
+{
+    /// <summary>Where the maker's chart plug-in would be loaded from; there is none, so the path is held.</summary>
+    public static partial class PluginManager
+    {
+        public static string AssemblyPath { get; private set; }
+
+        public static void SetAssembly(string path)
+        {
+            AssemblyPath = path;
         }
     }
 }

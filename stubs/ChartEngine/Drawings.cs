@@ -294,21 +294,15 @@ namespace RalreVel.TickerDrawing
     /// <summary>Head and shoulders: left shoulder, neck, head, neck, right shoulder, and the neck line.</summary>
     public class HeadShoulderObject : LabeledLinesObject
     {
-        public HeadShoulderObject()
-        {
-            LeftShoulderText = "Left Shoulder";
-            HeadText = "Head";
-            RightShoulderText = "Right Shoulder";
-        }
-
         public override int ControlPointNum
         {
             get { return 5; }
         }
 
-        public string LeftShoulderText { get; set; }
-        public string HeadText { get; set; }
-        public string RightShoulderText { get; set; }
+        /// <summary>The labels of every head and shoulders drawing, in the program's language.</summary>
+        public static string LeftShoulderText { get; set; } = "Left Shoulder";
+        public static string HeadText { get; set; } = "Head";
+        public static string RightShoulderText { get; set; } = "Right Shoulder";
 
         protected override string[] Labels
         {
