@@ -277,8 +277,8 @@ Public Class CustomToolTip
 
     Protected Overrides Sub OnLostFocus(ByVal e As System.EventArgs)
         MyBase.OnLostFocus(e)
-        ' Closes immediately and bypasses the timer schedule.
-        MyBase.Close()
+        ' Closes immediately and bypasses the timer schedule; not again while closing (Mono takes the focus away then).
+        If Not Disposing Then MyBase.Close()
     End Sub
     Protected Overrides Sub OnDeactivate(ByVal e As System.EventArgs)
         MyBase.OnDeactivate(e)
