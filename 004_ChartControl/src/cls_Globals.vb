@@ -141,7 +141,7 @@ Public Class cls_Globals
         Dim handle As IntPtr
         Try
             handle = GetForegroundWindow()
-        Catch ex As EntryPointNotFoundException
+        Catch ex As TypeLoadException
             ' Mono has no user32.dll: there, a window of this process is in front when one is active.
             Return Form.ActiveForm IsNot Nothing
         End Try
