@@ -96,16 +96,6 @@ Public Class ChartControlTests
         Return bitmap
     End Function
 
-    Private Shared Function CountPixels(ByVal bitmap As Bitmap, ByVal rect As Rectangle, ByVal color As Color) As Integer
-        Dim count As Integer = 0
-        For x As Integer = rect.Left To rect.Right - 1
-            For y As Integer = rect.Top To rect.Bottom - 1
-                If bitmap.GetPixel(x, y).ToArgb() = color.ToArgb() Then count += 1
-            Next
-        Next
-        Return count
-    End Function
-
     ''' <summary>A sample value for a constructor parameter of a form or control.</summary>
     Private Shared Function Sample(ByVal type As Type, ByVal control As TickerChartChartControl, ByVal drawing As BaseObject) As Object
         If type Is GetType(String) Then Return "new"
@@ -125,7 +115,6 @@ Public Class ChartControlTests
         Dim control As TickerChartChartControl = NewBoundControl(New DataSource)
         Dim drawing As New LineObject With {.ControlPoints = {New ObjectPoint(Day0.AddDays(100).ToOADate(), 95), New ObjectPoint(Day0.AddDays(110).ToOADate(), 105)}}
         control.ObjectManager.AddObject(drawing)
-        Dim before As Long = LogLength()
         Dim failed As New List(Of String)
         For Each type As Type In GetType(TickerChartChartControl).Assembly.GetTypes()
             ' Controls, tool strip items and the SandBar item that holds a text box.
