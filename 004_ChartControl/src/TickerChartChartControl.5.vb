@@ -11,6 +11,7 @@ Partial Public Class TickerChartChartControl
     ''' <param name="indicatorName">Name of the indicator to be added.</param>
     Public Sub AddIndicator(ByVal indicatorName As String)
         Try
+            indicatorName = EngineFormulaName(indicatorName)
             Dim myFrm = New frm_IndicatorProperties(Me, "new")
             myFrm.IndicatorName = indicatorName
             ' After OK, -1 means a new area and any other value is used as an index into Areas.
@@ -81,6 +82,7 @@ Partial Public Class TickerChartChartControl
     ''' <remarks>formula name must be complete with parameters</remarks>
     Public Sub AddIndicatorOnMainArea(ByVal indicatorName As String)
         Try
+            indicatorName = EngineFormulaName(indicatorName)
             ChartWinControl1.Chart.MainArea.Formulas.Add(indicatorName)
             ChartWinControl1.BindData()
 
@@ -116,6 +118,7 @@ Partial Public Class TickerChartChartControl
 
     Public Sub AddIndicatorOnNewArea(ByVal indicatorName As String)
         Try
+            indicatorName = EngineFormulaName(indicatorName)
             Dim dataIndex As Integer = ChartWinControl1.Chart.Areas.Count
             ChartWinControl1.Chart.InsertArea(dataIndex, indicatorName, 1)
             ChartWinControl1.BindData()
@@ -403,6 +406,17 @@ Partial Public Class TickerChartChartControl
 #End Region
 
 #Region "I've Added iT"
+    ''' <summary>
+    ''' The program names indicators in full ("SimpleMovingAverage(Period:=20)"); the chart and this
+    ''' control's own lists name them short ("MA(Period:=20)"). Other names pass unchanged.
+    ''' </summary>
+    Private Shared Function EngineFormulaName(ByVal indicatorName As String) As String
+        Dim fullName As String = indicatorName.Split("("c)(0)
+        Dim shortNames As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {{"SimpleMovingAverage", "MA"}, {"ExponentialMovingAverage", "EMA"},
+            {"BollingerBands", "BB"}, {"Envelope", "ENV"}, {"ParabolicSar", "SAR"}, {"RelativeStrengthIndex", "RSI"}, {"MoneyFlowIndex", "MFI"}, {"Volume", "VOL"}}
+        Return If(shortNames.ContainsKey(fullName), shortNames(fullName) & indicatorName.Substring(fullName.Length), indicatorName)
+    End Function
+
     Private Function RandomColor() As Color
         Try
             ' The upper bound of Random.Next is exclusive, so each channel is 0 to 254.

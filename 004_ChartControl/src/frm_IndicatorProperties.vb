@@ -696,12 +696,13 @@ Public Class frm_IndicatorProperties
             ' CollectParamsValues skips this control by its name.
             myCmboPanel.Name = "Panel"
 
-            AddHandler myCmboPanel.SelectedIndexChanged, AddressOf myCmboPanel_SelectedIndexChanged
             myCmboPanel.Location = New Point(locX, locY)
             TabPage1.Controls.Add(myCmboPanel)
+            AddHandler myCmboPanel.SelectedIndexChanged, AddressOf myCmboPanel_SelectedIndexChanged
 
-            ' The final selection is always pArea. The earlier assignment runs before the handler
-            ' is attached and raises no tab change.
+            ' The final selection is always pArea. The earlier assignments, and the first row the
+            ' combo selects on joining the tab, run before the handler is attached and change no
+            ' pArea.
             myCmboPanel.SelectedValue = pArea
 
             Return myCmboPanel.Height

@@ -300,9 +300,12 @@ namespace RalreVel
             get { return this == Canvas.Chart.MainArea; }
         }
 
-        /// <summary>Computes each formula's package and lists all their series.</summary>
+        /// <summary>Computes each formula's package and lists all their series; a selected series of a formula
+        /// still there stays selected (its new values).</summary>
         internal void Bind(IDataProvider dp)
         {
+            FormulaBase selected = SelectedData == null ? null : SelectedData.ParentFormula;
+            int series = Packages.Select(p => p.IndexOf(SelectedData)).DefaultIfEmpty(-1).Max();
             Packages.Clear();
             FormulaDataArray.Clear();
             foreach (FormulaBase formula in Formulas)
@@ -311,8 +314,10 @@ namespace RalreVel
                 Packages.Add(package);
                 FormulaDataArray.AddRange(package);
             }
-            SelectedData = null;
-            SelectedFormula = null;
+            int at = Formulas.IndexOf(selected);
+            SelectedData = at >= 0 && series >= 0 && series < Packages[at].Count ? Packages[at][series] : null;
+            if (!Formulas.Contains(SelectedFormula))
+                SelectedFormula = null;
         }
 
         double[] Column(string name)
@@ -324,7 +329,7 @@ namespace RalreVel
         internal bool Hits(FormulaData d, int bar, float y)
         {
             double v = d[bar];
-            if (double.IsNaN(v) || d.RenderType == FormulaRenderType.FillRGN || d.RenderType == FormulaRenderType.FillArea)
+            if (double.IsNaN(v) || d.RenderType == FormulaRenderType.FillRGN)
                 return false;
             float y1 = AxisY.CalcY(v), y2 = y1;
             if (d.RenderType == FormulaRenderType.OHLC)
@@ -344,7 +349,7 @@ namespace RalreVel
             foreach (FormulaData fd in FormulaDataArray)
             {
                 bool bars = fd.RenderType == FormulaRenderType.OHLC;
-                if (fd.RenderType == FormulaRenderType.FillRGN || fd.RenderType == FormulaRenderType.FillArea)
+                if (fd.RenderType == FormulaRenderType.FillRGN)
                     continue;
                 if (fd.RenderType == FormulaRenderType.Stick || fd.RenderType == FormulaRenderType.LineCurve || fd.RenderType == FormulaRenderType.Moneystick)
                     min = Math.Min(min, 0);
@@ -404,7 +409,7 @@ namespace RalreVel
                 PaintBars(g, from, to, half);
                 return;
             }
-            if (fd.RenderType == FormulaRenderType.FillRGN || fd.RenderType == FormulaRenderType.FillArea)
+            if (fd.RenderType == FormulaRenderType.FillRGN)
             {
                 double[] cond, price2;
                 fd.SubData.TryGetValue("COND", out cond);

@@ -10,15 +10,17 @@ using System.Linq;
 
 namespace RalreVel
 {
-    /// <summary>How a series is drawn. The fm_ names are the ones the chart control's menus use.</summary>
+    /// <summary>How a series is drawn. The fm_ names are the ones the chart control's menus use; a fill between
+    /// a series and a level is FillRGN, which the chart control's parts also call FillArea and LCLHLine.</summary>
     public enum FormulaRenderType
     {
-        Line, LineCurve, Stick, Area, Moneystick, OHLC, FillRGN, FillArea, LCLHLine, Ichimoku,
-        fm_LINE = Line, fm_STICK = LineCurve, fm_HISTOGRAM = Stick, fm_AREA = Area, fm_SeriesProperties = FillRGN
+        Line, LineCurve, Stick, Area, Moneystick, OHLC, FillRGN, Ichimoku,
+        fm_LINE = Line, fm_STICK = LineCurve, fm_HISTOGRAM = Stick, fm_AREA = Area, fm_SeriesProperties = FillRGN, FillArea = FillRGN, LCLHLine = FillRGN
     }
 
-    /// <summary>User: a computed series (SeriesProperties names it for the chart control); Indicator: a level line.</summary>
-    public enum FormulaType { User, System, Indicator, PnF, Formula, SeriesProperties = User }
+    /// <summary>User: a computed series (SeriesProperties names it for the chart control); System: a level line,
+    /// which the chart control's parts also call Indicator and Formula.</summary>
+    public enum FormulaType { User, System, PnF, SeriesProperties = User, Indicator = System, Formula = System }
 
     public enum FormulaDot { None, Line, Dot }
 
@@ -106,7 +108,7 @@ namespace RalreVel
         /// <summary>A level line: the number at every bar.</summary>
         public static implicit operator FormulaData(double value)
         {
-            return new FormulaData(null, new[] { value }, FormulaRenderType.Line) { FormulaType = FormulaType.Indicator };
+            return new FormulaData(null, new[] { value }, FormulaRenderType.Line) { FormulaType = FormulaType.System };
         }
 
         public static FormulaData operator >(FormulaData a, double b)

@@ -71,8 +71,8 @@ Public Class ChartControlTests
         Return {o, Math.Max(o, c) + 1, Math.Min(o, c) - 1, c, 1000 + i}
     End Function
 
-    ''' <summary>A control made with a wrong password, built behind the check, in a shown form, bound to the bars.</summary>
-    Private Shared Function NewBoundControl(ByVal source As DataSource) As TickerChartChartControl
+    ''' <summary>A control made with a wrong password, built behind the check, in a shown form, bound to the bars of TST.MKT.</summary>
+    Private Shared Function NewBoundControl(ByVal source As DataSource, Optional ByVal splits() As DataRow = Nothing) As TickerChartChartControl
         Dim control As New TickerChartChartControl("any password")
         Invoke(control, "BuildControl")
         control.Size = New Size(900, 600)
@@ -82,13 +82,18 @@ Public Class ChartControlTests
         control.DataSourceManager = source
         control.ChartProperties.Chart_PriceStyle_Upoutline = Color.Lime
         control.ChartProperties.Chart_PriceStyle_Downoutline = Color.Red
-        Dim bar() As Integer = Enumerable.Range(0, Bars).ToArray()
-        control.HistoricalData("TST", cls_Globals.EnumIntervals.Daily, cls_Globals.EnumPeriods.ThreeMonths, bar.Select(Function(i) Day0.AddDays(i).ToOADate()).ToArray(),
-                               bar.Select(Function(i) Price(i)(0)).ToArray(), bar.Select(Function(i) Price(i)(1)).ToArray(), bar.Select(Function(i) Price(i)(2)).ToArray(),
-                               bar.Select(Function(i) Price(i)(3)).ToArray(), bar.Select(Function(i) Price(i)(4)).ToArray(), Nothing)
-        Application.DoEvents()
+        ShowSymbol(control, "TST.MKT", splits)
         Return control
     End Function
+
+    ''' <summary>The program's call that shows a symbol: the bars of Price, daily, three months.</summary>
+    Private Shared Sub ShowSymbol(ByVal control As TickerChartChartControl, ByVal symbol As String, Optional ByVal splits() As DataRow = Nothing)
+        Dim bar() As Integer = Enumerable.Range(0, Bars).ToArray()
+        control.HistoricalData(symbol, cls_Globals.EnumIntervals.Daily, cls_Globals.EnumPeriods.ThreeMonths, bar.Select(Function(i) Day0.AddDays(i).ToOADate()).ToArray(),
+                               bar.Select(Function(i) Price(i)(0)).ToArray(), bar.Select(Function(i) Price(i)(1)).ToArray(), bar.Select(Function(i) Price(i)(2)).ToArray(),
+                               bar.Select(Function(i) Price(i)(3)).ToArray(), bar.Select(Function(i) Price(i)(4)).ToArray(), splits)
+        Application.DoEvents()
+    End Sub
 
     Private Shared Function Render(ByVal chart As Control) As Bitmap
         Dim bitmap As New Bitmap(chart.Width, chart.Height)
@@ -171,7 +176,7 @@ Public Class ChartControlTests
         Assert.Equal(p, control.ChartContextMenuPosition)
         Dim i As Integer = control.Chart.Chart.GetHitInfo(p.X, p.Y).CursorPos
         Dim v() As Double = Price(i)
-        Assert.Equal("Test TST|Date=" & Day0.AddDays(i).ToString("yyyy-MM-dd") & ";Open=" & v(0) & ";High=" & v(1) & ";Low=" & v(2) & ";Close=" & v(3) & ";Volume=" & v(4), source.ChartValues)
+        Assert.Equal("Test TST.MKT|Date=" & Day0.AddDays(i).ToString("yyyy-MM-dd") & ";Open=" & v(0) & ";High=" & v(1) & ";Low=" & v(2) & ";Close=" & v(3) & ";Volume=" & v(4), source.ChartValues)
         Assert.Equal("", LoggedSince(before))
     End Sub
 
@@ -199,5 +204,111 @@ Public Class ChartControlTests
         preview.GetBitmap(False, True)
         Assert.Equal(3, mark.Paints)
     End Sub
+
+
+    ''' <summary>Runs act; once a form of type T is shown meanwhile (a modal dialog), answer acts on it, e.g. clicks its OK.</summary>
+    Private Shared Sub WithDialog(Of T As Form)(ByVal act As Action, ByVal answer As Action(Of T))
+        Dim idle As EventHandler = Nothing
+        idle = Sub(s, e)
+                   Dim shown As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                   If shown Is Nothing Then Return
+                   RemoveHandler Application.Idle, idle
+                   answer(shown)
+               End Sub
+        AddHandler Application.Idle, idle
+        Try
+            act()
+        Finally
+            RemoveHandler Application.Idle, idle
+        End Try
+    End Sub
+
+    ''' <summary>Clicks a dialog's button as the user does: focused first.</summary>
+    Private Shared Sub Press(ByVal form As Form, ByVal button As String)
+        Dim b As Button = Member(form, button)
+        b.Focus()
+        b.PerformClick()
+    End Sub
+
+    Private Shared Sub Mouse(ByVal target As Control, ByVal what As String, ByVal p As Point, Optional ByVal button As MouseButtons = MouseButtons.Left)
+        Invoke(target, "On" & what, New MouseEventArgs(button, 1, p.X, p.Y, 0))
+    End Sub
+
+    ''' <summary>A press, release and click at p.</summary>
+    Private Shared Sub Click(ByVal target As Control, ByVal p As Point)
+        Mouse(target, "MouseDown", p)
+        Mouse(target, "MouseUp", p)
+        Mouse(target, "MouseClick", p)
+    End Sub
+
+    ''' <summary>A corporate action row as the program reads it from its database.</summary>
+    Private Shared Function Split(ByVal day As Integer, ByVal ParamArray factors() As Object) As DataRow
+        Dim table As New DataTable
+        For Each name As String In {"SplitDate", "Ratio", "BonusShares", "RightIssue", "CashDividend", "StockSplit", "StockDividend", "ExtraDividend"}
+            table.Columns.Add(name, GetType(Object))
+        Next
+        Return table.Rows.Add({Day0.AddDays(day).ToOADate()}.Concat(factors).ToArray())
+    End Function
+
+    <Fact>
+    Public Sub PushRealTimeDataUpdatesTheLastBarAndAppendsANewOne()
+        Dim control As TickerChartChartControl = NewBoundControl(New DataSource)
+        Dim before As Long = LogLength()
+        Dim last As Double = Day0.AddDays(Bars - 1).ToOADate()
+        control.PushRealTimeData("CMIN.TST.MKT", last, 101, 120, 90, 115, 5000)
+        Dim provider = control.Chart.Chart.DataProvider
+        Assert.Equal({101.0, 120, 90, 115, 5000}, {"OPEN", "HIGH", "LOW", "CLOSE", "VOLUME"}.Select(Function(c) provider(c)(Bars - 1)))
+        control.PushRealTimeData("CMIN.TST.MKT", last + 1, 116, 118, 110, 117, 300)
+        provider = control.Chart.Chart.DataProvider
+        Assert.Equal(117.0, provider("CLOSE")(Bars))
+        Assert.Equal(last + 1, provider("DATE")(Bars))
+        Assert.True(Double.IsNaN(provider("CLOSE")(Bars + 1)))
+        Assert.Equal("", LoggedSince(before))
+    End Sub
+
+    <Fact>
+    Public Sub IndicatorsAreAddedInTheirAreasAndRemoved()
+        Dim control As TickerChartChartControl = NewBoundControl(New DataSource)
+        Dim before As Long = LogLength()
+        Dim added As New List(Of String)
+        AddHandler control.IndicatorAdded, Sub(s, name, isMA) added.Add(name & If(isMA, " MA", ""))
+        Dim chart As FormulaChart = control.Chart.Chart
+        Dim close() As Double = chart.DataProvider("CLOSE")
+        ' The names the program's menus pass.
+        control.AddIndicatorOnMainArea("SimpleMovingAverage(Period:=20)")
+        control.AddIndicatorOnNewArea("RelativeStrengthIndex()")
+        Dim ma As FormulaData = chart.MainArea.Packages(1)(0)
+        Assert.Equal(close.Skip(80).Take(20).Average(), ma(99), 6)
+        Assert.Equal(3, chart.Areas.Count)
+        Dim rsi As FormulaData = chart.Areas(2).Packages(0)(0)
+        Assert.InRange(rsi(60), 0.0, 100.0)
+        ' With the dialog: Bollinger bands go on the main area.
+        WithDialog(Of frm_IndicatorProperties)(Sub() control.AddIndicator("BollingerBands"), Sub(f) Press(f, "btnOK"))
+        Assert.Equal(3, chart.MainArea.Packages.Count)
+        Assert.Equal(3, chart.MainArea.Packages(2).Count)
+        Assert.Equal({"MA(Period:=20) MA", "RSI()", "BB(20,2)"}, added)
+        Assert.Equal(2, control.MovingAveragesCount())
+        ' The moving average selected and deleted; the RSI area selected and removed.
+        chart.SelectedArea = chart.MainArea
+        chart.MainArea.SelectedData = ma
+        chart.MainArea.SelectedFormula = ma.ParentFormula
+        control.FormulaDelete()
+        Assert.Equal({"MAIN", "BB"}, chart.MainArea.Formulas.Select(Function(f) f.Name))
+        ' The RSI edited in its dialog to 10 bars, then its area removed.
+        chart.SelectedArea = chart.Areas(2)
+        chart.Areas(2).SelectedData = chart.Areas(2).Packages(0)(0)
+        chart.Areas(2).SelectedFormula = chart.Areas(2).Formulas(0)
+        WithDialog(Of frm_IndicatorProperties)(AddressOf control.ShowSeriesProperties,
+                                               Sub(f)
+                                                   f.Controls.Find("N", True)(0).Text = "10"
+                                                   Press(f, "btnOK")
+                                               End Sub)
+        Assert.Equal({"RSI(10)"}, chart.Areas(2).Formulas.Select(Function(f) f.FormulaName))
+        chart.SelectedArea = chart.Areas(2)
+        control.RemoveSelectedArea()
+        Assert.Equal(2, chart.Areas.Count)
+        Assert.Equal("", LoggedSince(before))
+    End Sub
+
 
 End Class
