@@ -212,6 +212,7 @@ namespace RalreVel.TickerForm
             start = Math.Max(0, Math.Min(start, end - 1));
             Chart.StartBar = start;
             Chart.EndBar = end;
+            Chart.FitAxes();
             var view = new ViewChangedArgs { FirstBar = 0, LastBar = n - 1, StartBar = start, EndBar = end - 1 };
             if (lastView != null && lastView.FirstBar == view.FirstBar && lastView.LastBar == view.LastBar && lastView.StartBar == start && lastView.EndBar == view.EndBar)
                 return;
@@ -250,9 +251,10 @@ namespace RalreVel.TickerForm
             KeepView(start, start + shown);
         }
 
-        /// <summary>The Y axes fit the visible bars at every paint; this repaints.</summary>
+        /// <summary>The Y axes fit the visible bars whenever the view changes and at every paint; this too.</summary>
         public void AutoScaleAxisY()
         {
+            Chart.FitAxes();
             Invalidate();
         }
 
@@ -276,8 +278,11 @@ namespace RalreVel.TickerForm
             Invalidate();
         }
 
+        /// <summary>Computes the formulas again (binding the data anew, with the skin and bind events) and repaints.</summary>
         public void NeedRefresh()
         {
+            if (Chart.DataProvider != null)
+                BindData();
             Invalidate();
         }
 

@@ -188,6 +188,14 @@ namespace RalreVel
             }
         }
 
+        /// <summary>Fits every area's Y axis to its visible bars.</summary>
+        internal void FitAxes()
+        {
+            if (dataProvider != null)
+                foreach (FormulaArea area in Areas)
+                    area.FitAxisY(StartBar, Math.Min(EndBar, dataProvider.Count));
+        }
+
         public FormulaHitInfo GetHitInfo(float x, float y)
         {
             int bar = (int)Math.Floor((x - plotLeft) / ColumnWidth) + StartBar;
@@ -223,6 +231,7 @@ namespace RalreVel
             if (dataProvider == null)
                 return;
             int to = Math.Min(EndBar, dataProvider.Count);
+            FitAxes();
             foreach (FormulaArea area in Areas)
                 area.Paint(g, StartBar, to);
             FormulaAxisX axis = XAxis;
@@ -331,25 +340,26 @@ namespace RalreVel
             double v = d[bar];
             if (double.IsNaN(v) || d.RenderType == FormulaRenderType.FillRGN)
                 return false;
-            float y1 = AxisY.CalcY(v), y2 = y1;
+            Func<double, float> calc = YOf(d);
+            float y1 = calc(v), y2 = y1;
             if (d.RenderType == FormulaRenderType.OHLC)
             {
-                y1 = AxisY.CalcY(Column("HIGH")[bar]);
-                y2 = AxisY.CalcY(Column("LOW")[bar]);
+                y1 = calc(Column("HIGH")[bar]);
+                y2 = calc(Column("LOW")[bar]);
             }
             else if (d.RenderType == FormulaRenderType.Stick || d.RenderType == FormulaRenderType.LineCurve || d.RenderType == FormulaRenderType.Moneystick)
-                y2 = AxisY.CalcY(0);
+                y2 = calc(0);
             return y >= Math.Min(y1, y2) - Tolerance && y <= Math.Max(y1, y2) + Tolerance;
         }
 
-        /// <summary>Scales the Y axis to the bars from..to-1 of its series, then paints back, grid, series, frame, labels and title.</summary>
-        internal void Paint(Graphics g, int from, int to)
+        /// <summary>Scales the Y axis to the bars from..to-1 of its series (but those on their own scale).</summary>
+        internal void FitAxisY(int from, int to)
         {
             double min = double.MaxValue, max = double.MinValue;
             foreach (FormulaData fd in FormulaDataArray)
             {
                 bool bars = fd.RenderType == FormulaRenderType.OHLC;
-                if (fd.RenderType == FormulaRenderType.FillRGN)
+                if (fd.RenderType == FormulaRenderType.FillRGN || OwnScale(fd))
                     continue;
                 if (fd.RenderType == FormulaRenderType.Stick || fd.RenderType == FormulaRenderType.LineCurve || fd.RenderType == FormulaRenderType.Moneystick)
                     min = Math.Min(min, 0);
@@ -368,7 +378,27 @@ namespace RalreVel
             double pad = max > min ? (max - min) * 0.05 : 1;
             AxisY.MinY = min - pad;
             AxisY.MaxY = max + pad;
+        }
 
+        static bool OwnScale(FormulaData fd)
+        {
+            return fd.ParentFormula != null && fd.ParentFormula.OwnScale;
+        }
+
+        /// <summary>The pixel row of a value of the series: on the Y axis, or for a formula on its own scale
+        /// ("OverlayV!") from zero at the bottom of the area to its highest visible value a third up.</summary>
+        internal Func<double, float> YOf(FormulaData fd)
+        {
+            if (!OwnScale(fd))
+                return AxisY.CalcY;
+            FormulaChart chart = Canvas.Chart;
+            double max = Enumerable.Range(chart.StartBar, Math.Max(0, Math.Min(chart.EndBar, fd.Length) - chart.StartBar)).Select(i => fd[i]).Where(v => !double.IsNaN(v)).DefaultIfEmpty(1).Max();
+            return v => Rect.Bottom - (float)(v / (max > 0 ? max : 1) * Rect.Height / 3);
+        }
+
+        /// <summary>Paints back, grid, series, frame, labels and title of the bars from..to-1.</summary>
+        internal void Paint(Graphics g, int from, int to)
+        {
             using (Brush back = Back.BackGround.GetBrush())
                 g.FillRectangle(back, Rect);
             FormulaChart chart = Canvas.Chart;
@@ -403,7 +433,7 @@ namespace RalreVel
         {
             FormulaChart chart = Canvas.Chart;
             float w = chart.ColumnWidth, half = Math.Max(1, w * 0.35f);
-            FormulaAxisY y = AxisY;
+            Func<double, float> y = YOf(fd);
             if (fd.RenderType == FormulaRenderType.OHLC)
             {
                 PaintBars(g, from, to, half);
@@ -418,8 +448,8 @@ namespace RalreVel
                 using (Brush fill = fd.AreaBrush == null ? new SolidBrush(Color.FromArgb(50, fd.FormulaUpColor)) : (Brush)fd.AreaBrush.Clone())
                     for (int i = from; i + 1 < to && i + 1 < fd.Length && i + 1 < price2.Length; i++)
                         if ((cond == null || (cond[i] == 1 && cond[i + 1] == 1)) && !double.IsNaN(fd[i] + fd[i + 1] + price2[i] + price2[i + 1]))
-                            g.FillPolygon(fill, new[] { new PointF(chart.IndexToX(i), y.CalcY(fd[i])), new PointF(chart.IndexToX(i + 1), y.CalcY(fd[i + 1])),
-                                new PointF(chart.IndexToX(i + 1), y.CalcY(price2[i + 1])), new PointF(chart.IndexToX(i), y.CalcY(price2[i])) });
+                            g.FillPolygon(fill, new[] { new PointF(chart.IndexToX(i), y(fd[i])), new PointF(chart.IndexToX(i + 1), y(fd[i + 1])),
+                                new PointF(chart.IndexToX(i + 1), y(price2[i + 1])), new PointF(chart.IndexToX(i), y(price2[i])) });
                 return;
             }
             double[] open = Column("OPEN"), close = Column("CLOSE");
@@ -434,17 +464,17 @@ namespace RalreVel
                 }
                 bool up = fd.SameColor || (fd.Name == "VOL" ? i < close.Length && close[i] >= open[i] : i == 0 || !(v < fd[i - 1]));
                 Color color = Color.FromArgb(fd.Alpha, up ? fd.FormulaUpColor : fd.FormulaDownColor);
-                var p = new PointF(chart.IndexToX(i), y.CalcY(v));
+                var p = new PointF(chart.IndexToX(i), y(v));
                 using (var pen = new Pen(color, Math.Max(1, fd.LineWidth)) { DashStyle = fd.DashStyle })
                 using (var brush = new SolidBrush(color))
                     switch (fd.RenderType)
                     {
                         case FormulaRenderType.Stick:
-                            g.FillRectangle(brush, p.X - half, Math.Min(p.Y, y.CalcY(0)), 2 * half, Math.Abs(y.CalcY(0) - p.Y));
+                            g.FillRectangle(brush, p.X - half, Math.Min(p.Y, y(0)), 2 * half, Math.Abs(y(0) - p.Y));
                             break;
                         case FormulaRenderType.LineCurve:
                         case FormulaRenderType.Moneystick:
-                            g.DrawLine(pen, p.X, y.CalcY(0), p.X, p.Y);
+                            g.DrawLine(pen, p.X, y(0), p.X, p.Y);
                             break;
                         default:
                             if (fd.Dot == FormulaDot.Dot)

@@ -1,6 +1,7 @@
 // Plain stand-in for the maker's chart engine (not in the project; no registry serves it): the formulas.
 // A formula is made from its name as the chart control writes it ("RSI(14)", "MA(20)", "OverlayV!") and
-// computes its series from the bound data. Only MAIN, VOL, MA, EMA, BB, RSI and MACD are computed; any other
+// computes its series from the bound data. Only MAIN, VOL, OverlayV (volume on its own scale), MA, EMA, BB,
+// AreaBB (BB filled between its bands), RSI and MACD are computed; any other
 // name gives one empty (all NaN) series of that name.
 using System;
 using System.Collections.Generic;
@@ -94,7 +95,9 @@ namespace RalreVel
                 { "VOL", (f, dp) => f.Package(new FormulaData("VOL", dp["VOLUME"], FormulaRenderType.Stick)) },
                 { "MA", (f, dp) => f.Package(Series("MA", Sma(dp["CLOSE"], f.P(0)))) },
                 { "EMA", (f, dp) => f.Package(Series("EMA", Ema(dp["CLOSE"], f.P(0)))) },
+                { "OVERLAYV", (f, dp) => f.Package(new FormulaData("OVERLAYV", dp["VOLUME"], FormulaRenderType.Stick)) },
                 { "BB", (f, dp) => f.Bollinger(dp["CLOSE"]) },
+                { "AREABB", (f, dp) => f.Bollinger(dp["CLOSE"]) },
                 { "RSI", (f, dp) => f.Package(Series("RSI", Rsi(dp["CLOSE"], f.P(0)))) },
                 { "MACD", (f, dp) => f.Macd(dp["CLOSE"]) },
             };
@@ -104,11 +107,13 @@ namespace RalreVel
             { "MA", new[] { new FormulaParam("N", 14, 1, 1000) } },
             { "EMA", new[] { new FormulaParam("N", 14, 1, 1000) } },
             { "BB", new[] { new FormulaParam("N", 20, 2, 1000), new FormulaParam("P", 2, 0.1, 10) } },
+            { "AREABB", new[] { new FormulaParam("N", 20, 2, 1000), new FormulaParam("P", 2, 0.1, 10) } },
             { "RSI", new[] { new FormulaParam("N", 14, 2, 1000) } },
             { "MACD", new[] { new FormulaParam("LONG", 26, 2, 1000), new FormulaParam("SHORT", 12, 2, 1000), new FormulaParam("M", 9, 2, 1000) } },
         };
 
-        bool ownScale;
+        /// <summary>A trailing "!" in the name: the series are drawn on their own scale ("OverlayV!").</summary>
+        internal bool OwnScale { get; private set; }
 
         public FormulaBase()
         {
@@ -123,7 +128,7 @@ namespace RalreVel
             text = (text ?? "").Trim();
             if (text.StartsWith("FML.", StringComparison.OrdinalIgnoreCase))
                 text = text.Substring(4);
-            f.ownScale = text.EndsWith("!");
+            f.OwnScale = text.EndsWith("!");
             text = text.TrimEnd('!');
             int open = text.IndexOf('(');
             f.Name = open < 0 ? text : text.Substring(0, open);
@@ -168,7 +173,7 @@ namespace RalreVel
         /// <summary>The text that makes this formula again.</summary>
         public string CreateName
         {
-            get { return FormulaName + (ownScale ? "!" : ""); }
+            get { return FormulaName + (OwnScale ? "!" : ""); }
         }
 
         double P(int index)
@@ -212,7 +217,10 @@ namespace RalreVel
                 upper[i] = mid[i] + P(1) * sd;
                 lower[i] = mid[i] - P(1) * sd;
             }
-            return Package(Series("UPPER", upper), Series("MID", mid), Series("LOWER", lower));
+            FormulaPackage package = Package(Series("UPPER", upper), Series("MID", mid), Series("LOWER", lower));
+            if (Name.Equals("AREABB", StringComparison.OrdinalIgnoreCase))
+                package.Add(new FormulaData(null, upper, FormulaRenderType.FillRGN) { SubData = { { "PRICE2", lower } } });
+            return package;
         }
 
         FormulaPackage Macd(double[] close)

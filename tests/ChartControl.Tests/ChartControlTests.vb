@@ -18,11 +18,17 @@ Public Class ChartControlTests
         End Function
 
         Public Function GetCompanySectorData(ByVal symbol As String) As Double()() Implements IChartDataSource.GetCompanySectorData
-            Return Nothing
+            Return IndexBars(1)
         End Function
 
         Public Function GetCompanyGeneralIndexData(ByVal symbol As String) As Double()() Implements IChartDataSource.GetCompanyGeneralIndexData
-            Return Nothing
+            Return IndexBars(2)
+        End Function
+
+        ''' <summary>An index's bars as the program reads them: open, high, low, close, volume, date; only close and date are read.</summary>
+        Private Shared Function IndexBars(ByVal k As Integer) As Double()()
+            Dim close() As Double = Enumerable.Range(0, Bars).Select(Function(i) IndexClose(k, i)).ToArray()
+            Return {close, close, close, close, close, Enumerable.Range(0, Bars).Select(Function(i) Day0.AddDays(i).ToOADate()).ToArray()}
         End Function
 
         Public Function GetMarketLastTradingDate(ByVal symbol As String) As Double Implements IChartDataSource.GetMarketLastTradingDate
@@ -71,6 +77,11 @@ Public Class ChartControlTests
         Return {o, Math.Max(o, c) + 1, Math.Min(o, c) - 1, c, 1000 + i}
     End Function
 
+    ''' <summary>The sector index (1) rises, the general index (2) falls.</summary>
+    Private Shared Function IndexClose(ByVal k As Integer, ByVal i As Integer) As Double
+        Return If(k = 1, 1000 + 3 * i, 5000 - 2 * i)
+    End Function
+
     ''' <summary>A control made with a wrong password, built behind the check, in a shown form, bound to the bars of TST.MKT.</summary>
     Private Shared Function NewBoundControl(ByVal source As DataSource, Optional ByVal splits() As DataRow = Nothing) As TickerChartChartControl
         Dim control As New TickerChartChartControl("any password")
@@ -99,6 +110,12 @@ Public Class ChartControlTests
         Dim bitmap As New Bitmap(chart.Width, chart.Height)
         chart.DrawToBitmap(bitmap, chart.ClientRectangle)
         Return bitmap
+    End Function
+
+    ''' <summary>How many pixel columns inside the area show one of the colours.</summary>
+    Private Shared Function Columns(ByVal bitmap As Bitmap, ByVal area As FormulaArea, ByVal ParamArray colors() As Color) As Integer
+        Return Enumerable.Range(area.Rect.Left + 1, area.Rect.Width - 2).Count(
+            Function(x) Enumerable.Range(area.Rect.Top + 1, area.Rect.Height - 2).Any(Function(y) colors.Any(Function(c) bitmap.GetPixel(x, y).ToArgb() = c.ToArgb())))
     End Function
 
     ''' <summary>A sample value for a constructor parameter of a form or control.</summary>
@@ -152,16 +169,22 @@ Public Class ChartControlTests
     <Fact>
     Public Sub HistoricalDataBindsTheBarsAndPaintsThePeriod()
         Dim before As Long = LogLength()
-        Dim chart As ChartWinControl = NewBoundControl(New DataSource).Chart
+        ' A ratio on bar 100; bonus shares and a cash dividend on bar 110.
+        Dim control As TickerChartChartControl = NewBoundControl(New DataSource, {Split(100, 2, 1, 1, 0, 1, 1, 1), Split(110, 1, 1.5, 1, 0.5, 1, 1, 1)})
+        Dim chart As ChartWinControl = control.Chart
         ' Four empty bars follow the data; three months back from the last trading day (2024-04-29) start at bar 28.
         Assert.Equal(Bars + 4, chart.Chart.GetTotalBars())
         Assert.Equal(28, chart.Chart.StartBar)
-        Dim main As FormulaArea = chart.Chart.MainArea
         Dim bitmap As Bitmap = Render(chart)
-        Dim barColumns = Enumerable.Range(main.Rect.Left + 1, main.Rect.Width - 2).Where(
-            Function(x) Enumerable.Range(main.Rect.Top + 1, main.Rect.Height - 2).Any(
-                Function(y) bitmap.GetPixel(x, y).ToArgb() = Color.Lime.ToArgb() OrElse bitmap.GetPixel(x, y).ToArgb() = Color.Red.ToArgb()))
-        Assert.True(barColumns.Count() >= Bars - 28, barColumns.Count() & " columns of bars")
+        Dim main As FormulaArea = chart.Chart.MainArea, volume As FormulaArea = chart.Chart.Areas(1)
+        Assert.InRange(Columns(bitmap, main, Color.Lime, Color.Red), Bars - 28, main.Rect.Width)
+        Assert.InRange(Columns(bitmap, volume, Color.Blue), Bars - 28, main.Rect.Width)
+        ' The split signs: 5% over the bar's high, the second one of a day 16 pixels over the first.
+        Dim signs = CType(Member(control, "omDynamic"), ObjectManager).Objects
+        Dim tips As Hashtable = Member(control, "toolTipString")
+        Assert.Equal({"2024-04-10|2", "2024-04-20|1.5", "2024-04-20|0.5"}, signs.Select(Function(s) String.Join("|", CStr(tips(s)).Split("|"c).Skip(1))))
+        Assert.Equal(Price(100)(1) * 1.05, signs(0).ControlPoints(0).Y, 6)
+        Assert.Equal(16, signs(1).ToPointF(signs(1).ControlPoints(0)).Y - signs(2).ToPointF(signs(2).ControlPoints(0)).Y, 0)
         Assert.Equal("", LoggedSince(before))
     End Sub
 
@@ -247,7 +270,7 @@ Public Class ChartControlTests
         For Each name As String In {"SplitDate", "Ratio", "BonusShares", "RightIssue", "CashDividend", "StockSplit", "StockDividend", "ExtraDividend"}
             table.Columns.Add(name, GetType(Object))
         Next
-        Return table.Rows.Add({Day0.AddDays(day).ToOADate()}.Concat(factors).ToArray())
+        Return table.Rows.Add(New Object() {Day0.AddDays(day).ToOADate()}.Concat(factors).ToArray())
     End Function
 
     <Fact>
@@ -310,5 +333,32 @@ Public Class ChartControlTests
         Assert.Equal("", LoggedSince(before))
     End Sub
 
+
+    <Fact>
+    Public Sub ComparisonLinesAndOverlayVolumeJoinTheMainArea()
+        Dim control As TickerChartChartControl = NewBoundControl(New DataSource)
+        Dim before As Long = LogLength()
+        Dim main As FormulaArea = control.Chart.Chart.MainArea
+        ' As the program's Compare menu does: both lines start at the chart's first close and follow their index.
+        control.CompareWithSectorIndex = True
+        control.CompareWithGeneralIndex = True
+        control.RefreshChart()
+        Dim sector As FormulaData = main.FormulaDataArray("Sector"), general As FormulaData = main.FormulaDataArray("General")
+        Assert.Equal({Color.Aqua.ToArgb(), Color.Purple.ToArgb()}, {sector.FormulaUpColor.ToArgb(), general.FormulaUpColor.ToArgb()})
+        Assert.Equal(Price(0)(3) * IndexClose(1, 60) / IndexClose(1, 0), sector(60), 6)
+        Assert.Equal(Price(0)(3) * IndexClose(2, 60) / IndexClose(2, 0), general(60), 6)
+        ' The volume over the prices, on its own scale, and off again.
+        control.ShowOverlayVolume = True
+        Assert.True(control.ShowOverlayVolume)
+        Dim overlay As FormulaData = main.Packages.Last()(0)
+        Assert.Equal(Price(60)(4), overlay(60))
+        Dim bitmap As Bitmap = Render(control.Chart)
+        Assert.InRange(Columns(bitmap, main, Color.Aqua), Bars - 28, main.Rect.Width)
+        Assert.InRange(Columns(bitmap, main, Color.Blue), Bars - 28, main.Rect.Width)
+        control.ShowOverlayVolume = False
+        Assert.False(control.ShowOverlayVolume)
+        Assert.Equal({"MAIN"}, main.Formulas.Select(Function(f) f.Name))
+        Assert.Equal("", LoggedSince(before))
+    End Sub
 
 End Class
