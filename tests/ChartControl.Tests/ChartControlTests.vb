@@ -361,4 +361,53 @@ Public Class ChartControlTests
         Assert.Equal("", LoggedSince(before))
     End Sub
 
+    <Fact>
+    Public Sub ChartPropertiesDialogRestylesTheChart()
+        Dim control As TickerChartChartControl = NewBoundControl(New DataSource)
+        Dim before As Long = LogLength()
+        Dim updates As Integer
+        AddHandler control.ChartPropertiesUpdated, Sub(s, e) updates += 1
+        Dim preview As Bitmap = Nothing
+        ' The dialog the main area's properties open: a darker background, the X grid on; the previews follow.
+        WithDialog(Of frm_Properties_Chart)(AddressOf control.ShowSeriesProperties,
+                                            Sub(f)
+                                                Dim picker As Object = Member(f, "ComboBoxColorPicker_Chart_Area_Background")
+                                                picker.Color = Color.Navy
+                                                Invoke(f, "ComboBoxColorPicker_Chart_Area_Background_SelectedColorChanged", picker, EventArgs.Empty)
+                                                CType(Member(f, "CheckBox_XAxis_Grid_Showgrid"), CheckBox).Checked = True
+                                                preview = Render(Member(f, "ChartWinControl2"))
+                                                Press(f, "btnOK")
+                                            End Sub)
+        Assert.Equal(1, updates)
+        Dim main As FormulaArea = control.Chart.Chart.MainArea
+        Assert.Equal(Color.Navy.ToArgb(), main.Back.BackGround.Color.ToArgb())
+        Assert.True(main.AxisXs(0).MajorTick.ShowLine)
+        Assert.Equal(Color.Navy.ToArgb(), preview.GetPixel(preview.Width \ 4, preview.Height \ 4).ToArgb())
+        Assert.Equal("", LoggedSince(before))
+    End Sub
+
+    <Fact>
+    Public Sub TemplateSavedThenOpenedGivesBackFormulasAreasAndProperties()
+        Dim control As TickerChartChartControl = NewBoundControl(New DataSource)
+        control.AddIndicatorOnMainArea("SimpleMovingAverage(Period:=20)")
+        control.AddIndicatorOnNewArea("RelativeStrengthIndex()")
+        control.AreaPercent = "4;1;2"
+        control.ChartProperties.Chart_Area_BackgroundColor = Color.Beige
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "ChartControlTests.template.xml")
+        control.SaveChartTemplate(path)
+        Dim other As TickerChartChartControl = NewBoundControl(New DataSource)
+        Dim before As Long = LogLength()
+        ' No file chosen: nothing changes.
+        other.OpenChartTemplate("")
+        Assert.Equal("MAIN;VOL", other.Chart.DefaultFormulas)
+        other.OpenChartTemplate(path)
+        Dim chart As FormulaChart = other.Chart.Chart
+        Assert.Equal("MAIN#MA(20);VOL;RSI(14)", other.Chart.DefaultFormulas)
+        Assert.Equal({4.0, 1, 2}, chart.Areas.Select(Function(a) a.HeightPercent))
+        Assert.Equal(Color.Beige.ToArgb(), chart.MainArea.Back.BackGround.Color.ToArgb())
+        ' The RSI's level lines come back with it.
+        Assert.Equal({70.0, 30}, chart.Areas(2).Packages(0).Skip(1).Where(Function(d) d.RenderType = FormulaRenderType.Line).Select(Function(d) d(60)))
+        Assert.Equal("", LoggedSince(before))
+    End Sub
+
 End Class
