@@ -290,7 +290,7 @@ Partial Class frm_TechnicalDrawingProperties
         '
         'btnOk
         '
-        Me.btnOk.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnOk.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnOk.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnOk.ForeColor = System.Drawing.Color.FromArgb(CType(CType(104, Byte), Integer), CType(CType(104, Byte), Integer), CType(CType(104, Byte), Integer))
         Me.btnOk.Location = New System.Drawing.Point(287, 453)

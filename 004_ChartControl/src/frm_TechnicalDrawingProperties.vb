@@ -105,7 +105,7 @@ Partial Public Class frm_TechnicalDrawingProperties
 
     Private m_DefalutTab As TabType
 
-    Private isBooting As Boolean
+    Private isBooting As Boolean = True
     Private first As Boolean
 
     Private mu As MultiSplitDrawingPropertiesEditoR

@@ -47,6 +47,17 @@ namespace RalreVel.TickerDrawing
 
         public SingleLineType LineType { get; set; }
 
+        /// <summary>Init methods of the vertical and horizontal line entries.</summary>
+        public void Vertical()
+        {
+            LineType = SingleLineType.Vertical;
+        }
+
+        public void Horizontal()
+        {
+            LineType = SingleLineType.Horizontal;
+        }
+
         PointF[] Ends()
         {
             PointF p = ToPointF(ControlPoints[0]);

@@ -1,6 +1,6 @@
 // Plain stand-in for the maker's chart engine (not in the project; no registry serves it): the value types
 // the drawings are made of - ObjectPoint (OLE date, price), PenMapper, BrushMapper, FontMapper and the small
-// enums. Written from their callers in 001/004; it makes real pens, brushes and fonts.
+// enums. Written from their callers in 001/004; it makes real pens, brushes and fonts, and copies of its mappers.
 using System.Drawing;
 using System.Drawing.Drawing2D;
 
@@ -41,12 +41,22 @@ namespace RalreVel
         public Color Color { get; set; }
         public float Width { get; set; }
         public DashStyle DashStyle { get; set; }
+        public LineCap StartCap { get; set; }
+        public LineCap EndCap { get; set; }
+        public DashCap DashCap { get; set; }
+        /// <summary>Held: the dash lengths of a custom dash style.</summary>
+        public float[] DashPattern { get; set; }
         /// <summary>0 (invisible) to 255 (opaque), applied over Color.</summary>
         public int Alpha { get; set; }
 
+        public PenMapper Clone()
+        {
+            return (PenMapper)MemberwiseClone();
+        }
+
         public Pen GetPen()
         {
-            return new Pen(Color.FromArgb(Alpha, Color), Width) { DashStyle = DashStyle };
+            return new Pen(Color.FromArgb(Alpha, Color), Width) { DashStyle = DashStyle, StartCap = StartCap, EndCap = EndCap, DashCap = DashCap };
         }
     }
 
@@ -64,6 +74,11 @@ namespace RalreVel
         public Color Color2 { get; set; }
         public int Alpha { get; set; }
         public BrushMapperStyle BrushStyle { get; set; }
+
+        public BrushMapper Clone()
+        {
+            return (BrushMapper)MemberwiseClone();
+        }
 
         public Brush GetBrush()
         {
@@ -94,6 +109,14 @@ namespace RalreVel
         public BrushMapper TextBrush { get; set; }
         public StringAlignment Alignment { get; set; }
         public StringAlignment LineAlignment { get; set; }
+
+        /// <summary>A copy with a brush of its own.</summary>
+        public FontMapper Clone()
+        {
+            var copy = (FontMapper)MemberwiseClone();
+            copy.TextBrush = TextBrush.Clone();
+            return copy;
+        }
 
         public SizeF Measure(Graphics g, string text)
         {

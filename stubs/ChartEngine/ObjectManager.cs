@@ -4,7 +4,8 @@
 // new drawing of ObjectType by mouse: pressing places its first point (AfterCreateStart), each release or
 // click somewhere else the next, until its InitNum points stand (AfterCreateFinished). Drawings are written
 // to and read from XML by their public properties (pens, brushes and fonts nested); Copy and Paste go through
-// the same XML. ObjectInit names a drawing type and the init method that sets it up.
+// the same XML. ObjectInit names a drawing type and the init method that sets it up; of the engine's own
+// drawings only the vertical and horizontal line have theirs, the others are made plain.
 using System;
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
@@ -82,6 +83,8 @@ namespace RalreVel.TickerDrawing
         ObjectInit objectType;
         BaseObject creating;
         int placed;
+        /// <summary>Where the last point was placed, in pixels.</summary>
+        Point placedAt;
 
         /// <summary>The first manager made for a control paints its drawings and takes the mouse; others only hold theirs.</summary>
         public ObjectManager(ChartWinControl chart)
@@ -190,14 +193,16 @@ namespace RalreVel.TickerDrawing
         {
             FormulaArea area = Canvas.Chart.GetHitInfo(p.X, p.Y).Area ?? Canvas.Chart.MainArea;
             var o = (BaseObject)Activator.CreateInstance(ObjectType.BaseType);
-            if (!string.IsNullOrEmpty(ObjectType.InitMethod))
-                ObjectType.BaseType.GetMethod(ObjectType.InitMethod, Type.EmptyTypes).Invoke(o, null);
+            MethodInfo init = string.IsNullOrEmpty(ObjectType.InitMethod) ? null : ObjectType.BaseType.GetMethod(ObjectType.InitMethod, Type.EmptyTypes);
+            if (init != null)
+                init.Invoke(o, null);
             o.ObjectType = ObjectType;
             o.Area = area;
             o.ControlPoints = Enumerable.Repeat(PointAt(area, p), o.ControlPointNum).ToArray();
             Objects.Add(o);
             creating = o;
             placed = 1;
+            placedAt = p;
             if (AfterCreateStart != null)
                 AfterCreateStart(this, o);
             if (o.InitNum <= 1)
@@ -219,9 +224,11 @@ namespace RalreVel.TickerDrawing
             if (creating == null)
                 return;
             OnMouseMove(sender, e);
-            PointF last = creating.ToPointF(creating.ControlPoints[placed - 1]);
-            if (Math.Abs(last.X - e.X) + Math.Abs(last.Y - e.Y) > 3)
+            if (Math.Abs(placedAt.X - e.X) + Math.Abs(placedAt.Y - e.Y) > 3)
+            {
                 placed++;
+                placedAt = e.Location;
+            }
             if (placed >= Math.Min(creating.InitNum, creating.ControlPoints.Length))
                 FinishCreating();
         }

@@ -410,4 +410,60 @@ Public Class ChartControlTests
         Assert.Equal("", LoggedSince(before))
     End Sub
 
+    ''' <summary>The chart point under a pixel: the bar's date and the area's value there.</summary>
+    Private Shared Function PointAt(ByVal chart As ChartWinControl, ByVal p As Point) As ObjectPoint
+        Return New ObjectPoint(chart.Chart.DataProvider("DATE")(chart.Chart.GetHitInfo(p.X, p.Y).CursorPos), chart.Chart.MainArea.AxisY.GetValueFromY(p.Y))
+    End Function
+
+    ''' <summary>The drawings toolbar in the control's form, picking the tool of a drawing type and init method.</summary>
+    Private Shared Function NewToolbar(ByVal control As TickerChartChartControl) As Action(Of Type, String)
+        Dim toolbar As New DrawingsQuickAccessToolBar
+        control.ParentForm.Controls.Add(toolbar)
+        toolbar.InitDrawings()
+        toolbar.CurrentActiveChart = control
+        Dim tools As Dictionary(Of ToolStripItem, ObjectInit) = Member(toolbar, "objects")
+        Return Sub(type, init) tools.First(Function(t) t.Value.BaseType Is type AndAlso t.Value.InitMethod = init).Key.PerformClick()
+    End Function
+
+    <Fact>
+    Public Sub DrawingsToolbarMakesDrawingsByMouseAndTheEditorsChangeThem()
+        Dim control As TickerChartChartControl = NewBoundControl(New DataSource)
+        Dim chart As ChartWinControl = control.Chart, main As FormulaArea = chart.Chart.MainArea
+        Dim before As Long = LogLength()
+        Dim pick As Action(Of Type, String) = NewToolbar(control)
+        ' A segment: pressed and released at a, clicked at b.
+        Dim a As New Point(main.Rect.Left + 300, main.Rect.Top + 50), b As New Point(main.Rect.Left + 500, main.Rect.Top + 150)
+        pick(GetType(LineObject), "")
+        Click(chart, a)
+        Click(chart, b)
+        Dim line As BaseObject = control.ObjectManager.Objects.Single()
+        Assert.Equal({PointAt(chart, a), PointAt(chart, b)}.Select(Function(p) p.X & " " & p.Y), line.ControlPoints.Select(Function(p) p.X & " " & p.Y))
+        ' The quick editor it opens: green, 3 wide; then its properties dialog: orange.
+        Dim quick As frm_QuickDrawingsPropertiesEditor = frm_QuickDrawingsPropertiesEditor.GlobalForm
+        Assert.Same(line, quick.Drawing)
+        CType(Member(quick, "cciLinePenColor"), cntrl_ChooseColorIcon).Color = Color.Green
+        CType(Member(quick, "cmboLineSize"), CustomComboBox).SelectedIndex = 2
+        Invoke(quick, "lwbLinePenWidth_LineSizeChanged", quick, Nothing)
+        Assert.Equal({Color.Green.ToArgb(), 3}, {line.LinePen.Color.ToArgb(), CInt(line.LinePen.Width)})
+        WithDialog(Of frm_TechnicalDrawingProperties)(AddressOf control.ShowTechnicalDrawingsPropertiesWindow,
+                                                      Sub(f)
+                                                          CType(Member(f, "chooseColorLineColor"), cntrl_ChooseColorIcon).Color = Color.Orange
+                                                          Press(f, "btnOk")
+                                                      End Sub)
+        Assert.Equal(Color.Orange.ToArgb(), line.LinePen.Color.ToArgb())
+        ' A text area: one click, its text set in its dialog.
+        Dim c As New Point(main.Rect.Left + 200, main.Rect.Top + 200)
+        pick(GetType(TextAreaObject), "InitText")
+        Click(chart, c)
+        Dim text As TextAreaObject = control.ObjectManager.Objects(1)
+        Assert.Equal({PointAt(chart, c)}, text.ControlPoints)
+        WithDialog(Of frm_TextObjectProperties)(AddressOf control.ShowTechnicalDrawingsPropertiesWindow,
+                                                Sub(f)
+                                                    CType(Member(f, "UserTextTextBox"), TextBox).Text = "Note"
+                                                    Press(f, "btnOk")
+                                                End Sub)
+        Assert.Equal("Note", text.Text)
+        Assert.Equal("", LoggedSince(before))
+    End Sub
+
 End Class
