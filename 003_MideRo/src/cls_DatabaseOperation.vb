@@ -80,15 +80,16 @@ Public Class cls_DatabaseOperation
 #Region "Other Private Methods"
 
     ''' <summary>
-    ''' Unpacks the bundled flat files only while the registry flag is "_Flat_Files_". The old
+    ''' Unpacks the bundled flat files into the database folder while the registry flag is
+    ''' "_Flat_Files_", or when there is no database folder yet (the first start). The old
     ''' folder is deleted first so no stale file survives. The flag is cleared only after a
     ''' successful extraction, so a failed run repeats on the next start.
     ''' </summary>
     Private Sub ExtractDatabase()
         Try
-            If RegistryManger.NewFlatFiles = "_Flat_Files_" Then
-                Dim pathTar As String = Application.StartupPath & "\Resources\_FlatFiles_.zip"
-                Dim pathDest As String = Application.StartupPath & "\_Flat_Files_"
+            If RegistryManger.NewFlatFiles = "_Flat_Files_" OrElse Not Directory.Exists(flatDBPath) Then
+                Dim pathTar As String = pathTickerChart & "\Resources\_FlatFiles_.zip"
+                Dim pathDest As String = flatDBPath
 
                 If Directory.Exists(pathDest) Then
                     Directory.Delete(pathDest, True)
@@ -115,7 +116,7 @@ Public Class cls_DatabaseOperation
 
     Private Sub CacheFilesInMemory()
         Try
-            Dim pathDest As String = Application.StartupPath & "\_Flat_Files_"
+            Dim pathDest As String = flatDBPath
             Dim dirInfo As New DirectoryInfo(pathDest)
 
             Dim arrFiles() As FileInfo = dirInfo.GetFiles("*.DB", SearchOption.AllDirectories)
@@ -698,9 +699,9 @@ Public Class cls_DatabaseOperation
                     ' company for a full rebuild of its daily, fifteen-minute and one-minute data,
                     ' because adjusted history depends on splits.
                     Dim strMarketAbrv As String = GetMarketAbrv(rowData(1))
-                    m_FlatDB_Manager.MarkThisCompanyForMetaStockFullUpdate(strMarketAbrv, rowData(1), "D") 'mark day update for metastock
-                    m_FlatDB_Manager.MarkThisCompanyForMetaStockFullUpdate(strMarketAbrv, rowData(1), "F")
-                    m_FlatDB_Manager.MarkThisCompanyForMetaStockFullUpdate(strMarketAbrv, rowData(1), "O")
+                    m_FlatDB_Manager.MarkThisCompanyForMetaStockFullUpdate(strMarketAbrv, rowData(1), "q_dy") 'mark day update for metastock
+                    m_FlatDB_Manager.MarkThisCompanyForMetaStockFullUpdate(strMarketAbrv, rowData(1), "q_qh")
+                    m_FlatDB_Manager.MarkThisCompanyForMetaStockFullUpdate(strMarketAbrv, rowData(1), "q_mn")
 
                 End If
 
@@ -873,7 +874,7 @@ Public Class cls_DatabaseOperation
                 If arrMarket.Trim = "" Then
                     Continue For
                 End If
-                m_FlatDB_Manager.WriteQuotes(key.ToString, arrMarket, "D", CType(ht(key), SortedList))
+                m_FlatDB_Manager.WriteQuotes(key.ToString, arrMarket, "q_dy", CType(ht(key), SortedList))
             Next
 
         Catch ex As Exception
@@ -942,11 +943,11 @@ Public Class cls_DatabaseOperation
                 If arrMarket.Trim = "" Then
                     Continue For
                 End If
-                m_FlatDB_Manager.WriteQuotes(key.ToString, arrMarket, "F", CType(ht(key), SortedList))
+                m_FlatDB_Manager.WriteQuotes(key.ToString, arrMarket, "q_qh", CType(ht(key), SortedList))
             Next
 
             ' Fifteen-minute files are trimmed after every intraday write.
-            Me.DeleteDataExceededHistoricalLimits("F")
+            Me.DeleteDataExceededHistoricalLimits("q_qh")
 
         Catch ex As Exception
             ErrorLog(ex)
@@ -1015,7 +1016,7 @@ Public Class cls_DatabaseOperation
                     Continue For
                 End If
                 ' 1- Update OneMinute Database
-                m_FlatDB_Manager.WriteQuotes(key.ToString, arrMarket, "O", CType(ht(key), SortedList))
+                m_FlatDB_Manager.WriteQuotes(key.ToString, arrMarket, "q_mn", CType(ht(key), SortedList))
 
 
                 ' 2- Group 1 minute data into 15 minutes data
@@ -1024,15 +1025,15 @@ Public Class cls_DatabaseOperation
                 ' fifteen-minute bars are built from what ReadLastTradingDateRecords returns plus
                 ' any batch minutes missing from it, not from the batch alone.
                 FifteenMinuteData = DoFifteenMinutesGrouping(LastOneMinuteData, CType(ht(key), SortedList))
-                ' The grouped bars are written under the "F" interval code, the same one
+                ' The grouped bars are written under the "q_qh" interval key, the same one
                 ' InsertIntradayData uses.
-                m_FlatDB_Manager.WriteQuotes(key.ToString, arrMarket, "F", FifteenMinuteData)
+                m_FlatDB_Manager.WriteQuotes(key.ToString, arrMarket, "q_qh", FifteenMinuteData)
             Next
 
             ' Both intraday files are trimmed after the writes. Each market's latest daily date is
             ' the reference for both.
-            Me.DeleteDataExceededHistoricalLimits("O")
-            Me.DeleteDataExceededHistoricalLimits("F")
+            Me.DeleteDataExceededHistoricalLimits("q_mn")
+            Me.DeleteDataExceededHistoricalLimits("q_qh")
 
         Catch ex As Exception
             ErrorLog(ex)
@@ -1439,7 +1440,7 @@ Public Class cls_DatabaseOperation
     End Function
 
     ''' <summary>
-    ''' "WL_" ids list a watchlist in item order, skipping items whose company is no longer in the
+    ''' "WL:" ids list a watchlist in item order, skipping items whose company is no longer in the
     ''' company table. Other ids list every company of the market in table order. A new table is
     ''' built on each call.
     ''' </summary>
@@ -1460,8 +1461,8 @@ Public Class cls_DatabaseOperation
             Dim drSectors() As DataRow
             Dim drNew As DataRow
             Dim drCompany As DataRow, drCompany2 As DataRow
-            ' The prefix is stripped: "WL_3" gives watchlist id 3.
-            If marketID.StartsWith("WL_") Then 'watchlists
+            ' The prefix is stripped: "WL:3" gives watchlist id 3.
+            If marketID.StartsWith("WL:") Then 'watchlists
                 marketID = marketID.Substring(3)
                 drSectors = m_WatchListItems.Select("temp_watchlist_id='" & marketID & "' ", "temp_item_order asc")
 
@@ -1969,7 +1970,7 @@ Public Class cls_DatabaseOperation
     ''' </summary>
     Public Function GetMarketAnns(ByVal viewOption As String, ByVal marketID As String, ByVal companyID As String, ByVal lastDays As Integer, ByVal showAllLanguages As Boolean) As DataTable
         Try
-            If marketID.Length > 3 AndAlso marketID.Substring(0, 3) = "WL_" Then
+            If marketID.Length > 3 AndAlso marketID.Substring(0, 3) = "WL:" Then
                 Return New DataTable
             End If
 
@@ -2122,7 +2123,7 @@ Public Class cls_DatabaseOperation
             Dim strGeneralMarketID As String = GetGeneralMarketID(marketID)
             Dim FirstdailyOADate As Double = Now.Date.ToOADate
             Dim LastDailyOADate As Double = Now.Date.ToOADate
-            m_FlatDB_Manager.ReadFileFirstLastDate(strGeneralMarketID, MarketAbrv(marketID), "D", FirstdailyOADate, LastDailyOADate)
+            m_FlatDB_Manager.ReadFileFirstLastDate(strGeneralMarketID, MarketAbrv(marketID), "q_dy", FirstdailyOADate, LastDailyOADate)
             Return LastDailyOADate
 
         Catch ex As Exception
@@ -2133,14 +2134,14 @@ Public Class cls_DatabaseOperation
     End Function
 
     ''' <summary>
-    ''' Same as GetDailyMaxDate, reading the general index's one-minute ("O") file.
+    ''' Same as GetDailyMaxDate, reading the general index's one-minute ("q_mn") file.
     ''' </summary>
     Public Function GetOneMinuteMaxDate(ByVal marketID As String) As Double  'return the max date of one minute files
         Try
             Dim strGeneralMarketID As String = GetGeneralMarketID(marketID)
             Dim FirstdailyOADate As Double = Now.Date.ToOADate
             Dim LastDailyOADate As Double = Now.Date.ToOADate
-            m_FlatDB_Manager.ReadFileFirstLastDate(strGeneralMarketID, MarketAbrv(marketID), "O", FirstdailyOADate, LastDailyOADate)
+            m_FlatDB_Manager.ReadFileFirstLastDate(strGeneralMarketID, MarketAbrv(marketID), "q_mn", FirstdailyOADate, LastDailyOADate)
             Return LastDailyOADate
 
         Catch ex As Exception

@@ -737,17 +737,17 @@ Public Class cls_FlatDB
         Get
             Try
                 Dim dtResult As New DataTable
-                Dim dcID As New DataColumn("MarketID", GetType(String))
+                Dim dcID As New DataColumn("temp_market_id", GetType(String))
                 dtResult.Columns.Add(dcID)
-                dtResult.Columns.Add(New DataColumn("MarketName", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("MarketAbrv", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("Currancy", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("CountrySymbol", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("GMT", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("LastTradeDate", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("MinuteStart", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("MinuteEnd", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("DayLightSaving", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_region_name_e", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_markt_abrv", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_region_name_c", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_item_origin_value", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_has_one_minute", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_last_daily_update", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_last_one_minute_update", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_last_fifteen_minutes_update", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_has_fifteen_minutes", GetType(String)))
                 dtResult.PrimaryKey = New DataColumn() {dcID}
                 dtResult.AcceptChanges()
 
@@ -762,16 +762,16 @@ Public Class cls_FlatDB
                     ' silently. The field order here must match the order the setter writes.
                     If arrDataList.Length = 10 Then
                         Dim newRow As DataRow = dtResult.NewRow
-                        newRow("MarketID") = arrDataList(0).Trim
-                        newRow("MarketName") = arrDataList(1).Trim
-                        newRow("MarketAbrv") = arrDataList(2).Trim
-                        newRow("Currancy") = arrDataList(3).Trim
-                        newRow("CountrySymbol") = arrDataList(4).Trim
-                        newRow("GMT") = arrDataList(5).Trim
-                        newRow("LastTradeDate") = arrDataList(6).Trim
-                        newRow("MinuteStart") = arrDataList(7).Trim
-                        newRow("MinuteEnd") = arrDataList(8).Trim
-                        newRow("DayLightSaving") = arrDataList(9).Trim
+                        newRow("temp_market_id") = arrDataList(0).Trim
+                        newRow("temp_region_name_e") = arrDataList(1).Trim
+                        newRow("temp_markt_abrv") = arrDataList(2).Trim
+                        newRow("temp_region_name_c") = arrDataList(3).Trim
+                        newRow("temp_item_origin_value") = arrDataList(4).Trim
+                        newRow("temp_has_one_minute") = arrDataList(5).Trim
+                        newRow("temp_last_daily_update") = arrDataList(6).Trim
+                        newRow("temp_last_one_minute_update") = arrDataList(7).Trim
+                        newRow("temp_last_fifteen_minutes_update") = arrDataList(8).Trim
+                        newRow("temp_has_fifteen_minutes") = arrDataList(9).Trim
                         ' A repeated MarketID violates the primary key. The exception reaches the
                         ' outer Catch, and the getter then returns a DataTable with no columns at
                         ' all.
@@ -790,16 +790,16 @@ Public Class cls_FlatDB
             Try
                 Dim sbTable As New System.Text.StringBuilder
                 For Each dr As DataRow In Value.Rows
-                    Dim ID As String = dr("MarketID").ToString.Trim
-                    Dim MKName As String = dr("MarketName").ToString.Trim
-                    Dim MKTradeDate As String = dr("LastTradeDate").ToString.Trim
-                    Dim MKMinStart As String = dr("MinuteStart").ToString.Trim
-                    Dim MKMinEnd As String = dr("MinuteEnd").ToString.Trim
-                    Dim abrv As String = dr("MarketAbrv").ToString.Trim
-                    Dim currancy As String = dr("Currancy").ToString.Trim
-                    Dim countrySymbol As String = dr("CountrySymbol").ToString.Trim
-                    Dim GMT As String = dr("GMT").ToString.Trim
-                    Dim DayLight As String = dr("DayLightSaving").ToString.Trim
+                    Dim ID As String = dr("temp_market_id").ToString.Trim
+                    Dim MKName As String = dr("temp_region_name_e").ToString.Trim
+                    Dim MKTradeDate As String = dr("temp_last_daily_update").ToString.Trim
+                    Dim MKMinStart As String = dr("temp_last_one_minute_update").ToString.Trim
+                    Dim MKMinEnd As String = dr("temp_last_fifteen_minutes_update").ToString.Trim
+                    Dim abrv As String = dr("temp_markt_abrv").ToString.Trim
+                    Dim currancy As String = dr("temp_region_name_c").ToString.Trim
+                    Dim countrySymbol As String = dr("temp_item_origin_value").ToString.Trim
+                    Dim GMT As String = dr("temp_has_one_minute").ToString.Trim
+                    Dim DayLight As String = dr("temp_has_fifteen_minutes").ToString.Trim
                     ' Rows with an empty ID are not stored.
                     If ID.Length >= 1 Then
                         sbTable.Append(ID).Append(cls_Globals.COLUMN_SEPERATOR)
@@ -830,33 +830,33 @@ Public Class cls_FlatDB
         Get
             Try
                 Dim dtResult As New DataTable
-                Dim dcID As New DataColumn("CompanyID", GetType(String))
+                Dim dcID As New DataColumn("temp_company_id", GetType(String))
                 dtResult.Columns.Add(dcID)
-                dtResult.Columns.Add(New DataColumn("MarketID", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("CompanyName", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("CompanyAbrv", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("CategoryL1", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("CategoryL2", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("CategoryL3", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("PriceDecimalPoint", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_market_id", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_company_name_e", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_ticker", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_sector_id", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_category_id", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_company_name_c", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_is_index", GetType(String)))
                 dtResult.PrimaryKey = New DataColumn() {dcID}
                 dtResult.AcceptChanges()
 
-                Dim serializeString As String = ReadFile(m_FlatDatabasePath & "\" & MD5("_s_c_"))
+                Dim serializeString As String = ReadFile(m_FlatDatabasePath & "\" & MD5("_s_m_t_c"))
                 Dim arrLines As String() = Split(serializeString, cls_Globals.VERTICAL_BAR_SEPERATOR)
                 For Each line As String In arrLines
                     Dim arrDataList As String() = Split(line, cls_Globals.COLUMN_SEPERATOR)
                     ' Eight fields per row, in the same order the setter below appends them.
                     If arrDataList.Length = 8 Then
                         Dim newRow As DataRow = dtResult.NewRow
-                        newRow("CompanyID") = arrDataList(0).Trim
-                        newRow("MarketID") = arrDataList(1).Trim
-                        newRow("CompanyName") = arrDataList(2).Trim
-                        newRow("CompanyAbrv") = arrDataList(3).Trim
-                        newRow("CategoryL1") = arrDataList(4).Trim
-                        newRow("CategoryL2") = arrDataList(5).Trim
-                        newRow("CategoryL3") = arrDataList(6).Trim
-                        newRow("PriceDecimalPoint") = arrDataList(7).Trim
+                        newRow("temp_company_id") = arrDataList(0).Trim
+                        newRow("temp_market_id") = arrDataList(1).Trim
+                        newRow("temp_company_name_e") = arrDataList(2).Trim
+                        newRow("temp_ticker") = arrDataList(3).Trim
+                        newRow("temp_sector_id") = arrDataList(4).Trim
+                        newRow("temp_category_id") = arrDataList(5).Trim
+                        newRow("temp_company_name_c") = arrDataList(6).Trim
+                        newRow("temp_is_index") = arrDataList(7).Trim
                         dtResult.Rows.Add(newRow)
                     End If
                 Next
@@ -873,14 +873,14 @@ Public Class cls_FlatDB
             Try
                 Dim sbTable As New System.Text.StringBuilder
                 For Each dr As DataRow In Value.Rows
-                    Dim ID As String = dr("CompanyID").ToString.Trim
-                    Dim MKName As String = dr("CompanyName").ToString.Trim
-                    Dim mkID As String = dr("MarketID").ToString.Trim
-                    Dim abrv As String = dr("CompanyAbrv").ToString.Trim
-                    Dim categoryL1 As String = dr("CategoryL1").ToString.Trim
-                    Dim categoryL2 As String = dr("CategoryL2").ToString.Trim
-                    Dim categoryL3 As String = dr("CategoryL3").ToString.Trim
-                    Dim price As String = dr("PriceDecimalPoint").ToString.Trim
+                    Dim ID As String = dr("temp_company_id").ToString.Trim
+                    Dim MKName As String = dr("temp_company_name_e").ToString.Trim
+                    Dim mkID As String = dr("temp_market_id").ToString.Trim
+                    Dim abrv As String = dr("temp_ticker").ToString.Trim
+                    Dim categoryL1 As String = dr("temp_sector_id").ToString.Trim
+                    Dim categoryL2 As String = dr("temp_category_id").ToString.Trim
+                    Dim categoryL3 As String = dr("temp_company_name_c").ToString.Trim
+                    Dim price As String = dr("temp_is_index").ToString.Trim
                     If ID.Length >= 1 Then
                         sbTable.Append(ID).Append(cls_Globals.COLUMN_SEPERATOR)
                         sbTable.Append(mkID).Append(cls_Globals.COLUMN_SEPERATOR)
@@ -909,12 +909,12 @@ Public Class cls_FlatDB
             Try
 
                 Dim dtResult As New DataTable
-                Dim dcID As New DataColumn("CategoryID")
+                Dim dcID As New DataColumn("temp_category_id")
                 dcID.DataType = GetType(String)
                 dtResult.Columns.Add(dcID)
-                dtResult.Columns.Add(New DataColumn("CategoryName", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("CategoryAbrv", GetType(String)))
-                dtResult.Columns.Add(New DataColumn("ParentID", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_category_name_e", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_category_name_c", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_category_name_origin", GetType(String)))
                 dtResult.PrimaryKey = New DataColumn() {dcID}
                 dtResult.AcceptChanges()
                 Dim serializeString As String = ReadFile(m_FlatDatabasePath & "\" & MD5("_s_m_t_c_c"))
@@ -923,10 +923,10 @@ Public Class cls_FlatDB
                     Dim arrDataList As String() = Split(line, cls_Globals.COLUMN_SEPERATOR)
                     If arrDataList.Length = 4 Then
                         Dim newRow As DataRow = dtResult.NewRow
-                        newRow("CategoryID") = arrDataList(0).Trim
-                        newRow("CategoryName") = arrDataList(1).Trim
-                        newRow("CategoryAbrv") = arrDataList(2).Trim
-                        newRow("ParentID") = arrDataList(3).Trim
+                        newRow("temp_category_id") = arrDataList(0).Trim
+                        newRow("temp_category_name_e") = arrDataList(1).Trim
+                        newRow("temp_category_name_c") = arrDataList(2).Trim
+                        newRow("temp_category_name_origin") = arrDataList(3).Trim
                         dtResult.Rows.Add(newRow)
                     End If
                 Next
@@ -944,10 +944,10 @@ Public Class cls_FlatDB
 
                 Dim sbTable As New System.Text.StringBuilder
                 For Each dr As DataRow In Value.Rows
-                    Dim ID As String = dr("CategoryID").ToString.Trim
-                    Dim MKName As String = dr("CategoryName").ToString.Trim
-                    Dim abrv As String = dr("CategoryAbrv").ToString.Trim
-                    Dim ParentID As String = dr("ParentID").ToString.Trim
+                    Dim ID As String = dr("temp_category_id").ToString.Trim
+                    Dim MKName As String = dr("temp_category_name_e").ToString.Trim
+                    Dim abrv As String = dr("temp_category_name_c").ToString.Trim
+                    Dim ParentID As String = dr("temp_category_name_origin").ToString.Trim
                     If ID.Length >= 1 Then
                         sbTable.Append(ID).Append(cls_Globals.COLUMN_SEPERATOR)
                         sbTable.Append(MKName).Append(cls_Globals.COLUMN_SEPERATOR)
@@ -958,7 +958,7 @@ Public Class cls_FlatDB
 
                 Dim strSerializeString As String = sbTable.ToString()
                 If strSerializeString.Trim.Length > 1 Then
-                    WrtieFile(m_FlatDatabasePath & "\" & MD5("_s_m_t_c_c_c"), strSerializeString)
+                    WrtieFile(m_FlatDatabasePath & "\" & MD5("_s_m_t_c_c"), strSerializeString)
                 End If
             Catch ex As Exception
                 cls_Globals.ErrorLog(ex)
@@ -971,17 +971,17 @@ Public Class cls_FlatDB
         Get
             Try
                 Dim dtResult As New DataTable
-                Dim dcDate As New DataColumn("Date", GetType(Double))
-                Dim cpID As New DataColumn("CompanyID", GetType(String))
+                Dim dcDate As New DataColumn("temp_date", GetType(Double))
+                Dim cpID As New DataColumn("temp_company_id", GetType(String))
                 dtResult.Columns.Add(dcDate)
                 dtResult.Columns.Add(cpID)
-                dtResult.Columns.Add(New DataColumn("Open", GetType(Single)))
-                dtResult.Columns.Add(New DataColumn("High", GetType(Single)))
-                dtResult.Columns.Add(New DataColumn("Low", GetType(Single)))
-                dtResult.Columns.Add(New DataColumn("Close", GetType(Single)))
-                dtResult.Columns.Add(New DataColumn("Volume", GetType(Single)))
-                dtResult.Columns.Add(New DataColumn("Amount", GetType(Single)))
-                dtResult.Columns.Add(New DataColumn("SplitRatio", GetType(Single)))
+                dtResult.Columns.Add(New DataColumn("temp_P", GetType(Single)))
+                dtResult.Columns.Add(New DataColumn("temp_O", GetType(Single)))
+                dtResult.Columns.Add(New DataColumn("temp_S", GetType(Single)))
+                dtResult.Columns.Add(New DataColumn("temp_F", GetType(Single)))
+                dtResult.Columns.Add(New DataColumn("temp_L", GetType(Single)))
+                dtResult.Columns.Add(New DataColumn("temp_volume", GetType(Single)))
+                dtResult.Columns.Add(New DataColumn("temp_amount", GetType(Single)))
                 ' Splits are keyed by date and company together. One company can have several
                 ' split dates, and one date can hold splits for several companies.
                 dtResult.PrimaryKey = New DataColumn() {dcDate, cpID}
@@ -995,15 +995,15 @@ Public Class cls_FlatDB
                         ' rest of the table still loads.
                         Try
                             Dim newRow As DataRow = dtResult.NewRow
-                            newRow("Date") = Double.Parse(arrDataList(0).Trim, System.Globalization.CultureInfo.InvariantCulture)
-                            newRow("CompanyID") = arrDataList(1).Trim()
-                            newRow("Open") = Single.Parse(arrDataList(2).Trim, System.Globalization.CultureInfo.InvariantCulture)
-                            newRow("High") = Single.Parse(arrDataList(3).Trim, System.Globalization.CultureInfo.InvariantCulture)
-                            newRow("Low") = Single.Parse(arrDataList(4).Trim, System.Globalization.CultureInfo.InvariantCulture)
-                            newRow("Close") = Single.Parse(arrDataList(5).Trim, System.Globalization.CultureInfo.InvariantCulture)
-                            newRow("Volume") = Single.Parse(arrDataList(6).Trim, System.Globalization.CultureInfo.InvariantCulture)
-                            newRow("Amount") = Single.Parse(arrDataList(7).Trim, System.Globalization.CultureInfo.InvariantCulture)
-                            newRow("SplitRatio") = Single.Parse(arrDataList(8).Trim, System.Globalization.CultureInfo.InvariantCulture)
+                            newRow("temp_date") = Double.Parse(arrDataList(0).Trim, System.Globalization.CultureInfo.InvariantCulture)
+                            newRow("temp_company_id") = arrDataList(1).Trim()
+                            newRow("temp_P") = Single.Parse(arrDataList(2).Trim, System.Globalization.CultureInfo.InvariantCulture)
+                            newRow("temp_O") = Single.Parse(arrDataList(3).Trim, System.Globalization.CultureInfo.InvariantCulture)
+                            newRow("temp_S") = Single.Parse(arrDataList(4).Trim, System.Globalization.CultureInfo.InvariantCulture)
+                            newRow("temp_F") = Single.Parse(arrDataList(5).Trim, System.Globalization.CultureInfo.InvariantCulture)
+                            newRow("temp_L") = Single.Parse(arrDataList(6).Trim, System.Globalization.CultureInfo.InvariantCulture)
+                            newRow("temp_volume") = Single.Parse(arrDataList(7).Trim, System.Globalization.CultureInfo.InvariantCulture)
+                            newRow("temp_amount") = Single.Parse(arrDataList(8).Trim, System.Globalization.CultureInfo.InvariantCulture)
                             dtResult.Rows.Add(newRow)
                         Catch
                         End Try
@@ -1021,15 +1021,15 @@ Public Class cls_FlatDB
             Try
                 Dim sbTable As New System.Text.StringBuilder
                 For Each dr As DataRow In Value.Rows
-                    Dim splitDate As String = dr("Date").ToString.Trim
-                    Dim cpID As String = dr("CompanyID").ToString.Trim
-                    Dim open As String = dr("Open").ToString.Trim
-                    Dim high As String = dr("High").ToString.Trim
-                    Dim low As String = dr("Low").ToString.Trim
-                    Dim close As String = dr("Close").ToString.Trim
-                    Dim volume As String = dr("Volume").ToString.Trim
-                    Dim amount As String = dr("Amount").ToString.Trim
-                    Dim splitRatio As String = dr("SplitRatio").ToString.Trim
+                    Dim splitDate As String = dr("temp_date").ToString.Trim
+                    Dim cpID As String = dr("temp_company_id").ToString.Trim
+                    Dim open As String = dr("temp_P").ToString.Trim
+                    Dim high As String = dr("temp_O").ToString.Trim
+                    Dim low As String = dr("temp_S").ToString.Trim
+                    Dim close As String = dr("temp_F").ToString.Trim
+                    Dim volume As String = dr("temp_L").ToString.Trim
+                    Dim amount As String = dr("temp_volume").ToString.Trim
+                    Dim splitRatio As String = dr("temp_amount").ToString.Trim
                     If splitDate.Length >= 1 Then
                         sbTable.Append(splitDate).Append(cls_Globals.COLUMN_SEPERATOR)
                         sbTable.Append(cpID).Append(cls_Globals.COLUMN_SEPERATOR)
@@ -1057,10 +1057,10 @@ Public Class cls_FlatDB
         Get
             Try
                 Dim dtResult As New DataTable
-                Dim dcID As New DataColumn("ListID")
+                Dim dcID As New DataColumn("temp_watchlist_id")
                 dcID.DataType = GetType(String)
                 dtResult.Columns.Add(dcID)
-                dtResult.Columns.Add(New DataColumn("ListName", GetType(String)))
+                dtResult.Columns.Add(New DataColumn("temp_watchlist_name", GetType(String)))
                 dtResult.PrimaryKey = New DataColumn() {dcID}
                 dtResult.AcceptChanges()
                 Dim serializeString As String = ReadFile(m_FlatDatabasePath & "\" & MD5("_w_ch_"))
@@ -1069,8 +1069,8 @@ Public Class cls_FlatDB
                     Dim arrDataList As String() = Split(line, cls_Globals.COLUMN_SEPERATOR)
                     If arrDataList.Length = 2 Then
                         Dim newRow As DataRow = dtResult.NewRow
-                        newRow("ListID") = arrDataList(0).Trim
-                        newRow("ListName") = arrDataList(1).Trim
+                        newRow("temp_watchlist_id") = arrDataList(0).Trim
+                        newRow("temp_watchlist_name") = arrDataList(1).Trim
                         dtResult.Rows.Add(newRow)
                     End If
                 Next
@@ -1086,8 +1086,8 @@ Public Class cls_FlatDB
             Try
                 Dim sbTable As New System.Text.StringBuilder
                 For Each dr As DataRow In Value.Rows
-                    Dim listID As String = dr("ListID").ToString.Trim
-                    Dim listName As String = dr("ListName").ToString.Trim
+                    Dim listID As String = dr("temp_watchlist_id").ToString.Trim
+                    Dim listName As String = dr("temp_watchlist_name").ToString.Trim
                     If listID.Length >= 1 Then
                         sbTable.Append(listID).Append(cls_Globals.COLUMN_SEPERATOR)
                         sbTable.Append(listName).Append(cls_Globals.COLUMN_VERTICAL_BAR_SEPERATOR)
@@ -1108,11 +1108,11 @@ Public Class cls_FlatDB
         Get
             Try
                 Dim dtResult As New DataTable
-                Dim dcListID As New DataColumn("ListID", GetType(String))
-                Dim dcCompany As New DataColumn("CompanyID", GetType(String))
+                Dim dcListID As New DataColumn("temp_watchlist_id", GetType(String))
+                Dim dcCompany As New DataColumn("temp_item_id", GetType(String))
                 dtResult.Columns.Add(dcListID)
                 dtResult.Columns.Add(dcCompany)
-                dtResult.Columns.Add(New DataColumn("Index", GetType(Integer)))
+                dtResult.Columns.Add(New DataColumn("temp_item_order", GetType(Integer)))
                 ' Key is list plus company, so a company appears at most once per list. Bad or
                 ' duplicate rows are skipped one by one by the inner Try.
                 dtResult.PrimaryKey = New DataColumn() {dcListID, dcCompany}
@@ -1124,9 +1124,9 @@ Public Class cls_FlatDB
                     If arrDataList.Length = 3 Then
                         Try
                             Dim newRow As DataRow = dtResult.NewRow
-                            newRow("ListID") = arrDataList(0).Trim
-                            newRow("CompanyID") = arrDataList(1).Trim
-                            newRow("Index") = CInt(arrDataList(2).Trim)
+                            newRow("temp_watchlist_id") = arrDataList(0).Trim
+                            newRow("temp_item_id") = arrDataList(1).Trim
+                            newRow("temp_item_order") = CInt(arrDataList(2).Trim)
                             dtResult.Rows.Add(newRow)
                         Catch
                         End Try
@@ -1144,9 +1144,9 @@ Public Class cls_FlatDB
             Try
                 Dim sbTable As New System.Text.StringBuilder
                 For Each dr As DataRow In Value.Rows
-                    Dim listID As String = dr("ListID").ToString.Trim
-                    Dim company As String = dr("CompanyID").ToString.Trim
-                    Dim index As String = dr("Index").ToString.Trim
+                    Dim listID As String = dr("temp_watchlist_id").ToString.Trim
+                    Dim company As String = dr("temp_item_id").ToString.Trim
+                    Dim index As String = dr("temp_item_order").ToString.Trim
                     If listID.Length >= 1 Then
                         sbTable.Append(listID).Append(cls_Globals.COLUMN_SEPERATOR)
                         sbTable.Append(company).Append(cls_Globals.COLUMN_SEPERATOR)
@@ -1169,12 +1169,12 @@ Public Class cls_FlatDB
         Get
             Try
                 Dim dtAnnouncementIndex As New DataTable
-                Dim dcAnnouncementID As New DataColumn("AnnouncementID", GetType(String))
+                Dim dcAnnouncementID As New DataColumn("temp_market_announcement_id", GetType(String))
                 dtAnnouncementIndex.Columns.Add(dcAnnouncementID)
-                dtAnnouncementIndex.Columns.Add(New DataColumn("Date", GetType(Double)))
-                dtAnnouncementIndex.Columns.Add(New DataColumn("Title", GetType(String)))
-                dtAnnouncementIndex.Columns.Add(New DataColumn("AttachName", GetType(String)))
-                dtAnnouncementIndex.Columns.Add(New DataColumn("IsNew", GetType(String)))
+                dtAnnouncementIndex.Columns.Add(New DataColumn("temp_ann_index_date", GetType(Double)))
+                dtAnnouncementIndex.Columns.Add(New DataColumn("temp_ticker", GetType(String)))
+                dtAnnouncementIndex.Columns.Add(New DataColumn("temp_market_abbr", GetType(String)))
+                dtAnnouncementIndex.Columns.Add(New DataColumn("temp_source", GetType(String)))
                 dtAnnouncementIndex.PrimaryKey = New DataColumn() {dcAnnouncementID}
                 dtAnnouncementIndex.AcceptChanges()
                 Dim serializeString As String = ReadFile(m_FlatDatabasePath & "\" & MD5("_s_Ann_c_d") & "\" & MD5("_s_Ann_idx"))
@@ -1183,13 +1183,13 @@ Public Class cls_FlatDB
                     Dim arrDataList As String() = Split(line, cls_Globals.COLUMN_SEPERATOR)
                     If arrDataList.Length = 5 Then
                         Dim newRow As DataRow = dtAnnouncementIndex.NewRow
-                        newRow("AnnouncementID") = arrDataList(0).Trim
+                        newRow("temp_market_announcement_id") = arrDataList(0).Trim
                         ' The text is converted to Double by the column type. A value that does
                         ' not convert aborts the whole read through the outer Catch.
-                        newRow("Date") = arrDataList(1).Trim
-                        newRow("Title") = arrDataList(2).Trim
-                        newRow("AttachName") = arrDataList(3).Trim
-                        newRow("IsNew") = arrDataList(4).Trim
+                        newRow("temp_ann_index_date") = arrDataList(1).Trim
+                        newRow("temp_ticker") = arrDataList(2).Trim
+                        newRow("temp_market_abbr") = arrDataList(3).Trim
+                        newRow("temp_source") = arrDataList(4).Trim
                         dtAnnouncementIndex.Rows.Add(newRow)
                     End If
                 Next
@@ -1205,11 +1205,11 @@ Public Class cls_FlatDB
             Try
                 Dim sbTable As New System.Text.StringBuilder
                 For Each dr As DataRow In Value.Rows
-                    Dim announcementID As String = dr("AnnouncementID").ToString.Trim
-                    Dim idate As String = dr("Date").ToString.Trim
-                    Dim title As String = dr("Title").ToString.Trim
-                    Dim attachName As String = dr("AttachName").ToString.Trim
-                    Dim isNew As String = dr("IsNew").ToString.Trim
+                    Dim announcementID As String = dr("temp_market_announcement_id").ToString.Trim
+                    Dim idate As String = dr("temp_ann_index_date").ToString.Trim
+                    Dim title As String = dr("temp_ticker").ToString.Trim
+                    Dim attachName As String = dr("temp_market_abbr").ToString.Trim
+                    Dim isNew As String = dr("temp_source").ToString.Trim
                     If announcementID.Length >= 1 Then
                         sbTable.Append(announcementID).Append(cls_Globals.COLUMN_SEPERATOR)
                         sbTable.Append(idate).Append(cls_Globals.COLUMN_SEPERATOR)

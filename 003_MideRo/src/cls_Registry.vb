@@ -7,9 +7,9 @@ Public Class cls_Registry
 
 
     Public Sub New()
-        m_ReadRegistryPath = "Software\VB and VBA Program Settings"
+        m_ReadRegistryPath = "HKEY_CURRENT_USER\Software\VB and VBA Program Settings"
         m_WriteRegistryPath = "Software\VB and VBA Program Settings"
-        m_ReadLiveRegistryPath = "Software\VB and VBA Program Settings\Live"
+        m_ReadLiveRegistryPath = "HKEY_CURRENT_USER\Software\VB and VBA Program Settings\Live"
         ' create the registry entry if it doesn't exist
         Try
             Dim regKey As Microsoft.Win32.RegistryKey
@@ -81,14 +81,14 @@ Public Class cls_Registry
                 defaultPageString = ProgramData.templates.default_page_ar
             End If
 
-            If System.IO.File.Exists(cls_Globals.pathTickerChart & "default_page_new.txt") Then
-                Return System.IO.File.ReadAllText(cls_Globals.pathTickerChart & "default_page_new.txt")
+            If System.IO.File.Exists(cls_Globals.pathTickerChart & "\DefaultPage\default_page.txt") Then
+                Return System.IO.File.ReadAllText(cls_Globals.pathTickerChart & "\DefaultPage\default_page.txt")
             End If
 
             Return defaultPageString
         End Get
         Set(value As String)
-            Dim folder = cls_Globals.pathTickerChart & "DefaultPage"
+            Dim folder = cls_Globals.pathTickerChart & "\DefaultPage"
 
             If Not System.IO.Directory.Exists(folder) Then
                 System.IO.Directory.CreateDirectory(folder)
@@ -192,7 +192,7 @@ Public Class cls_Registry
     End Property
     Public Property AutomaticUpdateInterval As [String]
         Get
-            Return ReadRegistry("AutomaticUpdateInterval", "0")
+            Return ReadRegistry("AutomaticUpdateInterval", "10")
         End Get
         Set(value As [String])
 

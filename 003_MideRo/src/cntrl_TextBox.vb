@@ -6,7 +6,7 @@
 Public Class cntrl_TextBox
     Inherits ToolStripControlHost
 
-    Public WithEvents AutocompleteMenu1 As New SuggestionMenu
+    Public WithEvents AutocompleteMenu1 As New AutocompleteMenuNS.AutocompleteMenu
 
     Public Event AutoCompleteSelectSuggestion(ByVal symbol As String)
 
@@ -35,21 +35,4 @@ Public Class cntrl_TextBox
     Private Sub AutocompleteMenu1_Selected(ByVal sender As Object, ByVal e As AutocompleteMenuNS.SelectedEventArgs) Handles AutocompleteMenu1.Selected
         RaiseEvent AutoCompleteSelectSuggestion(e.Item.Text)
     End Sub
-
-    ''' <summary>The suggestion menu, whose list can also be read back (tspGo_Click walks it).</summary>
-    Public Class SuggestionMenu
-        Inherits AutocompleteMenuNS.AutocompleteMenu
-
-        Private m_Items As String() = {}
-
-        Public Shadows Property Items() As String()
-            Get
-                Return m_Items
-            End Get
-            Set(ByVal value As String())
-                m_Items = value
-                MyBase.Items = value
-            End Set
-        End Property
-    End Class
 End Class

@@ -322,7 +322,7 @@ Partial Public Class frm_Main
     Return val
   End Function
 
-  Private Sub frm_Main_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+  Private Sub frm_Main_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
     Try
       ' Any key release clears the Ctrl flag, not just Ctrl itself.
       isCtrlDown = False

@@ -80,7 +80,7 @@ Partial Public Class frm_Main
 
             ' With several selected rows, the last one wins.
             For Each row As iGRow In IGrid1.SelectedRows
-                currCompanyID = row.Cells("CompanyID").Value
+                currCompanyID = row.Cells("ID").Value
             Next
 
             ' Captured before the selection is cleared below, so LoadChart still receives the
@@ -517,7 +517,7 @@ Partial Public Class frm_Main
 
     End Sub
 
-    Private Sub frm_Main_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub frm_Main_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         If IGrid1.Focused Then
             Exit Sub
@@ -538,7 +538,7 @@ Partial Public Class frm_Main
 
     End Sub
 
-    Private Sub frm_Main_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub frm_Main_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
 
     End Sub
 End Class

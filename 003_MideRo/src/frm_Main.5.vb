@@ -14,7 +14,7 @@ Imports TD.SandDock
 Partial Public Class frm_Main
     Inherits System.Windows.Forms.Form
 
-    Private Sub frm_Main_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frm_Main_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Try
             If cls_Globals.ServerLogger Is Nothing Then
                 cls_Globals.ServerLogger = ServerLogger.Instance
@@ -484,7 +484,7 @@ Partial Public Class frm_Main
     ''' Order matters: drawings, grid layouts, page and registry are saved before the mutex is
     ''' released and the process exits.
     ''' </summary>
-    Private Sub frm_Main_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frm_Main_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             Try
                 Dim m_ChartCtrl As frm_Chart

@@ -40,11 +40,11 @@ Partial Class frm_Main
             ' The split marker is removed from the layout text so it can never appear inside a
             ' section. LoadPage finds sections by their own begin and end tags, not by this
             ' marker.
-            SettingStr.Append(FormSplitChar + Replace(ChartDockManager1.GetLayout(), "@!!Form!!@", "") + FormSplitChar)
+            SettingStr.Append("dockmanagerwatchlist:" + Replace(ChartDockManager1.GetLayout(), "@!!Form!!@", "") + "dockmanagerend")
 
-            SettingStr.Append(FormSplitChar + Replace(dockManagerWatchList.GetLayout(), "@!!Form!!@", "") + FormSplitChar)
+            SettingStr.Append("Watchlist_layout_begins:" + Replace(dockManagerWatchList.GetLayout(), "@!!Form!!@", "") + "Watchlist_layout_end")
 
-            SettingStr.Append(FormSplitChar + Replace(dockManagerIndicator.GetLayout(), "@!!Form!!@", "") + FormSplitChar)
+            SettingStr.Append("Indicator_layout_begins:" + Replace(dockManagerIndicator.GetLayout(), "@!!Form!!@", "") + "Indicator_layout_end")
             KPOprop = Nothing
             For Each frmObj In ChartDockManager1.GetDockControls()
                 KPOprop = New cls_ChartProperties()
@@ -53,7 +53,7 @@ Partial Class frm_Main
                 If frmObj.Controls.Count > 0 Then
                     KPOprop = (CType(frmObj.Controls(0), frm_Chart).Properties)
                 End If
-                SettingStr.Append(KPOprop.ToString())
+                SettingStr.Append("Form_properties_begin:@!!!@" & TickerChartConstants.FORM_NAME & "@!:!@" & TickerChartConstants.FORM_CHART & "@!!!@" & KPOprop.ToString() & "end of form")
             Next
             ' The registry is written only if every step above succeeded. A failure leaves the
             ' previously saved page in place.
@@ -365,9 +365,9 @@ Partial Class frm_Main
             Dim formWatchList As New frm_WatchList("New Watchlist")
             If formWatchList.ShowDialog(Me) = DialogResult.OK Then
                 FillMarketsAndWatchLists()
-                ' The stored selection is the "WatchList-" prefix followed by the ID. The list is
+                ' The stored selection is the "WL:" prefix followed by the ID. The list is
                 ' refilled first so that the new item exists when SelectedValue is set.
-                RegistryManger.SelectedWatchList = "WatchList-" + formWatchList.CurrentWatchlistID
+                RegistryManger.SelectedWatchList = "WL:" + formWatchList.CurrentWatchlistID
                 Me.cmboMarkets.SelectedValue = RegistryManger.SelectedWatchList
             End If
         Catch ex As Exception

@@ -208,7 +208,7 @@ Partial Public Class frm_Main
 
         Try
 
-            Dim companyId As Integer = IGrid1.Rows(Grid1RowIndex).Cells("Company_id").Value
+            Dim companyId As Integer = IGrid1.Rows(Grid1RowIndex).Cells("ID").Value
             TMSI_CompanyName.Text = cls_Globals.DB_Manager.CompanyName(companyId)
             Me.CMS_WatchList.Width = TMSI_CompanyName.Bounds.Width
 
@@ -230,7 +230,7 @@ Partial Public Class frm_Main
     End Sub
     Private Sub TSMI_Open_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TSMI_Open.Click
         Try
-            Dim CompID As Integer = IGrid1.CurRow.Cells("Company_id").Value
+            Dim CompID As Integer = IGrid1.CurRow.Cells("ID").Value
             LoadChart("OPEN", True, -1, -1)
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
@@ -314,19 +314,19 @@ Partial Public Class frm_Main
 
             For Each Item As DataRow In cls_Globals.DB_Manager.MarketTable.Rows
                 newrow = CompanyBinding.NewRow
-                newrow(0) = Item("IndexCode").ToString
+                newrow(0) = Item("temp_market_id").ToString
                 If cls_Globals.language = "Greek" Then
-                    newrow(1) = Item("MarketName").ToString
+                    newrow(1) = Item("temp_region_name_c").ToString
                 Else
-                    newrow(1) = Item("MarketNameEn").ToString
+                    newrow(1) = Item("temp_region_name_e").ToString
                 End If
                 CompanyBinding.Rows.Add(newrow)
             Next
             For Each Item As DataRow In marketsnWatchManager.Rows
                 newrow = CompanyBinding.NewRow
                 ' The prefix keeps watch list IDs apart from market index codes in the same combo.
-                newrow(0) = "WL:" & Item("List_id").ToString
-                newrow(1) = Item("List_name").ToString
+                newrow(0) = "WL:" & Item("temp_watchlist_id").ToString
+                newrow(1) = Item("temp_watchlist_name").ToString
                 CompanyBinding.Rows.Add(newrow)
             Next
 
@@ -356,9 +356,9 @@ Partial Public Class frm_Main
 
 
             Dim view As DataView = New DataView(dt)
-            ' Rows are loaded in ShortName order, and this is the order restored when a column's
+            ' Rows are loaded in company name order, and this is the order restored when a column's
             ' sort goes back to None.
-            view.Sort = "ShortName ASC"
+            view.Sort = "CompanyName ASC"
 
             '################## IGRID #######################
             If dt.Rows.Count = 0 Then
@@ -371,40 +371,36 @@ Partial Public Class frm_Main
                 Dim count As Integer = 0
                 For Each item As System.Data.DataRowView In view
 
-                    If IsDBNull(item("Description")) Then
-                        IGrid1.Rows(count).Cells("ShortName").Value = ""
+                    If IsDBNull(item("CompanyName")) Then
+                        IGrid1.Rows(count).Cells("Quotes").Value = ""
                     Else
-                        IGrid1.Rows(count).Cells("ShortName").Value = item("Description")
+                        IGrid1.Rows(count).Cells("Quotes").Value = item("CompanyName")
                     End If
 
-                    If IsDBNull(item("LastExchangeDisplay")) Then
-                        IGrid1.Rows(count).Cells("ExchangeStatusMini").Value = ""
+                    If IsDBNull(item("MarketAbrv")) Then
+                        IGrid1.Rows(count).Cells("Market").Value = ""
                     Else
-                        IGrid1.Rows(count).Cells("ExchangeStatusMini").Value = item("LastExchangeDisplay")
+                        IGrid1.Rows(count).Cells("Market").Value = item("MarketAbrv")
                     End If
 
-                    If IsDBNull(item("LastPeriodPrice")) Then
-                        IGrid1.Rows(count).Cells("LastPrice").Value = ""
+                    If IsDBNull(item("CompanySymbol")) Then
+                        IGrid1.Rows(count).Cells("Symbol").Value = ""
                     Else
-                        IGrid1.Rows(count).Cells("LastPrice").Value = item("LastPeriodPrice")
+                        IGrid1.Rows(count).Cells("Symbol").Value = item("CompanySymbol")
                     End If
 
 
-                    If Not IsDBNull(item("Previous_Day_Trend")) AndAlso item("Previous_Day_Trend") Then
-                        IGrid1.Rows(count).Cells("LastDayTrend").Value = "p"
+                    If Not IsDBNull(item("IsIndex")) AndAlso item("IsIndex") Then
                         IGrid1.Rows(count).Font = m_BodyBoldFont
-                    Else
-                        IGrid1.Rows(count).Cells("LastDayTrend").Value = ""
                     End If
 
-                    If IsDBNull(item("yesterday_close")) Then
-                        IGrid1.Rows(count).Cells("Yesterdays_Close").Value = ""
+                    If IsDBNull(item("CompanyID")) Then
+                        IGrid1.Rows(count).Cells("ID").Value = ""
                     Else
-                        IGrid1.Rows(count).Cells("Yesterdays_Close").Value = item("yesterday_close")
-                        ' The row key is the company ID, and it is set only when yesterday_close
-                        ' is present. Rows without a close have no key, so the tab sync cannot
-                        ' find and select them.
-                        IGrid1.Rows(count).Key = item("Company_id")
+                        IGrid1.Rows(count).Cells("ID").Value = item("CompanyID")
+                        ' The row key is the company ID, set only when the ID is present. Rows
+                        ' without one have no key, so the tab sync cannot find and select them.
+                        IGrid1.Rows(count).Key = item("CompanyID")
                     End If
                     count += 1
                     If count = dt.Rows.Count Then

@@ -1,7 +1,7 @@
 // Stand-in for AutocompleteMenuNS (the AutocompleteMenu library, which the NuGet registry does not serve
-// under that name). The members the chart control's text box item calls: while the user types in the
-// target control, the items whose text contains the typed fragment drop down under it; a click, or
-// Up/Down and Enter, picks one and raises Selected.
+// under that name). The members the chart control's text box item and MideRo's search box call: while
+// the user types in the target control, the items whose text contains the typed fragment drop down under
+// it; a click, or Up/Down and Enter, picks one and raises Selected.
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -67,6 +67,7 @@ namespace AutocompleteMenuNS
 
         public IEnumerable<string> Items
         {
+            get { return items.ConvertAll(i => i.Text); }
             set
             {
                 items.Clear();
