@@ -363,7 +363,8 @@ Partial Public Class TickerChartChartControl
       Return ChartWinControl1.ShowCrossCursor
     End Get
     Set(ByVal value As Boolean)
-      ChartWinControl1.ShowCrossCursor = value
+      ' The designer sets this on an unbuilt control too (wrong password): then there is nothing to set.
+      If ChartWinControl1 IsNot Nothing Then ChartWinControl1.ShowCrossCursor = value
     End Set
   End Property
 
