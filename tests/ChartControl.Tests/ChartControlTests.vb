@@ -64,11 +64,16 @@ Public Class ChartControlTests
         Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
     End Function
 
-    ''' <summary>A private field or Friend property of a form.</summary>
+    ''' <summary>A private field (of the type or a base) or Friend property of a form.</summary>
     Private Shared Function Member(ByVal target As Object, ByVal name As String) As Object
         Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
         Dim p As PropertyInfo = target.GetType().GetProperty(name, flags)
-        Return If(p IsNot Nothing, p.GetValue(target, Nothing), target.GetType().GetField(name, flags).GetValue(target))
+        If p IsNot Nothing Then Return p.GetValue(target, Nothing)
+        Dim type As Type = target.GetType()
+        While type.GetField(name, flags) Is Nothing
+            type = type.BaseType
+        End While
+        Return type.GetField(name, flags).GetValue(target)
     End Function
 
     ''' <summary>Open, high, low, close and volume of a bar: rising on even bars, falling on odd ones.</summary>
@@ -233,7 +238,7 @@ Public Class ChartControlTests
     Private Shared Sub WithDialog(Of T As Form)(ByVal act As Action, ByVal answer As Action(Of T))
         Dim idle As EventHandler = Nothing
         idle = Sub(s, e)
-                   Dim shown As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                   Dim shown As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso f.Modal)
                    If shown Is Nothing Then Return
                    RemoveHandler Application.Idle, idle
                    answer(shown)
@@ -415,27 +420,40 @@ Public Class ChartControlTests
         Return New ObjectPoint(chart.Chart.DataProvider("DATE")(chart.Chart.GetHitInfo(p.X, p.Y).CursorPos), chart.Chart.MainArea.AxisY.GetValueFromY(p.Y))
     End Function
 
-    ''' <summary>The drawings toolbar in the control's form, picking the tool of a drawing type and init method.</summary>
-    Private Shared Function NewToolbar(ByVal control As TickerChartChartControl) As Action(Of Type, String)
+    ''' <summary>The drawings toolbar in the control's form.</summary>
+    Private Shared Function NewToolbar(ByVal control As TickerChartChartControl) As DrawingsQuickAccessToolBar
         Dim toolbar As New DrawingsQuickAccessToolBar
         control.ParentForm.Controls.Add(toolbar)
         toolbar.InitDrawings()
         toolbar.CurrentActiveChart = control
-        Dim tools As Dictionary(Of ToolStripItem, ObjectInit) = Member(toolbar, "objects")
-        Return Sub(type, init) tools.First(Function(t) t.Value.BaseType Is type AndAlso t.Value.InitMethod = init).Key.PerformClick()
+        Return toolbar
     End Function
+
+    ''' <summary>Picks the toolbar's tool of a drawing type and init method and clicks its points on the chart.</summary>
+    Private Shared Sub Draw(ByVal toolbar As DrawingsQuickAccessToolBar, ByVal type As Type, ByVal init As String, ByVal ParamArray points() As Point)
+        Dim tools As Dictionary(Of ToolStripItem, ObjectInit) = Member(toolbar, "objects")
+        tools.First(Function(t) t.Value.BaseType Is type AndAlso t.Value.InitMethod = init).Key.PerformClick()
+        For Each p As Point In points
+            Click(toolbar.CurrentActiveChart.Chart, p)
+        Next
+    End Sub
+
+    ''' <summary>Answers a file dialog as the user does: types the file's name and presses Open or Save.</summary>
+    Private Shared Sub ChooseFile(ByVal form As Form, ByVal path As String)
+        Dim dialog As Object = Member(form, "owner")
+        CType(Member(dialog, "fileNameComboBox"), ComboBox).Text = path
+        CType(Member(dialog, "openSaveButton"), Button).PerformClick()
+    End Sub
 
     <Fact>
     Public Sub DrawingsToolbarMakesDrawingsByMouseAndTheEditorsChangeThem()
         Dim control As TickerChartChartControl = NewBoundControl(New DataSource)
         Dim chart As ChartWinControl = control.Chart, main As FormulaArea = chart.Chart.MainArea
         Dim before As Long = LogLength()
-        Dim pick As Action(Of Type, String) = NewToolbar(control)
+        Dim toolbar As DrawingsQuickAccessToolBar = NewToolbar(control)
         ' A segment: pressed and released at a, clicked at b.
         Dim a As New Point(main.Rect.Left + 300, main.Rect.Top + 50), b As New Point(main.Rect.Left + 500, main.Rect.Top + 150)
-        pick(GetType(LineObject), "")
-        Click(chart, a)
-        Click(chart, b)
+        Draw(toolbar, GetType(LineObject), "", a, b)
         Dim line As BaseObject = control.ObjectManager.Objects.Single()
         Assert.Equal({PointAt(chart, a), PointAt(chart, b)}.Select(Function(p) p.X & " " & p.Y), line.ControlPoints.Select(Function(p) p.X & " " & p.Y))
         ' The quick editor it opens: green, 3 wide; then its properties dialog: orange.
@@ -453,8 +471,7 @@ Public Class ChartControlTests
         Assert.Equal(Color.Orange.ToArgb(), line.LinePen.Color.ToArgb())
         ' A text area: one click, its text set in its dialog.
         Dim c As New Point(main.Rect.Left + 200, main.Rect.Top + 200)
-        pick(GetType(TextAreaObject), "InitText")
-        Click(chart, c)
+        Draw(toolbar, GetType(TextAreaObject), "InitText", c)
         Dim text As TextAreaObject = control.ObjectManager.Objects(1)
         Assert.Equal({PointAt(chart, c)}, text.ControlPoints)
         WithDialog(Of frm_TextObjectProperties)(AddressOf control.ShowTechnicalDrawingsPropertiesWindow,
@@ -463,6 +480,52 @@ Public Class ChartControlTests
                                                     Press(f, "btnOk")
                                                 End Sub)
         Assert.Equal("Note", text.Text)
+        Assert.Equal("", LoggedSince(before))
+    End Sub
+
+    <Fact>
+    Public Sub DrawingsAreClonedHiddenErasedExportedAndKeptPerSymbol()
+        Dim control As TickerChartChartControl = NewBoundControl(New DataSource)
+        Dim chart As ChartWinControl = control.Chart, main As FormulaArea = chart.Chart.MainArea, drawings = control.ObjectManager.Objects
+        Dim before As Long = LogLength()
+        Dim toolbar As DrawingsQuickAccessToolBar = NewToolbar(control)
+        Dim a As New Point(main.Rect.Left + 300, main.Rect.Top + 50), b As New Point(main.Rect.Left + 500, main.Rect.Top + 150)
+        Draw(toolbar, GetType(LineObject), "", a, b)
+        Draw(toolbar, GetType(RectangleObject), "Empty", New Point(a.X, b.Y), New Point(b.X, b.Y + 60))
+        Dim line As BaseObject = drawings(0), rectangle As BaseObject = drawings(1)
+        ' The selected rectangle cloned 20 pixels lower; the clone hidden and shown, then all hidden and shown.
+        control.TechnicalDrawing_Clone()
+        Dim clone As BaseObject = drawings(2)
+        Assert.Equal(rectangle.ToPointF(rectangle.ControlPoints(1)).Y + 20, clone.ToPointF(clone.ControlPoints(1)).Y, 0)
+        control.SelectedDrawing = clone
+        control.TechnicalDrawingsHideSelected()
+        Assert.Equal({line, rectangle}, drawings)
+        control.ShowHideDrawings()
+        Assert.Equal(3, drawings.Count)
+        control.ShowHideDrawings()
+        Assert.Empty(drawings)
+        control.ShowHideDrawings()
+        ' The eraser takes the line clicked on.
+        toolbar.EraseOnClick = True
+        Click(chart, New Point((a.X + b.X) \ 2, (a.Y + b.Y) \ 2))
+        Assert.Equal({rectangle, clone}, drawings)
+        ' Another symbol shows none of them; back on this one they come again.
+        ShowSymbol(control, "OTH.MKT")
+        Assert.Empty(drawings)
+        ShowSymbol(control, "TST.MKT")
+        Assert.Equal({rectangle.ControlPoints(0), clone.ControlPoints(0)}, drawings.Select(Function(d) d.ControlPoints(0)))
+        ' Exported to a .tcd file, all deleted, imported again; then this symbol's deleted.
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "ChartControlTests.tcd")
+        IO.File.Delete(file)
+        WithDialog(Of Form)(AddressOf control.ExportTechnicalDrawings, Sub(f) ChooseFile(f, file))
+        control.DeleteAllCompaniesTechnicalDrawings()
+        Assert.Equal(0, control.TechnicalDrawingsCount())
+        WithDialog(Of Form)(AddressOf control.ImportTechnicalDrawings, Sub(f) ChooseFile(f, file))
+        Assert.Equal(2, drawings.Count)
+        control.DeleteThisCompanyTechnicalDrawings()
+        ShowSymbol(control, "OTH.MKT")
+        ShowSymbol(control, "TST.MKT")
+        Assert.Empty(drawings)
         Assert.Equal("", LoggedSince(before))
     End Sub
 
