@@ -453,10 +453,10 @@ Partial Public Class TickerChartChartControl
                     ' NaN values are skipped, and values are rounded to 3 decimals.
                     If formula.Name Is Nothing Then
                         If (Not (formula.Data(myHitInfo.CursorPos).ToString.Equals("NaN"))) Then
-                            ' Dictionary.Add throws on a duplicate label. That exception is
-                            ' caught below, so the whole tooltip becomes Nothing.
-                            buyAndSellToolTipData.Add(formula.ParentFormula.DisplayName, _
-                                                     cls_Globals.convertDoubleData(Math.Round(formula.Data(myHitInfo.CursorPos), 3)))
+                            ' Several unnamed lines of one formula (its level lines) share that
+                            ' label; the last one's value stands.
+                            buyAndSellToolTipData(formula.ParentFormula.DisplayName) = _
+                                                     cls_Globals.convertDoubleData(Math.Round(formula.Data(myHitInfo.CursorPos), 3))
                         End If
                     Else
                         If (Not (formula.Data(myHitInfo.CursorPos).ToString.Equals("NaN"))) Then

@@ -4,8 +4,9 @@
 // AfterApplySkin and AfterBindData; StartTime/EndTime, ScaleChart and MoveChartXBars set the visible window
 // and raise ViewChanged. A paint draws the chart, the drawings of the first ObjectManager made for it, the
 // cross cursor, then raises NativePaint. A click selects the area and series under it; a splitter between
-// two areas can be dragged. Settings the engine only shows (statistics, top line, labels) are held, and so
-// is the path PluginManager is given for the maker's plug-in, which there is not.
+// two areas can be dragged; in the Rectangle zoom mode a drag across bars shows those bars. Settings the
+// engine only shows (statistics, top line, labels) are held, and so is the path PluginManager is given for
+// the maker's plug-in, which there is not.
 using System;
 using System.Drawing;
 using System.Globalization;
@@ -50,7 +51,7 @@ namespace RalreVel.TickerForm
         string defaultFormulas, areaPercent;
         DateTime startTime, endTime;
         ViewChangedArgs lastView;
-        Point? mouse;
+        Point? mouse, zoomFrom;
         int splitter = -1;
 
         public ChartWinControl()
@@ -306,6 +307,9 @@ namespace RalreVel.TickerForm
             Chart.Paint(g, ClientRectangle);
             if (Chart.GetTotalBars() > 0 && drawings && ObjectManager != null)
                 ObjectManager.Paint(g);
+            if (zoomFrom != null && mouse != null)
+                using (var zoom = new SolidBrush(MouseZoomBackColor))
+                    g.FillRectangle(zoom, Math.Min(zoomFrom.Value.X, mouse.Value.X), 0, Math.Abs(mouse.Value.X - zoomFrom.Value.X), Height);
             if (ShowCrossCursor && mouse != null)
             {
                 g.DrawLine(Chart.CursorPen, mouse.Value.X, 0, mouse.Value.X, Height);
@@ -333,6 +337,7 @@ namespace RalreVel.TickerForm
                 Invalidate();
             }
             splitter = hit.HitType == FormulaHitType.SplitterLine && e.Button == MouseButtons.Left ? Chart.Areas.IndexOf(hit.Area) : -1;
+            zoomFrom = MouseZoomMode == MouseZoomMode.Rectangle && e.Button == MouseButtons.Left ? e.Location : (Point?)null;
             base.OnMouseDown(e);
         }
 
@@ -348,14 +353,23 @@ namespace RalreVel.TickerForm
                 above.HeightPercent = sum * (y - top) / Math.Max(1, bottom - top);
                 below.HeightPercent = sum - above.HeightPercent;
             }
-            if (ShowCrossCursor || splitter >= 0)
+            if (ShowCrossCursor || splitter >= 0 || zoomFrom != null)
                 Invalidate();
             base.OnMouseMove(e);
         }
 
+        /// <summary>Ends a splitter drag, or a zoom rectangle: the bars across it are shown.</summary>
         protected override void OnMouseUp(MouseEventArgs e)
         {
             splitter = -1;
+            if (zoomFrom != null)
+            {
+                int a = Chart.GetHitInfo(zoomFrom.Value.X, e.Y).CursorPos, b = Chart.GetHitInfo(e.X, e.Y).CursorPos;
+                if (a != b)
+                    KeepView(Math.Min(a, b), Math.Max(a, b) + 1);
+                zoomFrom = null;
+                Invalidate();
+            }
             base.OnMouseUp(e);
         }
     }

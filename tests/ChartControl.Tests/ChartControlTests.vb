@@ -529,4 +529,58 @@ Public Class ChartControlTests
         Assert.Equal("", LoggedSince(before))
     End Sub
 
+    <Fact>
+    Public Sub ViewZoomsScrollsExpandsAndMaximisesAnArea()
+        Dim control As TickerChartChartControl = NewBoundControl(New DataSource)
+        control.AddIndicatorOnNewArea("RelativeStrengthIndex()")
+        Dim chart As FormulaChart = control.Chart.Chart, main As FormulaArea = chart.MainArea
+        Dim before As Long = LogLength()
+        Dim button = Sub(name As String) CType(Member(control, name), ToolStripButton).PerformClick()
+        ' Zoom in keeps the last bar, zoom out widens again, reset goes back to the period.
+        button("TSB_ZoomIn")
+        Assert.Equal({Bars + 4, 38}, {chart.EndBar, chart.StartBar})
+        button("TSB_ZoomOut")
+        Assert.InRange(chart.StartBar, 0, 37)
+        button("TSB_ZoomReset")
+        Assert.Equal(28, chart.StartBar)
+        ' The zoom button, then a drag across bars 40 to 60 (a click first ends the chart's own zoom mode).
+        Click(control.Chart, New Point(main.Rect.Left + 5, main.Rect.Top + 40))
+        button("TSB_Zoom")
+        Dim x = Function(i As Integer) CInt(main.Rect.Left + (i - chart.StartBar + 0.5) * main.Rect.Width / (chart.EndBar - chart.StartBar))
+        Mouse(control.Chart, "MouseDown", New Point(x(40), main.Rect.Top + 40))
+        Mouse(control.Chart, "MouseMove", New Point(x(60), main.Rect.Top + 40))
+        Mouse(control.Chart, "MouseUp", New Point(x(60), main.Rect.Top + 40))
+        Assert.Equal({40, 61}, {chart.StartBar, chart.EndBar})
+        ' The scroll bar and the wheel move the window back.
+        Dim scroll As HScrollBar = Member(control, "HScrollBar1")
+        scroll.Value -= 10
+        Assert.Equal(30, chart.StartBar)
+        Invoke(control.Chart, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, x(45), main.Rect.Top + 40, -120))
+        Assert.Equal(18, chart.StartBar)
+        ' The crosshair draws its lines at the pointer.
+        button("TSB_CrossHair")
+        Dim p As New Point(x(25), chart.Areas(2).Rect.Top + 10)
+        Mouse(control.Chart, "MouseMove", p, MouseButtons.None)
+        Dim bitmap As Bitmap = Render(control.Chart)
+        Assert.Equal(chart.CursorPen.Color.ToArgb(), bitmap.GetPixel(p.X, chart.Areas(1).Rect.Top + 5).ToArgb())
+        ' Expanding adds empty bars after the data (a tenth of them), shrinking takes them away.
+        control.ExpandChart()
+        Assert.Equal(Bars + 16, chart.GetTotalBars())
+        control.ShrinkChart()
+        Assert.Equal(Bars + 4, chart.GetTotalBars())
+        ' The RSI area maximised from its toolbar button, then back.
+        Dim heights = Function() chart.Areas.Select(Function(a) a.Rect.Height).ToArray()
+        Dim normal() As Integer = heights()
+        Mouse(control.Chart, "MouseMove", New Point(x(60), chart.Areas(2).Rect.Top + 5), MouseButtons.None)
+        Render(control.Chart)
+        Dim areaBar As cls_AreaToolbarDrawer = Member(control, "m_areaBarDrawer")
+        Click(control.Chart, areaBar.Location + New Size(38 + 8, 8))
+        Render(control.Chart)
+        Assert.InRange(heights()(2), chart.Rect.Height * 0.5, chart.Rect.Height * 0.7)
+        Click(control.Chart, areaBar.Location + New Size(38 + 8, 8))
+        Render(control.Chart)
+        Assert.InRange(normal.Zip(heights(), Function(h, now) Math.Abs(h - now)).Max(), 0, 2)
+        Assert.Equal("", LoggedSince(before))
+    End Sub
+
 End Class
