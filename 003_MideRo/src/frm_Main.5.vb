@@ -15,6 +15,8 @@ Partial Public Class frm_Main
     Inherits System.Windows.Forms.Form
 
     Private Sub frm_Main_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        ' Load runs once, as on .NET: Mono raises it again when InitMain makes the window visible.
+        RemoveHandler Me.Load, AddressOf frm_Main_Load
         Try
             If cls_Globals.ServerLogger Is Nothing Then
                 cls_Globals.ServerLogger = ServerLogger.Instance

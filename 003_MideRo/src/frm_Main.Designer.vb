@@ -1661,7 +1661,7 @@ Partial Class frm_Main
         Me.MainMenuStrip = Me.toolStripIndicators
         Me.Name = "frm_Main"
         Me.Opacity = 0
-        Me.ShowInTaskbar = False
+        Me.ShowInTaskbar = True
         Me.Text = "CalsaNor"
         dockContainer1.ResumeLayout(False)
         Me.dockIndicators.ResumeLayout(False)

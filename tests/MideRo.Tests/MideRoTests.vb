@@ -71,7 +71,7 @@ Public Class MideRoTests
             Assert.True(IO.Directory.Exists(cls_Globals.flatDBPath))
             Assert.Equal("1", cls_Globals.DB_Manager.ImportMarket(MarketFolder("1", "AAA")))
             Assert.Equal("2", cls_Globals.DB_Manager.ImportMarket(MarketFolder("2", "BBB")))
-            cls_Globals.DB_Manager.InsertCompany(Join({"11|0|ALF|1|Alpha c|Alpha|5|N|Y", "12|0|BET|1|Beta c|Beta|5|N|Y", "21|0|GAM|2|Gamma c|Gamma|6|N|Y"}, vbNewLine))
+            cls_Globals.DB_Manager.InsertCompany(Join({"11|0|ALF|1|Alpha|Alpha|5|N|Y", "12|0|BET|1|Beta|Beta|5|N|Y", "21|0|GAM|2|Gamma|Gamma|6|N|Y"}, vbNewLine))
             cls_Globals.RegistryManger.SelectedWatchList = "1"
 
             Dim main As frm_Main = StartMain()
@@ -79,7 +79,7 @@ Public Class MideRoTests
             Assert.True(main.Visible)
             Assert.Equal({"AAA market", "BBB market"}, main.cmboMarkets.Items.Cast(Of DataRowView).Select(Function(r) CStr(r(1))).ToArray())
             Assert.Equal({"11", "12"}, Enumerable.Range(0, main.IGrid1.Rows.Count).Select(Function(i) CStr(main.IGrid1.Rows(i).Cells("ID").Value)).ToArray())
-            Assert.Equal("ALF", main.IGrid1.Rows(0).Cells("Symbol").Value)
+            Assert.Equal({"ALF", "Alpha"}, {main.IGrid1.Rows(0).Cells("Symbol").Value, main.IGrid1.Rows(0).Cells("Quotes").Value})
             Assert.False(main.dockIndicators.IsOpen)
 
             main.dockIndicators.Open()
