@@ -583,4 +583,38 @@ Public Class ChartControlTests
         Assert.Equal("", LoggedSince(before))
     End Sub
 
+    <Fact>
+    Public Sub ChartIsSavedAsImageAndPreviewedForPrinting()
+        Dim control As TickerChartChartControl = NewBoundControl(New DataSource)
+        Dim before As Long = LogLength()
+        Dim main As FormulaArea = control.Chart.Chart.MainArea
+        ' Saved as PNG through the save dialog: the title strip over the chart, its bars in it.
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), "ChartControlTests.png")
+        IO.File.Delete(file)
+        WithDialog(Of Form)(AddressOf control.SaveAsImage, Sub(f) ChooseFile(f, file))
+        Using image As New Bitmap(file)
+            Dim title As Integer = CType(Member(control, "lblCompanySymbol"), Label).Height
+            Assert.Equal(New Size(control.Chart.Width, control.Chart.Height + title), image.Size)
+            Dim chartPart As Bitmap = image.Clone(New Rectangle(0, title, image.Width, control.Chart.Height), image.PixelFormat)
+            Assert.InRange(Columns(chartPart, main, Color.Lime, Color.Red), Bars - 28, main.Rect.Width)
+        End Using
+        ' The print preview opens (closed with the message box Mono may show, having no printer here to make a
+        ' page for); its page printed as the preview prints it: the chart over the margins.
+        Dim opened As Boolean
+        WithDialog(Of PrintPreviewDialog)(AddressOf control.PrintPreview,
+                                          Sub(f)
+                                              opened = True
+                                              For Each open As Form In Application.OpenForms.OfType(Of Form)().Where(Function(o) o.Modal).ToArray()
+                                                  open.Close()
+                                              Next
+                                          End Sub)
+        Assert.True(opened)
+        Dim page As New Bitmap(1100, 850)
+        Using g As Graphics = Graphics.FromImage(page)
+            Invoke(control, "printDocument_PrintPage", Nothing, New Printing.PrintPageEventArgs(g, New Rectangle(30, 30, 1040, 790), New Rectangle(0, 0, 1100, 850), Nothing))
+        End Using
+        Assert.Contains(Enumerable.Range(30, 1040).Select(Function(x) page.GetPixel(x, 425)), Function(c) Math.Abs(CInt(c.G) - c.R) > 150 AndAlso c.B < 100)
+        Assert.Equal("", LoggedSince(before))
+    End Sub
+
 End Class
