@@ -197,14 +197,24 @@ Public Class ChartControlTests
     Public Sub MouseMoveHandsTheBarToTheChartValuesWindow()
         Dim source As New DataSource
         Dim control As TickerChartChartControl = NewBoundControl(source)
-        Dim main As FormulaArea = control.Chart.Chart.MainArea
-        Dim p As New Point(main.Rect.Left + main.Rect.Width \ 2, main.Rect.Top + 5)
+        control.AddIndicatorOnNewArea("RelativeStrengthIndex()")
+        Dim chart As FormulaChart = control.Chart.Chart, main As FormulaArea = chart.MainArea
+        Dim x As Integer = main.Rect.Left + main.Rect.Width \ 2, i As Integer = chart.GetHitInfo(x, main.Rect.Top).CursorPos
+        Dim p As New Point(x, CInt(main.AxisY.CalcY(Price(i)(3))))
         Dim before As Long = LogLength()
-        Invoke(control.Chart, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, p.X, p.Y, 0))
+        ' Over the bar: its values to the program's chart values window and to the tooltip.
+        Mouse(control.Chart, "MouseMove", p, MouseButtons.None)
         Assert.Equal(p, control.ChartContextMenuPosition)
-        Dim i As Integer = control.Chart.Chart.GetHitInfo(p.X, p.Y).CursorPos
         Dim v() As Double = Price(i)
         Assert.Equal("Test TST.MKT|Date=" & Day0.AddDays(i).ToString("yyyy-MM-dd") & ";Open=" & v(0) & ";High=" & v(1) & ";Low=" & v(2) & ";Close=" & v(3) & ";Volume=" & v(4), source.ChartValues)
+        Dim tip As List(Of String) = Member(CustomToolTip.GlobalForm, "vals")
+        Assert.Equal({Day0.AddDays(i).ToString("yyyy-MM-dd"), cls_Globals.convertDoubleData(v(3)), cls_Globals.convertDoubleData(v(0)), cls_Globals.convertDoubleData(v(1)),
+                      cls_Globals.convertDoubleData(v(2)), cls_Globals.convertIntegerData(v(4))}, tip)
+        ' Over the RSI line, whose area holds its two level lines too: the date and the RSI there.
+        Dim rsi As FormulaData = chart.Areas(2).Packages(0)(0)
+        Mouse(control.Chart, "MouseMove", New Point(x, CInt(chart.Areas(2).AxisY.CalcY(rsi(i)))), MouseButtons.None)
+        Assert.Equal(Day0.AddDays(i).ToString("yyyy-MM-dd"), tip(0))
+        Assert.Contains(cls_Globals.convertDoubleData(Math.Round(rsi(i), 3)), tip)
         Assert.Equal("", LoggedSince(before))
     End Sub
 
