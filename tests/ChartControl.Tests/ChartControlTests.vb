@@ -202,7 +202,9 @@ Public Class ChartControlTests
         Dim x As Integer = main.Rect.Left + main.Rect.Width \ 2, i As Integer = chart.GetHitInfo(x, main.Rect.Top).CursorPos
         Dim p As New Point(x, CInt(main.AxisY.CalcY(Price(i)(3))))
         Dim before As Long = LogLength()
-        ' Over the bar: its values to the program's chart values window and to the tooltip.
+        ' Over the bar: its values to the program's chart values window and to the tooltip (which gives way to
+        ' a quick drawings editor still shown from an earlier test).
+        frm_QuickDrawingsPropertiesEditor.GlobalForm.Close()
         Mouse(control.Chart, "MouseMove", p, MouseButtons.None)
         Assert.Equal(p, control.ChartContextMenuPosition)
         Dim v() As Double = Price(i)
