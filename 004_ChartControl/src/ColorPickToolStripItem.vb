@@ -85,6 +85,21 @@ Public Class ColorPickToolStripItem
         End If
     End Sub
 
+    ''' <summary>
+    ''' Shows the colour on the button, the second colour beside it when MultiColor: the areas a press opens
+    ''' the picker for.
+    ''' </summary>
+    Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+        MyBase.OnPaint(e)
+        Dim box As Rectangle = ButtonBounds
+        box.Inflate(-3, -3)
+        If MultiColor Then box.Width \= 2
+        color1Rect = box
+        color2Rect = If(MultiColor, New Rectangle(box.Right, box.Top, box.Width, box.Height), Rectangle.Empty)
+        e.Graphics.FillRectangle(New SolidBrush(col), color1Rect)
+        If MultiColor Then e.Graphics.FillRectangle(New SolidBrush(col2), color2Rect)
+    End Sub
+
     Private Sub MenuColorSelected(ByVal sender As Object, ByVal color As Drawing.Color)
         ' Any index other than 1 updates Color2, and each color raises its own change event.
         If selectedColorIndex = 1 Then

@@ -629,4 +629,62 @@ Public Class ChartControlTests
         Assert.Equal("", LoggedSince(before))
     End Sub
 
+    ''' <summary>Clicks what opens a colour menu, picks its red swatch (third row, first column) and closes it.</summary>
+    Private Shared Sub PickRed(ByVal opener As Control, ByVal menu As ColorMenuStripItem)
+        Invoke(opener, "OnClick", EventArgs.Empty)
+        Invoke(menu, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 18, 47, 0))
+        menu.Owner.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub ColourWidthTransparencyAndSplitControlsReportThePick()
+        Dim before As Long = LogLength()
+        Dim reported As New List(Of String)
+        Dim chooser As New cntrl_ChooseColor, icon As New cntrl_ChooseColorIcon, strip As New ToolStrip, picker As New ColorPickToolStripItem(True)
+        Dim width As New LineWidthBar, small As New SmallLineWidthBar, transparency As New TransparncyTrackBar, split As New SplitColorsControl
+        AddHandler chooser.ColorChanged, Sub(s, e) reported.Add("chooser " & chooser.Color.ToArgb())
+        AddHandler icon.ColorChanged, Sub(s, e) reported.Add("icon " & icon.Color.ToArgb())
+        AddHandler picker.Color2Changed, Sub(s, c) reported.Add("picker " & c.ToArgb())
+        AddHandler width.LineSizeChanged, Sub(s, e) reported.Add("width " & width.LineSize)
+        AddHandler small.LineSizeChanged, Sub(s, e) reported.Add("small " & small.LineSize)
+        AddHandler transparency.ValueChanged, Sub(s, e) reported.Add("transparency " & transparency.Value)
+        AddHandler split.ColorChanged, Sub(s, e) reported.Add("split " & split.LineColor.ToArgb())
+        AddHandler split.LineStyleChanged, Sub(s, e) reported.Add("split " & split.LineStyle.ToString())
+        AddHandler split.LineSizeChanged, Sub(s, e) reported.Add("split " & split.LineSize)
+        AddHandler split.TransparncyValueChanged, Sub(s, e) reported.Add("split " & split.TransparncyValue)
+        strip.Items.Add(picker)
+        Dim host As New Form With {.Size = New Size(600, 400), .StartPosition = FormStartPosition.Manual, .Location = Away}
+        host.Controls.AddRange(New Control() {chooser, icon, strip, width, small, transparency, split})
+        host.Show()
+        split.SetComboImageList(New ImageList)
+        split.MaxTransparncyValue = 255
+        reported.Clear()
+        ' Colours: red from each chooser's menu; from the picker's menu opened on its second colour.
+        PickRed(Member(chooser, "ColorPanel"), Member(chooser, "item"))
+        PickRed(icon, Member(icon, "item"))
+        Render(strip)
+        Dim second As Rectangle = Member(picker, "color2Rect")
+        Invoke(picker, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, second.X + 2, second.Y + 2, 0))
+        Invoke(Member(picker, "colorPicker"), "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 18, 47, 0))
+        picker.HideDropDown()
+        ' Widths: a click by the third mark; transparency: a click in the middle of the bar (about half of 255).
+        Mouse(Member(width, "LineSizePanel"), "MouseClick", New Point(60 + 10, 11))
+        Mouse(Member(small, "LineSizePanel"), "MouseClick", New Point(43 + 10, 11))
+        Dim bar As Panel = Member(transparency, "TransperncyBarPanel")
+        Mouse(bar, "MouseClick", New Point(bar.Width \ 2, 11))
+        ' The split colour control: colour, dash style, width and transparency.
+        PickRed(Member(Member(split, "splitColorChooser"), "ColorPanel"), Member(Member(split, "splitColorChooser"), "item"))
+        CType(Member(split, "LineStyleComboBox"), ComboBox).SelectedIndex = 1
+        Mouse(Member(split, "LineSizePanel"), "MouseClick", New Point(89 + 10, 11))
+        bar = Member(split, "TransperncyBarPanel")
+        Mouse(bar, "MouseClick", New Point(bar.Width \ 2, 11))
+        Dim red As Integer = Color.Red.ToArgb()
+        Assert.Equal({"chooser " & red, "icon " & red, "picker " & red, "width 3", "small 3", "transparency " & transparency.Value, "split " & red, "split Dash", "split 4", "split " & split.TransparncyValue}, reported)
+        Assert.Equal(red, picker.Color2.ToArgb())
+        Assert.InRange(transparency.Value, 120, 135)
+        Assert.InRange(split.TransparncyValue, 120, 135)
+        host.Close()
+        Assert.Equal("", LoggedSince(before))
+    End Sub
+
 End Class
