@@ -1,7 +1,7 @@
 // Plain stand-in for the maker's chart engine (not in the project; no registry serves it): the formulas.
 // A formula is made from its name as the chart control writes it ("RSI(14)", "MA(20)", "OverlayV!") and
 // computes its series from the bound data. Only MAIN, VOL, OverlayV (volume on its own scale), MA, EMA, BB,
-// AreaBB (BB filled between its bands), RSI and MACD are computed; any other
+// AreaBB (BB filled between its bands), ENV, RSI, MACD and IchimokuKinkoHyo are computed; any other
 // name gives one empty (all NaN) series of that name.
 using System;
 using System.Collections.Generic;
@@ -100,6 +100,8 @@ namespace RalreVel
                 { "AREABB", (f, dp) => f.Bollinger(dp["CLOSE"]) },
                 { "RSI", (f, dp) => f.Package(Series("RSI", Rsi(dp["CLOSE"], f.P(0)))) },
                 { "MACD", (f, dp) => f.Macd(dp["CLOSE"]) },
+                { "ENV", (f, dp) => f.Envelope(dp["CLOSE"]) },
+                { "IchimokuKinkoHyo", (f, dp) => f.Ichimoku(dp) },
             };
 
         static readonly Dictionary<string, FormulaParam[]> Defaults = new Dictionary<string, FormulaParam[]>(StringComparer.OrdinalIgnoreCase)
@@ -110,6 +112,8 @@ namespace RalreVel
             { "AREABB", new[] { new FormulaParam("N", 20, 2, 1000), new FormulaParam("P", 2, 0.1, 10) } },
             { "RSI", new[] { new FormulaParam("N", 14, 2, 1000) } },
             { "MACD", new[] { new FormulaParam("LONG", 26, 2, 1000), new FormulaParam("SHORT", 12, 2, 1000), new FormulaParam("M", 9, 2, 1000) } },
+            { "ENV", new[] { new FormulaParam("N", 14, 1, 1000), new FormulaParam("P", 6, 0.1, 100) } },
+            { "IchimokuKinkoHyo", new[] { new FormulaParam("TENKAN", 9, 1, 1000), new FormulaParam("KIJUN", 26, 1, 1000), new FormulaParam("SENKOU", 52, 1, 1000) } },
         };
 
         /// <summary>A trailing "!" in the name: the series are drawn on their own scale ("OverlayV!").</summary>
@@ -221,6 +225,33 @@ namespace RalreVel
             if (Name.Equals("AREABB", StringComparison.OrdinalIgnoreCase))
                 package.Add(new FormulaData(null, upper, FormulaRenderType.FillRGN) { SubData = { { "PRICE2", lower } } });
             return package;
+        }
+
+        /// <summary>The mean of the last N closes and the bands P percent over and under it.</summary>
+        FormulaPackage Envelope(double[] close)
+        {
+            double[] mid = Sma(close, P(0));
+            return Package(Series("UPPER", mid.Select(v => v * (1 + P(1) / 100)).ToArray()), Series("LOWER", mid.Select(v => v * (1 - P(1) / 100)).ToArray()));
+        }
+
+        /// <summary>Ichimoku: the midpoints of the last TENKAN and KIJUN bars' ranges, the spans (their mean, and the
+        /// midpoint of the last SENKOU bars) KIJUN bars ahead, the close KIJUN bars back, and the cloud between the
+        /// spans (a fill where span A is over B, one where it is under).</summary>
+        FormulaPackage Ichimoku(IDataProvider dp)
+        {
+            double[] high = dp["HIGH"], low = dp["LOW"];
+            int n = high.Length, ahead = (int)P(1);
+            Func<int, double[]> mid = bars => Enumerable.Range(0, n).Select(i => i + 1 < bars ? double.NaN
+                : (Enumerable.Range(i - bars + 1, bars).Max(k => high[k]) + Enumerable.Range(i - bars + 1, bars).Min(k => low[k])) / 2).ToArray();
+            Func<double[], int, double[]> shift = (x, by) => Enumerable.Range(0, n).Select(i => i - by >= 0 && i - by < n ? x[i - by] : double.NaN).ToArray();
+            double[] tenkan = mid((int)P(0)), kijun = mid(ahead);
+            double[] a = shift(tenkan.Select((v, i) => (v + kijun[i]) / 2).ToArray(), ahead), b = shift(mid((int)P(2)), ahead);
+            Func<bool, FormulaData> cloud = over => new FormulaData(null, a, FormulaRenderType.FillRGN)
+            {
+                SubData = { { "COND", a.Select((v, i) => (over ? v > b[i] : v < b[i]) ? 1.0 : 0).ToArray() }, { "PRICE2", b } }
+            };
+            return Package(Series("TenkanSen", tenkan), Series("KijunSen", kijun), Series("SenkouSpanA", a), Series("SenkouSpanB", b),
+                Series("ChikouSpan", shift(dp["CLOSE"], -ahead)), cloud(true), cloud(false));
         }
 
         FormulaPackage Macd(double[] close)

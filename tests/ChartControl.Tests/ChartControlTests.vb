@@ -326,14 +326,19 @@ Public Class ChartControlTests
         WithDialog(Of frm_IndicatorProperties)(Sub() control.AddIndicator("BollingerBands"), Sub(f) Press(f, "btnOK"))
         Assert.Equal(3, chart.MainArea.Packages.Count)
         Assert.Equal(3, chart.MainArea.Packages(2).Count)
-        Assert.Equal({"MA(Period:=20) MA", "RSI()", "BB(20,2)"}, added)
+        ' Ichimoku: its spans 26 bars ahead, on as many empty bars the chart keeps for it after the data.
+        control.AddIndicatorOnMainArea("IchimokuKinkoHyo()")
+        Assert.Equal(Bars + 26, chart.GetTotalBars())
+        Dim last52 = Enumerable.Range(Bars - 52, 52).Select(Function(i) Price(i))
+        Assert.Equal((last52.Max(Function(p) p(1)) + last52.Min(Function(p) p(2))) / 2, chart.MainArea.FormulaDataArray("SenkouSpanB")(Bars + 25), 6)
+        Assert.Equal({"MA(Period:=20) MA", "RSI()", "BB(20,2)", "IchimokuKinkoHyo()"}, added)
         Assert.Equal(2, control.MovingAveragesCount())
         ' The moving average selected and deleted; the RSI area selected and removed.
         chart.SelectedArea = chart.MainArea
         chart.MainArea.SelectedData = ma
         chart.MainArea.SelectedFormula = ma.ParentFormula
         control.FormulaDelete()
-        Assert.Equal({"MAIN", "BB"}, chart.MainArea.Formulas.Select(Function(f) f.Name))
+        Assert.Equal({"MAIN", "BB", "IchimokuKinkoHyo"}, chart.MainArea.Formulas.Select(Function(f) f.Name))
         ' The RSI edited in its dialog to 10 bars, then its area removed.
         chart.SelectedArea = chart.Areas(2)
         chart.Areas(2).SelectedData = chart.Areas(2).Packages(0)(0)
