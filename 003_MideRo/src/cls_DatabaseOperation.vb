@@ -163,7 +163,7 @@ Public Class cls_DatabaseOperation
         Try
             Dim dr() As DataRow = m_DtCompany.Select("temp_ticker = '" & ticker & "'")
             If dr.Length > 0 Then ' the company exist in the database
-                If language = "E" Then
+                If language = "en" Then
                     Return CStr(dr(0)("temp_company_name_e"))
                 Else
                     Return CStr(dr(0)("temp_company_name_c"))
@@ -265,7 +265,7 @@ Public Class cls_DatabaseOperation
         Try
             Dim drComp() As DataRow = m_DtCompany.Select("temp_company_id='" & companyID & "'")
             If drComp.Length > 0 Then
-                If language = "E" Then
+                If language = "en" Then
                     Return drComp(0)("temp_company_name_e")
                 Else
                     Return drComp(0)("temp_company_name_c")
@@ -344,7 +344,7 @@ Public Class cls_DatabaseOperation
             Dim dr As DataRow()
             dr = m_DtMarket.Select("temp_market_id='" & lMarketID & "'")
             If dr.Length > 0 Then
-                If language = "E" Then
+                If language = "en" Then
                     Return dr(0)("temp_region_name_e")
                 Else
                     Return dr(0)("temp_region_name_c")
@@ -1271,13 +1271,13 @@ Public Class cls_DatabaseOperation
 #Region "WatchList Functions"
 
     ''' <summary>
-    ''' Menu names such as "cMenuList7" give id 7. Anything that is not a number after removing the
+    ''' Watch-list values such as "WL:7" give id 7. Anything that is not a number after removing the
     ''' prefix throws in CInt, and "" is returned.
     ''' </summary>
     Public Function WatchListName(ByVal selectedWatchList As String) As String
         Try
             ' watchlists are saved by their ids and not their placement indexes, ids won't change.
-            Dim watchID As Integer = CInt(selectedWatchList.Replace("cMenuList", ""))
+            Dim watchID As Integer = CInt(selectedWatchList.Replace("WL:", ""))
 
             Dim drWatchLists() As DataRow = m_WatchList.Select("temp_watchlist_id = '" & watchID.ToString & "'")
             If drWatchLists.Length > 0 Then
@@ -1297,7 +1297,7 @@ Public Class cls_DatabaseOperation
     Public Function AddRenameWatchList(ByVal selectedWatchListID As String, ByVal watchListName As String) As Integer
         Try
             ' watchlists are saved by their ids and not their placement indexes, ids won't change.
-            Dim intWatchListID As Integer = CInt(selectedWatchListID.Replace("cMenuList", ""))
+            Dim intWatchListID As Integer = CInt(selectedWatchListID.Replace("WL:", ""))
 
             Dim drWatchLists() As DataRow = m_WatchList.Select("temp_watchlist_id = '" & intWatchListID.ToString & "'")
 
@@ -1329,7 +1329,7 @@ Public Class cls_DatabaseOperation
     Public Sub DeleteWatchList(ByVal selectedWatchList As String)
         Try
             ' watchlists are saved by their ids and not their placement indexes, ids won't change.
-            Dim intWatchListID As Integer = CInt(selectedWatchList.Replace("cMenuList", ""))
+            Dim intWatchListID As Integer = CInt(selectedWatchList.Replace("WL:", ""))
             Dim drWatchLists() As DataRow = m_WatchList.Select("temp_watchlist_id = '" & intWatchListID.ToString & "'")
 
             If drWatchLists.Length > 0 Then
@@ -1351,7 +1351,7 @@ Public Class cls_DatabaseOperation
     ''' </summary>
     Public Sub FillWatchListItem(ByVal watchListID As String, ByRef watchListItems As ArrayList)
         Try
-            watchListID = watchListID.Replace("cMenuList", "")
+            watchListID = watchListID.Replace("WL:", "")
             'first delete every thing for the specified watch list
             Dim drWatchListsItems() As DataRow = m_WatchListItems.Select("temp_watchlist_id = '" & watchListID.ToString & "'")
             For Each dr As DataRow In drWatchListsItems
@@ -1390,7 +1390,7 @@ Public Class cls_DatabaseOperation
     ''' </summary>
     Public Sub RemoveCompanyFromWatchList(ByVal watchList As String, ByVal companyID As String)
         Try
-            watchList = watchList.Replace("cMenuList", "")
+            watchList = watchList.Replace("WL:", "")
             Dim drWatchLists() As DataRow = m_WatchListItems.Select("temp_watchlist_id = '" & watchList & "' and temp_item_id= '" & companyID & "'")
             If drWatchLists.Length > 0 Then
                 m_WatchListItems.Rows.Remove(drWatchLists(0))
@@ -1426,7 +1426,7 @@ Public Class cls_DatabaseOperation
             Dim drCategory() As DataRow
             drCategory = m_DtCategory.Select("temp_category_id='" & categoryID & "'")
             If drCategory.Length > 0 Then
-                If language = "E" Then
+                If language = "en" Then
                     Return drCategory(0)("temp_category_name_e")
                 Else
                     Return drCategory(0)("temp_category_name_c")
@@ -1475,7 +1475,7 @@ Public Class cls_DatabaseOperation
                     drNew = dt.NewRow
                     drNew("CompanyID") = drCompany("temp_item_id")
                     drNew("CompanySymbol") = drCompany2("temp_ticker")
-                    If language = "E" Then
+                    If language = "en" Then
                         drNew("CompanyName") = drCompany2("temp_company_name_e")
                     Else
                         drNew("CompanyName") = drCompany2("temp_company_name_c")
@@ -1498,7 +1498,7 @@ Public Class cls_DatabaseOperation
                     drNew = dt.NewRow
                     drNew("CompanyID") = drCompany("temp_company_id")
                     drNew("CompanySymbol") = drCompany("temp_ticker")
-                    If language = "E" Then
+                    If language = "en" Then
                         drNew("CompanyName") = drCompany("temp_company_name_e")
                     Else
                         drNew("CompanyName") = drCompany("temp_company_name_c")

@@ -565,7 +565,7 @@ Public Class cls_TickerChart_MetaStock
                         newrowCompany("Company_ID") = rowCompany("Company_ID")
                         ' The Market_ID column is chosen by the UI language, so company rows match
                         ' market IDs of that language.
-                        If language = "Eng" Then
+                        If language = "en" Then
                             newrowCompany("Market_ID") = rowCompany("Market_ID")
                         Else
                             newrowCompany("Market_ID") = rowCompany("Market_IDA")

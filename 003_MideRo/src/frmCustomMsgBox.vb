@@ -31,7 +31,7 @@ Public Class frmCustomMsgBox
             Text = title
 
             Dim font = "Tahoma"
-            If cls_Globals.language = "Arabic" Then
+            If cls_Globals.language = "ar" Then
                 font = "Arial"
             End If
 
@@ -73,7 +73,7 @@ Public Class frmCustomMsgBox
     ''' </summary>
     Private Sub SetCtrlDirection()
         Try
-            If cls_Globals.language = "English" Then
+            If cls_Globals.language = "en" Then
                 Exit Sub
             End If
             RightToLeftLayout = True

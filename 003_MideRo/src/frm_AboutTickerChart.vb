@@ -24,9 +24,9 @@ Public NotInheritable Class frm_AboutTickerChart
     Private Sub SetCtrlDirection()
 
         Try
-            ' Any language value other than exactly "English", including an empty one, mirrors the
+            ' Any language value other than exactly "en", including an empty one, mirrors the
             ' form.
-            If language = "English" Then Return
+            If language = "en" Then Return
             ' RightToLeftLayout mirrors the form only while RightToLeft is Yes, so both are set.
             Me.RightToLeftLayout = True
             Me.RightToLeft = Windows.Forms.RightToLeft.Yes

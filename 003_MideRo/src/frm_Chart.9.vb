@@ -48,6 +48,19 @@ Partial Public Class frm_Chart
         End Set
     End Property
 
+    ''' <summary>The context menu's Symbol item: the company picked in frm_Search is loaded into this chart.</summary>
+    Private Sub SymbolToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SymbolToolStripMenuItem.Click
+        Try
+            Using search As New frm_Search
+                If search.ShowDialog(Me) <> DialogResult.OK Then Return
+                m_CompanyID = search.selectedCompanyID
+            End Using
+            LoadData()
+        Catch ex As Exception
+            cls_Globals.ErrorLog(ex)
+        End Try
+    End Sub
+
     ''' <summary>Shows this chart's quotes in the data box when the data box is open.</summary>
     Private Sub RefreshDataBox()
         Try

@@ -37,9 +37,9 @@ Public Class frm_DataBox
 
     Private Sub SetCtrlDirection()
         Try
-            ' Only "Deutsch" keeps left-to-right. Every other language mirrors the form and the
+            ' Only "en" keeps left-to-right. Every other language mirrors the form and the
             ' grid.
-            If language = "Deutsch" Then
+            If language = "en" Then
                 Exit Sub
             End If
             'Arabizing

@@ -13,11 +13,11 @@ Public Class frm_DefaultLanguage
     ''' </summary>
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Try
-            ' Index 0 is "English"; any other index stores "Hangul", not the list text.
+            ' Index 0 stores "en"; any other index stores "ar", not the list text.
             If cmboLanguage.SelectedIndex = 0 Then
-                cls_Globals.RegistryManger.TickerChartLanguage = "English"
+                cls_Globals.RegistryManger.TickerChartLanguage = "en"
             Else
-                cls_Globals.RegistryManger.TickerChartLanguage = "Hangul"
+                cls_Globals.RegistryManger.TickerChartLanguage = "ar"
             End If
             Close()
         Catch ex As Exception

@@ -87,7 +87,7 @@ Partial Public Class frm_Main
             ' Read-only sections such as FillPeriods rebinding the list fire this event; while
             ' isBooting or isLoading is set they must not reload the chart.
             If isBooting Or isLoading Then Exit Sub
-            Me.LoadChart("Select Period", False, -1, -1)
+            Me.LoadChart("cmboPeriods_SelectedIndexChanged", False, -1, -1)
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try
@@ -160,7 +160,7 @@ Partial Public Class frm_Main
             ' Cleared before LoadChart so later period changes load normally again. If an
             ' exception is thrown above, the chart is not reloaded.
             isBooting = False
-            Me.LoadChart("Select interval", False, -1, -1)
+            Me.LoadChart("cmboIntervals_SelectedIndexChanged", False, -1, -1)
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
             isBooting = False
@@ -212,7 +212,7 @@ Partial Public Class frm_Main
             cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_data_adjustment, TSB_AdjustData.Checked.ToString().ToLower(), "")
             ' Adjusting data reloads the chart through LoadChart rather than just refreshing the
             ' active control.
-            Me.LoadChart("Select Adjust Data", False, -1, -1)
+            Me.LoadChart("cmboIntervals_SelectedIndexChanged", False, -1, -1)
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try

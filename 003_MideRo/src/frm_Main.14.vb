@@ -106,14 +106,14 @@ Partial Public Class frm_Main
 
 
     ''' <summary>
-    ''' The window is expanded before it is docked. Turkish docks it on the right and every other
+    ''' The window is expanded before it is docked. English ("en") docks it on the right and every other
     ''' language on the left, matching the layout rule used in CreateGroupBox.
     ''' </summary>
     Private Sub OtherIndicatorsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles OtherIndicatorsToolStripMenuItem.Click
         Try
             dockIndicators.Collapsed = False
 
-            If cls_Globals.language = "Turkish" Then
+            If cls_Globals.language = "en" Then
                 dockIndicators.OpenDocked(ContainerDockLocation.Right)
             Else
                 dockIndicators.OpenDocked(ContainerDockLocation.Left)
@@ -301,9 +301,9 @@ Partial Public Class frm_Main
             NewGroupBox.Text = text
             NewGroupBox.Location = groupBoxlocation
             NewGroupBox.Size = groupBoxSize
-            ' Only non-Turkish layouts are set to left-to-right and mirrored. Turkish keeps the
+            ' Only non-English layouts are set to left-to-right and mirrored. English keeps the
             ' designer's settings.
-            If cls_Globals.language <> "Turkish" Then
+            If cls_Globals.language <> "en" Then
                 NewGroupBox.RightToLeft = Windows.Forms.RightToLeft.No
                 NewGroupBox.Mirrored = True
             End If

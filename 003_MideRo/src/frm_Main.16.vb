@@ -107,7 +107,7 @@ Partial Public Class frm_Main
             ElseIf rows.Length = 1 Then
                 ' A single match is used directly. Several matches let the user choose in a
                 ' dialog.
-                ticker = rows(0)("ticker")
+                ticker = rows(0)("temp_company_id")
 
             ElseIf rows.Length > 1 Then
 
@@ -117,7 +117,7 @@ Partial Public Class frm_Main
 
                 If sltCompDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                     Dim lstvItem As ListViewItem = sltCompDialog.SelectedLstvItem
-                    ' Sub-item 3 of the chosen row holds the ticker.
+                    ' Sub-item 3 of the chosen row holds the company id, which "ticker" holds from here on.
                     ticker = lstvItem.SubItems(3).Text
                 End If
             End If
@@ -131,7 +131,7 @@ Partial Public Class frm_Main
                 row.Selected = False
             Next
 
-            ' Grid rows are keyed by ticker. A listed company is selected and loaded through the
+            ' Grid rows are keyed by company id. A listed company is selected and loaded through the
             ' grid, and any other company is charted without a highlight.
             If (IGrid1.Rows.KeyExists(ticker)) Then
                 IGrid1.Rows(ticker).EnsureVisible()
@@ -139,7 +139,7 @@ Partial Public Class frm_Main
                 LoadSelectedCompany()
             Else
                 ' If not in favorite List, load this chart without highlight
-                LoadChart("executing search operation...", True, currcID, currTickerID)
+                LoadChart("IGrid1_SelectionChanged", True, currcID, currTickerID)
             End If
         Catch ex As Exception
             ErrorLog(ex)
@@ -468,7 +468,7 @@ Partial Public Class frm_Main
     Private Sub MostUsedIndicsLoaded()
         Try
             indicnames = IndicatorsUsage.GetMostUsedNames(SW_SHOWDEFAULT)
-            If cls_Globals.language = "AR" Then
+            If cls_Globals.language = "ar" Then
                 TSP_AddIndicator.RightToLeft = Windows.Forms.RightToLeft.Yes
                 ' In Arabic, the menu button is laid out right to left while its drop-down stays
                 ' left to right, matching the items.

@@ -81,7 +81,7 @@ Partial Public Class frm_Main
                 language = Trim(RegistryManger.TickerChartLanguage)
             End If
 
-            ChartControl.cls_Globals.language = language
+            ChartControl.cls_Globals.language = If(language = "ar", "ARABIC", "ENGLISH")
 
 
             ' Only the exact text "False" shows the first-run form; any other value, empty

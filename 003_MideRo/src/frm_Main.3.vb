@@ -28,8 +28,8 @@ Partial Public Class frm_Main
 
     Private Sub SetCtrlDirection()
         Try
-            ' Only the exact value "English" keeps the left-to-right layout.
-            If cls_Globals.language = "English" Then
+            ' Only the exact value "en" keeps the left-to-right layout.
+            If cls_Globals.language = "en" Then
                 Exit Sub
             End If
             DrawingsQuickAccessToolStrip.Dock = DockStyle.Right

@@ -73,12 +73,12 @@ Partial Class frm_Main
             If Trim(myStr) = "" Then
                 'load default 
                 dockWatchList.Close()
-                dockWatchList.Open(IIf(language = "English", ContainerDockLocation.Left, ContainerDockLocation.Right))
+                dockWatchList.Open(IIf(language = "en", ContainerDockLocation.Left, ContainerDockLocation.Right))
                 dockMarketAnnouncements.Close()
                 dockMarketAnnouncements.OpenBeside(dockWatchList, DockSide.Bottom)
                 dockIndicators.Close()
                 IGrid1.Rows(0).Selected = True
-                LoadChart("Reuters", False, -1, -1)
+                LoadChart("IGrid1_SelectionChanged", False, -1, -1)
                 IGrid1.Rows(0).Selected = True
 
                 ' Returning here also skips activating the most recent tab and the first-time
@@ -222,7 +222,7 @@ Partial Class frm_Main
 
                     Me.m_ActiveChartControl = CType(frmObj.Controls(0), frm_Chart)
                     DrawingToolStrip.CurrentActiveChart = m_ActiveChartControl.TickerChartChartControl1
-                    LoadChart("Reuters", False, -1, -1)
+                    LoadChart("IGrid1_SelectionChanged", False, -1, -1)
                     IGrid1.Rows(0).Selected = True
                 Next
                 cls_Globals.RegistryManger.FirstTimeLoadingDefaultPage = False
@@ -243,7 +243,7 @@ Partial Class frm_Main
                 ' on the side that matches the language.
                 If Me.dockMarketAnnouncements.IsOpen Then
                     Me.dockWatchList.OpenBeside(Me.dockMarketAnnouncements, DockSide.Top)
-                ElseIf language = "English" Then
+                ElseIf language = "en" Then
                     dockWatchList.OpenDocked(ContainerDockLocation.Left)
                 Else
                     dockWatchList.OpenDocked(ContainerDockLocation.Right)
@@ -264,7 +264,7 @@ Partial Class frm_Main
                 ' stacking as the default layout.
                 If Me.dockWatchList.IsOpen Then
                     Me.dockMarketAnnouncements.OpenBeside(Me.dockWatchList, DockSide.Bottom)
-                ElseIf language = "English" Then
+                ElseIf language = "en" Then
                     dockMarketAnnouncements.OpenDocked(ContainerDockLocation.Left)
                 Else
                     dockMarketAnnouncements.OpenDocked(ContainerDockLocation.Right)
@@ -345,16 +345,16 @@ Partial Class frm_Main
 
     Private Sub SwitchLanguageToArabicToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles SwitchLanguageToArabicToolStripMenuItem.Click
         Try
-            If language = "English" Then
-                RegistryManger.TickerChartLanguage = "Arabic"
+            If language = "en" Then
+                RegistryManger.TickerChartLanguage = "ar"
             Else
-                RegistryManger.TickerChartLanguage = "English"
+                RegistryManger.TickerChartLanguage = "en"
             End If
             ' Only the stored setting changes, and the language in use stays the same until
             ' restart. The flag tells LoadPage to mirror the panels once. Any language other than
-            ' "English" switches to English.
+            ' "en" switches to English.
             RegistryManger.TickerChartLanguageIsSwitched = True
-            MsgBox(cls_TextTranslation.ArabizingFormText("You must restart tickerchart to apply the new changes", 15), cls_TextTranslation.ArabizingFormText("You must restart tickerchart to apply the new changes", 1), cls_TextTranslation.ArabizingFormText("Change language", 0))
+            MsgBox(cls_TextTranslation.ArabizingFormText("You must restart tickerchart to apply the new changes", 15), MsgBoxStyle.Information, cls_TextTranslation.ArabizingFormText("Change language", 0))
         Catch ex As Exception
             ErrorLog(ex)
         End Try
@@ -362,7 +362,7 @@ Partial Class frm_Main
 
     Private Sub TSB_NewWatchList_Click(sender As System.Object, e As System.EventArgs) Handles TSB_NewWatchList.Click
         Try
-            Dim formWatchList As New frm_WatchList("New Watchlist")
+            Dim formWatchList As New frm_WatchList("NULL")
             If formWatchList.ShowDialog(Me) = DialogResult.OK Then
                 FillMarketsAndWatchLists()
                 ' The stored selection is the "WL:" prefix followed by the ID. The list is
@@ -395,7 +395,7 @@ Partial Class frm_Main
             ' The index is taken before the list is refilled. The item just before the deleted one
             ' is selected, for example index 3 gives index 2, and index 0 stays 0.
             Dim mySelectedIndex As Integer = 1
-            If MsgBox(cls_TextTranslation.ArabizingFormText("Do Your Realy Want To Delete", 11), cls_TextTranslation.ArabizingFormText("Do Your Realy Want To Delete", 3), cls_TextTranslation.ArabizingFormText("Delete Watchlist", 0)) = MsgBoxResult.Yes Then
+            If MsgBox(cls_TextTranslation.ArabizingFormText("Do Your Realy Want To Delete", 11), MsgBoxStyle.YesNo, cls_TextTranslation.ArabizingFormText("Delete Watchlist", 0)) = MsgBoxResult.Yes Then
                 mySelectedIndex = cmboMarkets.SelectedIndex
                 mySelectedIndex -= 1
                 If mySelectedIndex < 0 Then
@@ -404,7 +404,7 @@ Partial Class frm_Main
 
                 DB_Manager.DeleteWatchList(cls_Globals.RegistryManger.SelectedWatchList)
                 FillMarketsAndWatchLists()
-                Me.cmboMarkets.SelectedValue = Me.cmboMarkets.Items(mySelectedIndex)("SelectedValue")
+                Me.cmboMarkets.SelectedValue = Me.cmboMarkets.Items(mySelectedIndex)("ID")
             End If
 
         Catch ex As Exception

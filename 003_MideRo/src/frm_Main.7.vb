@@ -369,7 +369,7 @@ Partial Public Class frm_Main
                 If IGrid1.Rows.Count > 0 Then
                     IGrid1.Rows(0).Selected = True
                 End If
-                LoadChart("File(S)")
+                LoadChart("TSMI_UpdateDataViaInternet_Click")
             End If
         Catch ex As Exception
             ErrorLog(ex)

@@ -16,9 +16,9 @@ Partial Public Class frm_Main
 
     Private Sub ContentToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContentToolStripMenuItem.Click
         Try
-            ' Only the exact value "Arabic" opens the Arabic help. Any other language opens the
+            ' Only the exact value "ar" opens the Arabic help. Any other language opens the
             ' English file.
-            If language = "Arabic" Then
+            If language = "ar" Then
                 ' If the file is missing or has no associated viewer, Process.Start throws and the
                 ' error is only logged.
                 Dim chart As Process = Process.Start(pathTickerChart & "\Arabic\TickerChart.chm")
@@ -219,7 +219,7 @@ Partial Public Class frm_Main
             ' With no chart docked yet, open the company in a new tab instead. Exit Sub keeps
             ' LoadChart from running as well.
             If ChartDockManager1.GetDockControls.Length < 1 Then TSMI_OpenInNewTab_Click(Nothing, Nothing) : Exit Sub
-            LoadChart("Intra_day", False, -1, -1)
+            LoadChart("IGrid1_SelectionChanged", False, -1, -1)
         Catch ex As Exception
             ErrorLog(ex)
         End Try

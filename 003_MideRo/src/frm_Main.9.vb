@@ -231,7 +231,7 @@ Partial Public Class frm_Main
     Private Sub TSMI_Open_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TSMI_Open.Click
         Try
             Dim CompID As Integer = IGrid1.CurRow.Cells("ID").Value
-            LoadChart("OPEN", True, -1, -1)
+            LoadChart("IGrid1_SelectionChanged", True, -1, -1)
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try
@@ -253,7 +253,7 @@ Partial Public Class frm_Main
             Else
                 doc.OpenWith(ChartDockManager1.ActiveTabbedDocument)
             End If
-            LoadChart("NEW", True, -1, -1)
+            LoadChart("IGrid1_SelectionChanged", True, -1, -1)
             ' Activated only after LoadChart, so the tab already has its data when it becomes
             ' active.
             doc.Activate()
@@ -315,7 +315,7 @@ Partial Public Class frm_Main
             For Each Item As DataRow In cls_Globals.DB_Manager.MarketTable.Rows
                 newrow = CompanyBinding.NewRow
                 newrow(0) = Item("temp_market_id").ToString
-                If cls_Globals.language = "Greek" Then
+                If cls_Globals.language = "ar" Then
                     newrow(1) = Item("temp_region_name_c").ToString
                 Else
                     newrow(1) = Item("temp_region_name_e").ToString

@@ -66,14 +66,14 @@ Public Class frm_Search
     Private Sub frm_Search_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             If language = LANG_EN Then
-                cmboMarket.DisplayMember = "market_name"
+                cmboMarket.DisplayMember = "temp_region_name_e"
             Else
-                cmboMarket.DisplayMember = "Market_name_local"
+                cmboMarket.DisplayMember = "temp_region_name_c"
             End If
             ' DisplayMember and ValueMember are set before DataSource so that the
-            ' SelectedValueChanged raised by binding already gets a market_code rather than a row
+            ' SelectedValueChanged raised by binding already gets a market id rather than a row
             ' object.
-            cmboMarket.ValueMember = "market_code"
+            cmboMarket.ValueMember = "temp_market_id"
             cmboMarket.DataSource = DB_Manager.MarketTable
         Catch ex As Exception
             ErrorLog(ex)
@@ -88,19 +88,19 @@ Public Class frm_Search
         Try
             Dim SectorTable As DataTable = DB_Manager.GetAllSectorsByMarketID(cmboMarket.SelectedValue, COMPANY_WORLD_SECTOR)
 
-            ' An "All Categories" row with code "$" is put at index 0, so it is the default
-            ' selection and "$" reaches GetAllCompanies as the sector code.
+            ' An "All Categories" row with code 0 is put at index 0, so it is the default
+            ' selection and "0" (every category) reaches GetAllCompanies as the sector code.
             Dim row As DataRow = SectorTable.NewRow()
-            row("Sector_Name") = ArabizingFormText("All Categories", 11)
-            row("sector_code") = "$"
+            row(DB_Manager.GET_SECTOR_LT) = ArabizingFormText("All Categories", 11)
+            row(DB_Manager.GET_SECTOR_ID) = "0"
 
             SectorTable.Rows.InsertAt(row, 0)
             ' The inserted row is committed so that the table holds no pending added row when it
             ' is bound.
             SectorTable.AcceptChanges()
 
-            cmboCategory.DisplayMember = "sector_name"
-            cmboCategory.ValueMember = "sector_code"
+            cmboCategory.DisplayMember = DB_Manager.GET_SECTOR_LT
+            cmboCategory.ValueMember = DB_Manager.GET_SECTOR_ID
             cmboCategory.DataSource = SectorTable
         Catch ex As Exception
             ErrorLog(ex)
@@ -130,28 +130,28 @@ Public Class frm_Search
             Dim lvi As ListViewItem
             lstvCompanies.Items.Clear()
             For Each row In CompanyTable.Rows
-                If IsDBNull(row.Item("Ticker")) = True Then
+                If IsDBNull(row.Item("CompanySymbol")) = True Then
                     lvi = lstvCompanies.Items.Add("")
                 Else
-                    lvi = lstvCompanies.Items.Add(row.Item("Ticker"))
+                    lvi = lstvCompanies.Items.Add(row.Item("CompanySymbol"))
                 End If
-                If IsDBNull(row.Item("Company_Name")) = True Then
+                If IsDBNull(row.Item("CompanyName")) = True Then
                     lvi.SubItems.Add("")
                 Else
-                    lvi.SubItems.Add(row.Item("Company_Name"))
+                    lvi.SubItems.Add(row.Item("CompanyName"))
                 End If
-                If IsDBNull(row.Item("Market_Name")) Then
+                If IsDBNull(row.Item("MarketAbrv")) Then
                     lvi.SubItems.Add("")
                 Else
-                    lvi.SubItems.Add(row.Item("Market_Name"))
+                    lvi.SubItems.Add(row.Item("MarketAbrv"))
                 End If
-                If IsDBNull(row.Item("Company_ID")) Then
+                If IsDBNull(row.Item("CompanyID")) Then
                     lvi.SubItems.Add("")
                 Else
-                    lvi.SubItems.Add(row.Item("Company_ID"))
+                    lvi.SubItems.Add(row.Item("CompanyID"))
                     ' The item key holds the company ID so that items can be found by key. It is
                     ' left empty when the ID is DBNull.
-                    lvi.Name = CStr(row("Company_ID"))
+                    lvi.Name = CStr(row("CompanyID"))
                 End If
             Next
             If lstvCompanies.Items.Count > 0 Then

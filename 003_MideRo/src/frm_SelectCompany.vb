@@ -32,7 +32,7 @@ Public Class frm_SelectCompany
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''' Arabizing
     Private Sub SetCtrlDirection()
         Try
-            If language = "English" Then
+            If language = "en" Then
                 '########## Normal
             Else
                 '########## Arabic
@@ -65,20 +65,20 @@ Public Class frm_SelectCompany
             lstvSelectCompany.Items.Clear()
 
             For Each rowCompany As DataRow In DB_Manager.CompanyInfoByTicker(companyTicker, "")
-                Dim lstvItem As ListViewItem = lstvSelectCompany.Items.Add(rowCompany("Ticker"))
+                Dim lstvItem As ListViewItem = lstvSelectCompany.Items.Add(rowCompany("temp_ticker"))
 
-                If language = "English" Then
-                    lstvItem.SubItems.Add(rowCompany("TickerName"))
+                If language = "en" Then
+                    lstvItem.SubItems.Add(rowCompany("temp_company_name_e"))
                 Else
-                    lstvItem.SubItems.Add(rowCompany("TickerNameArb"))
+                    lstvItem.SubItems.Add(rowCompany("temp_company_name_c"))
                 End If
 
-                lstvItem.SubItems.Add(DB_Manager.MarketAbrv(rowCompany("Market")))
+                lstvItem.SubItems.Add(DB_Manager.MarketAbrv(rowCompany("temp_market_id")))
                 ' CompanyID goes in the zero-width fourth column, so each row carries its ID
                 ' without showing it; read it from SubItems(3) of SelectedLstvItem.
-                lstvItem.SubItems.Add(rowCompany("CompanyID"))
+                lstvItem.SubItems.Add(rowCompany("temp_company_id"))
 
-                lstvItem.Name = rowCompany("Ticker")
+                lstvItem.Name = rowCompany("temp_ticker")
             Next
         Catch ex As Exception
             ErrorLog(ex)

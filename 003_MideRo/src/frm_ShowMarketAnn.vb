@@ -36,7 +36,7 @@ Public Class frm_ShowMarketAnn
 
             Me.Text = ArabizingFormText("Announcement Details", 0)
 
-            If language = "Arabic" Then
+            If language = "ar" Then
                 Me.RightToLeftLayout = True
                 Me.RightToLeft = Windows.Forms.RightToLeft.Yes
             End If

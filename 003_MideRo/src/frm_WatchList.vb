@@ -114,9 +114,9 @@ Public Class frm_WatchList
             IGrid1.Cols("COL_delete").ColHdrStyle.TextAlign = iGContentAlignment.MiddleCenter
             IGrid1.Cols("COL_delete").CellStyle.TextAlign = iGContentAlignment.MiddleCenter
             IGrid1.Cols("COL_delete").Width = 100
+            IGrid1.Cols.Add("COL_symbol", cls_TextTranslation.ArabizingFormText("watchlist_form_igrid1_col_symbol", 13))
             IGrid1.Cols("COL_symbol").CellStyle.DropDownControl = myAutoCompleteList
             IGrid1.Cols("COL_symbol").CellStyle.TypeFlags = iGCellTypeFlags.RequestEditOnLostFocus
-            IGrid1.Cols.Add("COL_symbol", cls_TextTranslation.ArabizingFormText("watchlist_form_igrid1_col_symbol", 13))
             IGrid1.Cols("COL_symbol").CellStyle.Type = iGCellType.Text
             IGrid1.Cols("COL_symbol").CellStyle.ReadOnly = iGBool.False
             IGrid1.Cols("COL_symbol").CellStyle.Selectable = iGBool.False
@@ -225,7 +225,7 @@ Public Class frm_WatchList
             If rowKey Is Nothing OrElse Not IGrid1.Rows.KeyExists(rowKey) Then Exit Sub
             ' The user must confirm, and No is the default button.
             If MsgBox(cls_TextTranslation.ArabizingFormText("watchlist_form_msgbox_deleteselectiondetailsquestion", 16), _
-                          cls_TextTranslation.ArabizingFormText("yesNoButton", 3), _
+                          MsgBoxStyle.YesNo, _
                           cls_TextTranslation.ArabizingFormText("NoButtonIsDefault", 0)) = MsgBoxResult.Yes Then
                 IGrid1.Rows.RemoveAt(IGrid1.Rows(rowKey).Index)
             End If
@@ -243,7 +243,7 @@ Public Class frm_WatchList
             Dim dt As DataTable
             dt = cls_Globals.DB_Manager.CompanyTable
             For Each row As DataRow In dt.Rows
-                myAutoCompleteList.Items.Add(row.Item("ticker"))
+                myAutoCompleteList.Items.Add(row.Item("temp_ticker"))
             Next
 
 
@@ -268,9 +268,9 @@ Public Class frm_WatchList
             For Each row As DataRow In dt.Rows
                 ' Rows are filled from index 0 onward. The key marks a row as used, and an unkeyed
                 ' row counts as free.
-                IGrid1.Rows(gridRow).Key = row.Item("InstrumentID")
-                IGrid1.Rows(gridRow).Cells("COL_symbol").Value = row.Item("symbol")
-                IGrid1.Rows(gridRow).Cells("COL_hidden").Value = row.Item("name")
+                IGrid1.Rows(gridRow).Key = row.Item("CompanyID")
+                IGrid1.Rows(gridRow).Cells("COL_symbol").Value = row.Item("CompanySymbol")
+                IGrid1.Rows(gridRow).Cells("COL_hidden").Value = row.Item("CompanyName")
 
                 gridRow += 1
                 ' This keeps 25 free rows after the last used one, so the next gridRow index
@@ -295,10 +295,10 @@ Public Class frm_WatchList
 
     Private Sub txtSuggestion_AutoCompleteSelectSuggestion(ByVal symbol As String) Handles txtSuggestion.AutoCompleteSelectSuggestion
         Try
-            ' The text between parentheses is taken as the symbol. For "(ABC)" the start is 1 and
+            ' The text between brackets is taken as the symbol. For "[ABC]" the start is 1 and
             ' the length is 4 - 1 = 3, giving "ABC".
-            If symbol.Contains("(") AndAlso symbol.Contains(")") Then
-                symbol = symbol.Substring(symbol.IndexOf("(") + 1, symbol.IndexOf(")") - 1)
+            If symbol.Contains("[") AndAlso symbol.Contains("]") Then
+                symbol = symbol.Substring(symbol.IndexOf("[") + 1, symbol.IndexOf("]") - 1)
             End If
             SelectSuggestion(symbol)
         Catch ex As Exception
@@ -428,7 +428,7 @@ Public Class frm_WatchList
             ' A ticker can match several companies. In that case the user picks one, and
             ' SubItems(3) of the chosen item holds the InstrumentID.
             If rows.Length = 1 Then
-                instrumentID = CType(rows(0).Item("InstrumentID"), String)
+                instrumentID = CType(rows(0).Item("temp_company_id"), String)
             ElseIf rows.Length > 1 Then
                 f = New frm_SelectCompany(symbol)
                 Dim diaResult As DialogResult = f.ShowDialog(Me)
@@ -441,7 +441,7 @@ Public Class frm_WatchList
             If instrumentID = "NULL" Then
                 MsgBox(Replace(cls_TextTranslation.ArabizingFormText("watchlist_form_msgbox_unknowntickercode", 14), _
                         "_ticker_", symbol), _
-                        cls_TextTranslation.ArabizingFormText("okOnlyButton", 2), _
+                        MsgBoxStyle.OkOnly, _
                         cls_TextTranslation.ArabizingFormText("OkButtonIsDefault", 0))
                 Me.Text = ""
                 Me.Focus()
@@ -458,7 +458,7 @@ Public Class frm_WatchList
             If IGrid1.Rows.KeyExists(instrumentID) Then
                 MsgBox(Replace(cls_TextTranslation.ArabizingFormText("watchlist_form_msgbox_codealreadyinlist", 15), _
                         "_ticker_", symbol), _
-                        cls_TextTranslation.ArabizingFormText("okOnlyButton", 2), _
+                        MsgBoxStyle.OkOnly, _
                         cls_TextTranslation.ArabizingFormText("OkButtonIsDefault", 0))
 
                 If Not IGrid1.CurCell Is Nothing AndAlso IGrid1.CurCell.Value = symbol Then
@@ -478,12 +478,12 @@ Public Class frm_WatchList
             Next
 
             IGrid1.Rows(rowIndex).Key = instrumentID
-            IGrid1.Rows(rowIndex).Cells(0).Value = row.Item("symbol")
-            ' The English layout shows the "name" column, and any other language shows "l_a_name".
+            IGrid1.Rows(rowIndex).Cells("COL_symbol").Value = row.Item("temp_ticker")
+            ' The English layout shows the English name, and any other language the local one.
             If cls_Globals.language = "en" Then
-                IGrid1.Rows(rowIndex).Cells(1).Value = row.Item("name")
+                IGrid1.Rows(rowIndex).Cells("COL_hidden").Value = row.Item("temp_company_name_e")
             Else
-                IGrid1.Rows(rowIndex).Cells(1).Value = row.Item("l_a_name")
+                IGrid1.Rows(rowIndex).Cells("COL_hidden").Value = row.Item("temp_company_name_c")
             End If
 
             'Ensure the row is visible
@@ -561,13 +561,13 @@ Public Class frm_WatchList
 
             If txtWatchlistName.Text.Trim = "" Then
                 MsgBox(cls_TextTranslation.ArabizingFormText("watchlist_form_msgbox_insertwatchlistname", 1), _
-                            cls_TextTranslation.ArabizingFormText("okOnlyButton", 2), _
+                            MsgBoxStyle.OkOnly, _
                             cls_TextTranslation.ArabizingFormText("OkButtonIsDefault", 0))
                 Exit Sub
             End If
             If selectedItems.Count < 1 Then
                 MsgBox(cls_TextTranslation.ArabizingFormText("watchlist_form_msgbox_selectcompanyorsectorfisrt", 2), _
-                            cls_TextTranslation.ArabizingFormText("okOnlyButton", 2), _
+                            MsgBoxStyle.OkOnly, _
                             cls_TextTranslation.ArabizingFormText("OkButtonIsDefault", 0))
                 Exit Sub
             End If
@@ -623,12 +623,12 @@ Public Class frm_WatchList
                         Next
 
                         IGrid1.Rows(iGridRowCount).Key = company
-                        IGrid1.Rows(iGridRowCount).Cells(0).Value = row.Item("symbol")
+                        IGrid1.Rows(iGridRowCount).Cells("COL_symbol").Value = row.Item("temp_ticker")
 
                         If cls_Globals.language = "en" Then
-                            IGrid1.Rows(iGridRowCount).Cells(1).Value = row.Item("name")
+                            IGrid1.Rows(iGridRowCount).Cells("COL_hidden").Value = row.Item("temp_company_name_e")
                         Else
-                            IGrid1.Rows(iGridRowCount).Cells(1).Value = row.Item("l_a_name")
+                            IGrid1.Rows(iGridRowCount).Cells("COL_hidden").Value = row.Item("temp_company_name_c")
                         End If
 
                         'Ensure the row is visible

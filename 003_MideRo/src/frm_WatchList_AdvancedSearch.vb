@@ -30,14 +30,14 @@ Public Class frm_WatchList_AdvancedSearch
             Me.InitGrid(Me.IGridAvailableCompanies)
             Me.InitGrid(Me.IGridSelectedCompanies)
 
-            If cls_Globals.language = "AC" Then
-                Me.cmboMarket.DisplayMember = "AC_Name"
+            If cls_Globals.language = "en" Then
+                Me.cmboMarket.DisplayMember = "temp_region_name_e"
             Else
-                Me.cmboMarket.DisplayMember = "LT_Name"
+                Me.cmboMarket.DisplayMember = "temp_region_name_c"
             End If
-            Me.cmboMarket.ValueMember = "ID"
+            Me.cmboMarket.ValueMember = "temp_market_id"
             ' DataSource is assigned last because it raises SelectedValueChanged. ValueMember must
-            ' already be "ID" so that SelectedValue is the ID string rather than a DataRowView
+            ' already be "temp_market_id" so that SelectedValue is the ID string rather than a DataRowView
             ' when the sector handler casts it.
             Me.cmboMarket.DataSource = cls_Globals.DB_Manager.MarketTable
         Catch ex As Exception
@@ -50,9 +50,9 @@ Public Class frm_WatchList_AdvancedSearch
     Private Sub SetCtrlDirection()
         Try
 
-            ' With language "AC" the designer layout is kept as is; every other language gets the
+            ' With language "en" the designer layout is kept as is; every other language gets the
             ' mirrored layout.
-            If cls_Globals.language = "AC" Then
+            If cls_Globals.language = "en" Then
                 Return
             End If
 
@@ -173,11 +173,11 @@ Public Class frm_WatchList_AdvancedSearch
                     ' Cells(0) and Cells(1) are the "chart" and "notecode" columns, in the order
                     ' InitGrid adds them. Reordering those Cols.Add calls changes which values
                     ' land where here.
-                    row.Cells(0).Value = dr("CO_Name")
-                    If cls_Globals.language = "AC" Then
-                        row.Cells(1).Value = dr("Market_AC")
+                    row.Cells(0).Value = dr("temp_company_name_e")
+                    If cls_Globals.language = "en" Then
+                        row.Cells(1).Value = dr("temp_ticker")
                     Else
-                        row.Cells(1).Value = dr("Market_LT")
+                        row.Cells(1).Value = dr("temp_ticker")
                     End If
                 End If
             Next
@@ -309,11 +309,11 @@ Public Class frm_WatchList_AdvancedSearch
             Me.IGridAvailableCompanies.Rows.Clear()
             For Each dr In dtCompanies.Rows
                 row = Me.IGridAvailableCompanies.Rows.Add
-                ' TR_TRADEID becomes the row key. Keys are what KeyExists compares and what OK
+                ' The company id becomes the row key. Keys are what KeyExists compares and what OK
                 ' writes back, so they must match the IDs Load passes to CompanyInfoByID.
-                row.Key = CType(dr.Item("TR_TRADEID"), String)
-                row.Cells("chart").Value = dr.Item("CO_Name")
-                row.Cells("notecode").Value = dr.Item("TR_CODE")
+                row.Key = CType(dr.Item("CompanyID"), String)
+                row.Cells("chart").Value = dr.Item("CompanyName")
+                row.Cells("notecode").Value = dr.Item("CompanySymbol")
             Next
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)

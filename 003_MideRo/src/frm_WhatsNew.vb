@@ -15,9 +15,9 @@ Public Class frm_WhatsNew
             Me.Text = String.Format(cls_TextTranslation.ArabizingFormText("Welcome to {0}{1}", 0), cls_Globals.DB_Manager.GetTickerChartTrendVersion())
             btnShowAgain.Text = cls_TextTranslation.ArabizingFormText("Keep showing this page after every update (Recommended)", 1)
             btnDontShow.Text = cls_TextTranslation.ArabizingFormText("Don't show this page after every update", 2)
-            ' Any language other than "English" mirrors the layout. Texts are set above this
+            ' Any language other than "en" mirrors the layout. Texts are set above this
             ' check, so every language gets them.
-            If cls_Globals.language = "English" Then Exit Sub
+            If cls_Globals.language = "en" Then Exit Sub
             Me.RightToLeft = Windows.Forms.RightToLeft.Yes
             Me.RightToLeftLayout = True
             Panel1.Mirrored = True

@@ -26,8 +26,8 @@ Public Class frm_settings
 
     Private Sub SetCtrlDirection()
         Try
-            ' Any language other than "ENG" gets the right-to-left layout.
-            If cls_Globals.language = "ENG" Then Exit Sub
+            ' Any language other than "en" gets the right-to-left layout.
+            If cls_Globals.language = "en" Then Exit Sub
 
             ' RightToLeftLayout mirrors the form only when RightToLeft is also Yes, so both are
             ' set.
@@ -346,7 +346,7 @@ Public Class frm_settings
     Private Sub btnRebuildMSData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRebuildMSData.Click
         Try
             If chk_UseDailyDataWithMetaStock.Checked = False And chk_UseIntraday15minDataWithMetaStock.Checked = False And chk_UseIntraday1minDataWithMetaStock.Checked = False Then
-                MsgBox(std.ArabizingFormText("select metastock interval to work with", 42), std.ArabizingFormText("Information", 2), std.ArabizingFormText("Button", 0))
+                MsgBox(std.ArabizingFormText("select metastock interval to work with", 42), MsgBoxStyle.Information, std.ArabizingFormText("Button", 0))
                 Exit Sub
             Else
                 Dim dt As DataTable = Nothing
@@ -361,7 +361,7 @@ Public Class frm_settings
                 ' More than 2000 companies in the selection stops the rebuild: 2000 rows go ahead,
                 ' 2001 rows show the message and return.
                 If dt.Rows.Count > 2000 Then
-                    MsgBox(std.ArabizingFormText("metastock limit exceeded, try smaller selection", 52), std.ArabizingFormText("Information", 2), std.ArabizingFormText("Button", 0))
+                    MsgBox(std.ArabizingFormText("metastock limit exceeded, try smaller selection", 52), MsgBoxStyle.Information, std.ArabizingFormText("Button", 0))
 
                     Exit Sub
                 End If
@@ -412,7 +412,7 @@ Public Class frm_settings
             ' OK refuses to save anything unless at least one MetaStock interval is checked. This
             ' applies even when MetaStock updating is switched off.
             If chk_UseDailyDataWithMetaStock.Checked = False And chk_UseIntraday15minDataWithMetaStock.Checked = False And chk_UseIntraday1minDataWithMetaStock.Checked = False Then
-                MsgBox(std.ArabizingFormText("select metastock interval to work with", 42), std.ArabizingFormText("Information", 2), std.ArabizingFormText("Button", 0))
+                MsgBox(std.ArabizingFormText("select metastock interval to work with", 42), MsgBoxStyle.Information, std.ArabizingFormText("Button", 0))
                 Exit Sub
             End If
 
@@ -487,7 +487,7 @@ Public Class frm_settings
             For Each row As DataRow In cls_Globals.DB_Manager.MarketTable.Rows
                 rw = dt.NewRow
                 rw.Item("ID") = row("Market_ID").ToString
-                If cls_Globals.language = "ENG" Then
+                If cls_Globals.language = "en" Then
                     rw.Item("DescriptionDisplay") = row("Description_ENG").ToString()
                 Else
                     rw.Item("DescriptionDisplay") = row("Description_ARA").ToString()

@@ -1,0 +1,139 @@
+''' <summary>
+''' The program's jobs on local data (issue 7), each run from the main window as a user runs it, on the flat
+''' database and registry of MideRoTests (the same temp folder and helpers).
+''' </summary>
+Partial Public Class MideRoTests
+
+    ''' <summary>Two markets; ALF stands in both (an ambiguous ticker); three days of quotes for each company.</summary>
+    Private Shared Function StartWithQuotes() As frm_Main
+        cls_Globals.RegistryManger = New cls_Registry
+        cls_Globals.DB_Manager = New cls_DatabaseOperation
+        cls_Globals.DB_Manager.ImportMarket(MarketFolder("1", "AAA"))
+        cls_Globals.DB_Manager.ImportMarket(MarketFolder("2", "BBB"))
+        cls_Globals.DB_Manager.InsertCompany(Join({"11|0|ALF|1|Alpha|Alpha|5|N|Y", "12|0|BET|1|Beta|Beta|5|N|Y", "21|0|GAM|2|Gamma|Gamma|6|N|Y", "22|0|ALF|2|Alfa|Alfa|6|N|Y"}, vbNewLine))
+        Dim quotes As New List(Of String)
+        For Each id As Integer In {11, 12, 21, 22}
+            For day As Integer = 1 To 3
+                quotes.Add(String.Format("{0:yyyy-MM-dd}|{1}|{2}|0|{3}|{4}|{5}|{6}|N|0", Date.Today.AddDays(day - 4), id, 1000 * day, id + day, id + day + 2, id + day - 1, id + day + 1))
+            Next
+        Next
+        cls_Globals.DB_Manager.InsertData(Join(quotes.ToArray(), vbCrLf))
+        cls_Globals.RegistryManger.SelectedWatchList = "1"
+        Return StartMain()
+    End Function
+
+    ''' <summary>Acts once on the first open window of type T (that matches).</summary>
+    Private Shared Function Answer(Of T As Form)(ByVal act As Action(Of T), Optional ByVal match As Func(Of T, Boolean) = Nothing) As Timer
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   Dim form As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) match Is Nothing OrElse match(f))
+                                   If form Is Nothing Then Return
+                                   timer.Stop()
+                                   act(form)
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    ''' <summary>Presses the button of that text in each message box shown while it runs; Tag counts the boxes.</summary>
+    Private Shared Function Press(ByVal text As String) As Timer
+        Dim timer As New Timer With {.Interval = 100, .Tag = 0}
+        AddHandler timer.Tick, Sub()
+                                   For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
+                                       timer.Tag += 1
+                                       FindButton(box, text).PerformClick()
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    Private Shared Function FindButton(ByVal parent As Control, ByVal text As String) As Button
+        For Each c As Control In parent.Controls
+            If TypeOf c Is Button AndAlso c.Visible AndAlso c.Text.Replace("&", "") = text Then Return c
+            Dim inner As Button = FindButton(c, text)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Sub Pump(Optional ByVal times As Integer = 10)
+        For i As Integer = 1 To times
+            Application.DoEvents()
+            Threading.Thread.Sleep(30)
+        Next
+    End Sub
+
+    Private Shared Function Charts(ByVal main As frm_Main) As frm_Chart()
+        Return main.ChartDockManager1.GetDockControls().Select(Function(d) DirectCast(d.Controls(0), frm_Chart)).ToArray()
+    End Function
+
+    ''' <summary>A private field of a window (what it holds or was handed).</summary>
+    Private Shared Function Field(ByVal target As Object, ByVal name As String) As Object
+        Return target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(target)
+    End Function
+
+    ''' <summary>The quotes the chart window read for its company and handed to the chart control.</summary>
+    Private Shared Function Closes(ByVal chart As frm_Chart) As Double()
+        Return Field(chart, "m_Close")
+    End Function
+
+    ''' <summary>A click on a grid row as the user makes it: the pointer moves over the row and clicks (Ctrl+click: the "open in new tab" item it calls).</summary>
+    Private Shared Sub ClickRow(ByVal main As frm_Main, ByVal row As Integer, Optional ByVal ctrl As Boolean = False)
+        Dim y As Integer = main.IGrid1.GetRowDisplayRectangle(row, False).Y + 2
+        Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        GetType(Control).GetMethod("OnMouseMove", flags).Invoke(main.IGrid1, {New MouseEventArgs(MouseButtons.None, 0, 5, y, 0)})
+        main.IGrid1.SetCurRow(row)
+        If ctrl Then main.TSMI_OpenInNewTab.PerformClick() Else GetType(Control).GetMethod("OnMouseClick", flags).Invoke(main.IGrid1, {New MouseEventArgs(MouseButtons.Left, 1, 5, y, 0)})
+        Pump()
+    End Sub
+
+    <Fact>
+    Public Sub P2ChartsOpenFromTheGridInTabsTheSearchBoxAndTheSymbolDialog()
+        Using AnswerDialogs()
+            Dim main As frm_Main = StartWithQuotes()
+            ClickRow(main, 1)
+            Dim chart As frm_Chart = main.m_ActiveChartControl
+            Assert.Equal(12, chart.CompanyID)
+            Assert.Equal({14.0, 15, 16}, Closes(chart))
+            Assert.StartsWith("Beta - ", main.ChartDockManager1.GetDockControls().Single(Function(d) d.Controls(0) Is chart).TabText)
+            Dim tabs As Integer = Charts(main).Length
+            ClickRow(main, 0, True)
+            Assert.Equal(tabs + 1, Charts(main).Length)
+            Assert.NotSame(chart, main.m_ActiveChartControl)
+            Assert.Equal(11, main.m_ActiveChartControl.CompanyID)
+            Assert.Equal(12, chart.CompanyID)
+            main.txtSuggestions.Text = "BET"
+            main.tspGo.PerformClick() : Pump()
+            Assert.Equal(12, main.m_ActiveChartControl.CompanyID)
+            Using message As Timer = Press("OK")
+                main.txtSuggestions.Text = "XYZ"
+                main.tspGo.PerformClick() : Pump()
+                Assert.Equal(1, message.Tag)
+            End Using
+            Assert.Equal(12, main.m_ActiveChartControl.CompanyID)
+            Using Answer(Of frm_SelectCompany)(Sub(f)
+                                                   Dim item As ListViewItem = f.lstvSelectCompany.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = "BBB")
+                                                   item.Selected = True
+                                                   GetType(Control).GetMethod("OnMouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f.lstvSelectCompany, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                                               End Sub)
+                main.txtSuggestions.Text = "ALF"
+                main.tspGo.PerformClick() : Pump()
+            End Using
+            Assert.Equal(22, main.m_ActiveChartControl.CompanyID)
+            Assert.Equal({24.0, 25, 26}, Closes(main.m_ActiveChartControl))
+            Using Answer(Of frm_Search)(Sub(f)
+                                            f.cmboMarket.SelectedValue = "2"
+                                            f.txtCompanyName.Text = "GAM"
+                                            f.btnSearch.PerformClick()
+                                            f.btnOK.PerformClick()
+                                        End Sub)
+                chart.SymbolToolStripMenuItem.PerformClick() : Pump()
+            End Using
+            Assert.Equal(21, chart.CompanyID)
+            Assert.Equal({23.0, 24, 25}, Closes(chart))
+            CloseMain(main)
+        End Using
+    End Sub
+
+End Class
