@@ -39,7 +39,7 @@ Partial Public Class MideRoTests
     Private Shared Function Press(ByVal text As String) As Timer
         Dim timer As New Timer With {.Interval = 100, .Tag = 0}
         AddHandler timer.Tick, Sub()
-                                   For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
+                                   For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso FindButton(f, text) IsNot Nothing).ToArray()
                                        timer.Tag += 1
                                        FindButton(box, text).PerformClick()
                                    Next
@@ -132,6 +132,77 @@ Partial Public Class MideRoTests
             End Using
             Assert.Equal(21, chart.CompanyID)
             Assert.Equal({23.0, 24, 25}, Closes(chart))
+            CloseMain(main)
+        End Using
+    End Sub
+
+    Private Shared Function GridIDs(ByVal main As frm_Main) As String()
+        Return Enumerable.Range(0, main.IGrid1.Rows.Count).Select(Function(i) CStr(main.IGrid1.Rows(i).Cells("ID").Value)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub P3WatchListsAreMadeRenamedFilledEmptiedAndDeleted()
+        Using dialogs As Timer = AnswerDialogs(), message As Timer = Press("OK"), confirm As Timer = Press("Yes")
+            Dim main As frm_Main = StartWithQuotes()
+            Using bulk As Timer = Answer(Of frm_BulkCompanyInsert)(Sub(f)
+                                                        f.Controls.OfType(Of TextBox).Single().Text = "GAM" & vbCrLf & "XYZ"
+                                                        f.DialogResult = DialogResult.OK
+                                                    End Sub),
+                  list As Timer = Answer(Of frm_WatchList)(Sub(f)
+                                               f.txtSuggestion.Text = "BET"
+                                               f.TSB_Add.PerformClick()
+                                               f.TSB_AddBulk.PerformClick()
+                                               f.txtWatchlistName.Text = " "
+                                               f.btnOk.PerformClick()
+                                               f.txtWatchlistName.Text = "Tech"
+                                               f.btnOk.PerformClick()
+                                           End Sub)
+                main.TSB_NewWatchList.PerformClick() : Pump()
+            End Using
+            Assert.Equal(2, message.Tag)
+            Assert.Equal("Tech", main.cmboMarkets.Text)
+            Assert.Equal({"12", "21"}, GridIDs(main))
+            Using search As Timer = Answer(Of frm_WatchList_AdvancedSearch)(Sub(f)
+                                                              f.cmboMarket.SelectedValue = "1"
+                                                              f.btnSearch.PerformClick()
+                                                              f.btnAddAll.PerformClick()
+                                                              f.btnOK.PerformClick()
+                                                          End Sub),
+                  list As Timer = Answer(Of frm_WatchList)(Sub(f)
+                                               f.TSB_AdvancedSearch.PerformClick()
+                                               f.txtWatchlistName.Text = "Banks"
+                                               f.btnOk.PerformClick()
+                                           End Sub)
+                main.TSB_NewWatchList.PerformClick() : Pump()
+            End Using
+            Dim banks As String = main.cmboMarkets.SelectedValue
+            Assert.Equal({"11", "12"}, GridIDs(main))
+            Using Answer(Of frm_WatchList)(Sub(f)
+                                               Assert.Equal("Banks", f.txtWatchlistName.Text)
+                                               f.txtWatchlistName.Text = "Big banks"
+                                               f.btnOk.PerformClick()
+                                           End Sub)
+                main.TSB_RenameSelectedWatchList.PerformClick() : Pump()
+            End Using
+            Using Answer(Of frm_WatchList)(Sub(f)
+                                               f.txtSuggestion.Text = "GAM"
+                                               f.TSB_Add.PerformClick()
+                                               f.btnOk.PerformClick()
+                                           End Sub)
+                main.TSB_AddCompanyToWatchList.PerformClick() : Pump()
+            End Using
+            Assert.Equal("Big banks", main.cmboMarkets.Text)
+            Assert.Equal({"11", "12", "21"}, GridIDs(main))
+            ClickRow(main, 1)
+            main.TSB_RemoveCompanyFromWatchList.PerformClick() : Pump()
+            Assert.Equal({"11", "21"}, GridIDs(main))
+            Assert.Equal({"11", "21"}, New cls_DatabaseOperation().GetAllCompaniesByMarketID(banks).Rows.Cast(Of Data.DataRow).Select(Function(r) CStr(r("CompanyID"))).ToArray())
+            main.TSB_DeleteSelectedWatchList.PerformClick() : Pump()
+            Assert.Equal(1, confirm.Tag)
+            Assert.Equal("Tech", main.cmboMarkets.Text)
+            Dim lists As Data.DataTable = New cls_DatabaseOperation().GetAllWatchLists()
+            Assert.Contains("Tech", lists.Rows.Cast(Of Data.DataRow).Select(Function(r) CStr(r("temp_watchlist_name"))))
+            Assert.DoesNotContain(banks, lists.Rows.Cast(Of Data.DataRow).Select(Function(r) "WL:" & CStr(r("temp_watchlist_id"))))
             CloseMain(main)
         End Using
     End Sub
