@@ -1119,9 +1119,9 @@ Public Class cls_DatabaseOperation
     ''' </summary>
     Public Sub InsertMarketAnn(ByVal dataInsertUpdate As String)
         Try
-            Dim pattern As String = "<row Id=""([0-9A-Za-z]{1,32})"" Announcement_ID=""([0-9/\-: ]{8,19})"" Market_ABBR=""([0-9A-Za-z]{0,})"" Source=""([0-9a-zA-Z%]+)"" Symbol=""([0-9A-Za-z*]{0,})"" Src_CN=""([A-Za-z0-9%@:. ]{0,}).{3,}?</row>"
+            Dim pattern As String = "<row Id=""([0-9A-Za-z]{1,32})"" Announcement_ID=""([0-9/\-: ]{8,19})"" Market_ABBR=""([0-9A-Za-z]{0,})"" Source=""([0-9a-zA-Z%]+)"" Symbol=""([0-9A-Za-z*]{0,})"" Src_CN=""([A-Za-z0-9%@:. ]{0,})"">(.*?)</row>"
             ' Singleline lets "." cross line breaks, so one row may span several lines. The lazy
-            ' ".{3,}?" stops each match at the first "</row>" after the attributes.
+            ' "(.*?)", the announcement's text, stops each match at the first "</row>" after the attributes.
             Dim rgxAnnouncement As New Text.RegularExpressions.Regex(pattern, Text.RegularExpressions.RegexOptions.Singleline)
             Dim matches As Text.RegularExpressions.MatchCollection = rgxAnnouncement.Matches(dataInsertUpdate)
             If matches.Count < 1 Then
@@ -1138,12 +1138,12 @@ Public Class cls_DatabaseOperation
                 ' full "yyyy-MM-dd HH:mm:ss". A shorter value throws, stops the remaining rows,
                 ' and leaves the index unsaved.
                 Announcement_ID = DateTime.ParseExact(m.Groups(2).Value, "yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture).ToOADate
-                Ticker = m.Groups(3).Value
-                Title = m.Groups(4).Value
-                AnnSource = m.Groups(5).Value
-                AnnURL = m.Groups(6).Value
-                SRC_CN = m.Groups(7).Value
-                Source = m.Groups(8).Value
+                Ticker = m.Groups(5).Value
+                Title = m.Groups(6).Value
+                AnnSource = m.Groups(7).Value
+                AnnURL = m.Groups(8).Value
+                SRC_CN = m.Groups(3).Value
+                Source = m.Groups(4).Value
                 action = m.Groups(9).Value
                 ' An id already in the index with action "N" is removed from the index and its
                 ' file deleted; otherwise its file is rewritten with flag "N". New ids get an
@@ -1964,7 +1964,7 @@ Public Class cls_DatabaseOperation
 #Region "Announcements"
 
     ''' <summary>
-    ''' Watchlist ids give an empty table. "Company" filters by ticker; "Market" matches the
+    ''' Watchlist ids give an empty table. "Selected" filters by the company's ticker; "Last" matches the market's
     ''' abbreviation with LIKE and keeps announcements from the last lastDays days. Results come
     ''' newest first.
     ''' </summary>
@@ -1975,12 +1975,12 @@ Public Class cls_DatabaseOperation
             End If
 
             Dim strQuery As String = ""
-            If viewOption = "Company" Then
-                strQuery &= "temp_ticker = '" & companyID & "'"
-            ElseIf viewOption = "Market" Then
+            If viewOption = "Selected" Then
+                strQuery &= "temp_ticker = '" & CompanySymbol(companyID) & "'"
+            ElseIf viewOption = "Last" Then
                 ' The cutoff is a whole day: with today at OADate 45000.75 and lastDays 7, rows
                 ' dated 44993 or later are kept.
-                strQuery &= "temp_market_abbr like '" & marketID & "' and temp_ann_index_date >= " & CInt(Math.Floor(Date.Now.ToOADate() - lastDays))
+                strQuery &= "temp_market_abbr like '" & MarketAbrv(marketID) & "' and temp_ann_index_date >= " & CInt(Math.Floor(Date.Now.ToOADate() - lastDays))
             End If
 
             If Not showAllLanguages Then
@@ -2003,7 +2003,7 @@ Public Class cls_DatabaseOperation
             Dim drNew As DataRow
             dtResults.AcceptChanges()
             For Each dr As DataRow In drRows
-                arrData = Split(m_FlatDB_Manager.ReadAnnouncement(dr("temp_source"), dr("temp_market_abbr"), dr("temp_market_announcement_id")), vbNewLine)
+                arrData = Split(m_FlatDB_Manager.ReadAnnouncement(dr("temp_source"), dr("temp_market_abbr"), dr("temp_market_announcement_id")), cls_Globals.COLUMN_SEPERATOR)
                 ' Announcements whose file does not read back as exactly 5 lines are left out.
                 If arrData.Length <> 5 Then 'company deleted do not add it to th list
                     Continue For
@@ -2020,7 +2020,7 @@ Public Class cls_DatabaseOperation
 
 
                 drNew("annID") = dr("temp_ann_index_date")
-                drNew("annSymbol") = CompanySymbol(dr("temp_ticker"))
+                drNew("annSymbol") = dr("temp_ticker")
                 drNew("annTitle") = dr("temp_market_announcement_id")
                 drNew("annSource") = arrData(1)
                 drNew("annURL") = dr("temp_market_abbr")
@@ -2063,7 +2063,7 @@ Public Class cls_DatabaseOperation
             dtResults.Columns.Add(New DataColumn("annLang", GetType(String)))
             dtResults.AcceptChanges()
 
-            Dim arrData() As String = Split(m_FlatDB_Manager.ReadAnnouncement(drRows(0)("temp_source"), drRows(0)("temp_market_abbr"), drRows(0)("temp_market_announcement_id")), vbNewLine)
+            Dim arrData() As String = Split(m_FlatDB_Manager.ReadAnnouncement(drRows(0)("temp_source"), drRows(0)("temp_market_abbr"), drRows(0)("temp_market_announcement_id")), cls_Globals.COLUMN_SEPERATOR)
             If arrData.Length <> 5 Then
                 Return New DataTable 'not equal to five means the file was not read successfully
             End If
@@ -2097,7 +2097,7 @@ Public Class cls_DatabaseOperation
             Dim drRows() As DataRow = m_DtAnnouncementIndex.Select("temp_market_announcement_id ='" & annID & "'")
             If drRows.Length < 1 Then Exit Sub
 
-            Dim arrData() As String = Split(m_FlatDB_Manager.ReadAnnouncement(drRows(0)("temp_source"), drRows(0)("temp_market_abbr"), drRows(0)("temp_market_announcement_id")), vbNewLine)
+            Dim arrData() As String = Split(m_FlatDB_Manager.ReadAnnouncement(drRows(0)("temp_source"), drRows(0)("temp_market_abbr"), drRows(0)("temp_market_announcement_id")), cls_Globals.COLUMN_SEPERATOR)
             If arrData.Length <> 5 Then
                 Exit Sub 'not equal to five means the file was not read successfully
             End If

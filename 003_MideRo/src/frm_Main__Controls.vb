@@ -34,42 +34,42 @@ Partial Public Class frm_Main
                 IGridAnnouncements.Rows.Count = dt.Rows.Count
                 Dim i As Integer = 0
                 For Each dr As DataRow In dt.Rows
-                    If IsDBNull(dr("st_dtmPublishedDate_RE")) Then
-                        IGridAnnouncements.Rows(i).Cells("colAnncDate").Value = ""
+                    If IsDBNull(dr("annID")) Then
+                        IGridAnnouncements.Rows(i).Cells("col_date").Value = ""
                     Else
                         ' The stored value is an OLE Automation date: whole days since 30 Dec 1899
                         ' plus the time of day as a fraction. For example, 1.5 is 31 Dec 1899 at
                         ' 12:00.
-                        IGridAnnouncements.Rows(i).Cells("colAnncDate").Value = Date.FromOADate(dr("st_dtmPublishedDate_RE")).ToString("dd MMM yyyy") '59340.2337152778
+                        IGridAnnouncements.Rows(i).Cells("col_date").Value = Date.FromOADate(dr("annID")).ToString("dd MMM yyyy") '59340.2337152778
                     End If
-                    If IsDBNull(dr("MarketName_EN")) Then
-                        IGridAnnouncements.Rows(i).Cells("colMarket").Value = ""
+                    If IsDBNull(dr("annURL")) Then
+                        IGridAnnouncements.Rows(i).Cells("col_prices").Value = ""
                     Else
-                        IGridAnnouncements.Rows(i).Cells("colMarket").Value = dr("MarketName_EN")
+                        IGridAnnouncements.Rows(i).Cells("col_prices").Value = dr("annURL")
                     End If
-                    If IsDBNull(dr("st_strShortHeadlines_RE")) Then
-                        IGridAnnouncements.Rows(i).Cells("colAnncHeader").Value = ""
+                    If IsDBNull(dr("annSource")) Then
+                        IGridAnnouncements.Rows(i).Cells("col_wave").Value = ""
                     Else
                         ' Line breaks become spaces so the headline fits on one grid line.
-                        IGridAnnouncements.Rows(i).Cells("colAnncHeader").Value = Replace(dr("st_strShortHeadlines_RE"), vbCrLf, " ")
+                        IGridAnnouncements.Rows(i).Cells("col_wave").Value = Replace(dr("annSource"), vbCrLf, " ")
                     End If
-                    If IsDBNull(dr("st_strActualDocHeadlines_RE")) Then
-                        IGridAnnouncements.Rows(i).Cells("colAnncBody").Value = ""
-                    Else  'st_strActualDocHeadlines_RE
-                        IGridAnnouncements.Rows(i).Cells("colAnncBody").Value = dr("st_strShortHeadlines_RE")
-                        ' The row key is set only when the full-document headline is present.
-                        IGridAnnouncements.Rows(i).Key = dr("st_intActualAnnID_PK")
+                    If IsDBNull(dr("annTitle")) Then
+                        IGridAnnouncements.Rows(i).Cells("col_time").Value = ""
+                    Else  'annTitle: the announcement's id, which a double-click opens
+                        IGridAnnouncements.Rows(i).Cells("col_time").Value = dr("annTitle")
+                        ' The row key is set only when the announcement's id is present.
+                        IGridAnnouncements.Rows(i).Key = dr("annTitle")
                     End If
-                    If IsDBNull(dr("col_bitIsDisclosed")) Then
-                        IGridAnnouncements.Rows(i).Cells("col_bitIsDisclosed").Value = ""
+                    If IsDBNull(dr("annHasSupplement")) Then
+                        IGridAnnouncements.Rows(i).Cells("col_message").Value = ""
                     Else
-                        IGridAnnouncements.Rows(i).Cells("col_bitIsDisclosed").Value = dr("col_bitIsDisclosed")
+                        IGridAnnouncements.Rows(i).Cells("col_message").Value = dr("annHasSupplement")
                     End If
 
                     ' Restored announcements are shown in bold until the row is opened by
                     ' double-click.
-                    If Not IsDBNull(dr("st_bitRestoredAnnouncement")) Then
-                        If dr("st_bitRestoredAnnouncement") = True Then
+                    If Not IsDBNull(dr("annHasSupplement")) Then
+                        If dr("annHasSupplement") = True Then
                             IGridAnnouncements.Rows(i).Font = m_BodyBoldFont
                         End If
                     End If
@@ -171,11 +171,11 @@ Partial Public Class frm_Main
 
                 ' Rows with a blank body cell, including the 40 placeholder rows, do not open
                 ' anything.
-                If Trim(IGridAnnouncements.Rows(GridAnnouncementRowIndex).Cells("colAnncBody").Value) = String.Empty Then
+                If Trim(IGridAnnouncements.Rows(GridAnnouncementRowIndex).Cells("col_time").Value) = String.Empty Then
                     Exit Sub
                 End If
 
-                RegistryManger.Ann_AnnID = IGridAnnouncements.Rows(GridAnnouncementRowIndex).Cells("colAnncBody").Value
+                RegistryManger.Ann_AnnID = IGridAnnouncements.Rows(GridAnnouncementRowIndex).Cells("col_time").Value
                 ' Opening a row clears its bold restored-announcement styling.
                 IGridAnnouncements.Rows(GridAnnouncementRowIndex).Font = m_BodyRegularFont
 

@@ -84,30 +84,27 @@ Public Class frm_ShowMarketAnn
 
             Dim row As DataRow = data.Rows.Item(0)
 
-            Dim generalMarketID As String = row("MarketGroup")
+            Dim generalMarketID As String = row("annSymbol")
             If generalMarketID = "All Market Type" Then
-                generalMarketID = DB_Manager.GetGeneralMarketID(CInt(row("MarketID")))
+                generalMarketID = DB_Manager.GetGeneralMarketID(CInt(DB_Manager.MarketIDByAbrv(row("annLang"))))
             End If
 
             Dim important As String = "N"
-            If row("IsImportant") = "Y" Then
-                important = "Y"
-            End If
 
             Dim html As String = My.Resources.ann_layout
 
             html = html.Replace("@@IsImportant", important)
-            html = html.Replace("@@Subject", System.Net.WebUtility.HtmlEncode(CStr(row("Subject"))))
-            html = html.Replace("@@Body", row("Body"))
-            html = html.Replace("@@CompanyName", DB_Manager.CompanyName(CInt(generalMarketID)))
-            html = html.Replace("@@MarketName", DB_Manager.GetMarketName(CInt(row("MarketID"))))
-            html = html.Replace("@@AttachmentName", System.Net.WebUtility.HtmlEncode(CStr(row("AttachmentName"))))
+            html = html.Replace("@@Subject", System.Net.WebUtility.HtmlEncode(CStr(row("annTitle"))))
+            html = html.Replace("@@Body", row("annSource"))
+            html = html.Replace("@@CompanyName", DB_Manager.CompanyNameByTicker(generalMarketID))
+            html = html.Replace("@@MarketName", DB_Manager.GetMarketName(CInt(DB_Manager.MarketIDByAbrv(row("annLang")))))
+            html = html.Replace("@@AttachmentName", System.Net.WebUtility.HtmlEncode(CStr(row("annURL"))))
 
-            If Trim(row("AttachmentName")) = "" Then
+            If Trim(row("annURL")) = "" Then
                 html = html.Replace("@@Attachment", "")
             Else
                 html = html.Replace("@@Attachment", "<div class=""t11b"">" & ArabizingFormText("Attachment :", 1) & "</div>" & _
-                                "<div><a href="""" onclick=""OnAttachmentClick('" & JsAttributeString(pathTickerChartWebsiteAttachment & "/" & CStr(row("AttachedFileName"))) & "'); " & _
+                                "<div><a href="""" onclick=""OnAttachmentClick('" & JsAttributeString(pathTickerChartWebsiteAttachment & "/" & CStr(row("annURL"))) & "'); " & _
                                 "return false;"" class=""t11b""> " & ArabizingFormText("Download Attachment", 2) & "</a></div>")
             End If
 

@@ -207,4 +207,33 @@ Partial Public Class MideRoTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub P4TheAnnouncementsPanelListsTheMarketsAnnouncementsAndOneOpens()
+        Using AnswerDialogs()
+            Dim main As frm_Main = StartWithQuotes()
+            Dim row As String = "<row Id=""{0}"" Announcement_ID=""{1:yyyy-MM-dd} 10:00:00"" Market_ABBR=""{2}"" Source=""en"" Symbol=""{3}"" Src_CN=""{4}"">{5}</row>" & vbCrLf
+            cls_Globals.DB_Manager.InsertMarketAnn(String.Format(row, 7001, Date.Today.AddDays(-2), "AAA", "ALF", "Alpha dividend", "The board approved a dividend.") &
+                                                   String.Format(row, 7002, Date.Today.AddDays(-1), "AAA", "BET", "Beta results", "Results on Monday.") &
+                                                   String.Format(row, 7003, Date.Today.AddDays(-1), "BBB", "GAM", "Gamma split", "Two for one."))
+            ClickRow(main, 0)
+            If Not main.dockMarketAnnouncements.IsOpen Then main.MarketAnnouncementsToolStripMenuItem.PerformClick()
+            main.rdoMarketAnnShowSelectedCompany.Checked = True
+            main.rdoMarketAnnShowLast.Checked = True
+            Dim grid As TenTec.Windows.iGridLib.iGrid = main.IGridAnnouncements
+            Assert.Equal({"Beta results", "Alpha dividend"}, Enumerable.Range(0, grid.Rows.Count).Select(Function(i) CStr(grid.Rows(i).Cells("col_wave").Value)).ToArray())
+            Assert.Equal({"AAA", "AAA"}, Enumerable.Range(0, grid.Rows.Count).Select(Function(i) CStr(grid.Rows(i).Cells("col_prices").Value)).ToArray())
+            Dim y As Integer = grid.GetRowDisplayRectangle(1, False).Y + 2
+            GetType(Control).GetMethod("OnMouseMove", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {New MouseEventArgs(MouseButtons.None, 0, 5, y, 0)})
+            GetType(Control).GetMethod("OnDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(grid, {EventArgs.Empty})
+            Pump()
+            Dim shown As frm_ShowMarketAnn = frm_ShowMarketAnn.Instance()
+            Assert.True(shown.Visible)
+            Assert.Equal("7001", shown.AnnID)
+            ' Mono's WebBrowser keeps no page without a browser engine: the page was built when nothing was logged on the way.
+            Assert.DoesNotContain("LoadAnnouncement", IO.File.ReadAllText(Root & "/ErrorLog.txt"))
+            shown.Close()
+            CloseMain(main)
+        End Using
+    End Sub
+
 End Class
