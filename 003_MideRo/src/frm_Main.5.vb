@@ -185,7 +185,7 @@ Partial Public Class frm_Main
 
             If CBool(cls_Globals.RegistryManger.ShowAnn) Then
                 For Each _annRow As TenTec.Windows.iGridLib.iGRow In Me.IGridAnnouncements.Rows
-                    If _annRow.Cells("AnnID").Value = cls_Globals.RegistryManger.Ann_AnnID Then
+                    If _annRow.Cells("col_time").Value = cls_Globals.RegistryManger.Ann_AnnID Then
                         _annRow.Selected = True
                         _annRow.EnsureVisible()
                         Exit For

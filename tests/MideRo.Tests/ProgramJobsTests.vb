@@ -83,7 +83,8 @@ Partial Public Class MideRoTests
         Dim y As Integer = main.IGrid1.GetRowDisplayRectangle(row, False).Y + 2
         Dim flags As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
         GetType(Control).GetMethod("OnMouseMove", flags).Invoke(main.IGrid1, {New MouseEventArgs(MouseButtons.None, 0, 5, y, 0)})
-        main.IGrid1.SetCurRow(row)
+        main.IGrid1.ClearSelection()
+        main.IGrid1.Rows(row).Selected = True
         If ctrl Then main.TSMI_OpenInNewTab.PerformClick() Else GetType(Control).GetMethod("OnMouseClick", flags).Invoke(main.IGrid1, {New MouseEventArgs(MouseButtons.Left, 1, 5, y, 0)})
         Pump()
     End Sub
@@ -193,6 +194,7 @@ Partial Public Class MideRoTests
             End Using
             Assert.Equal("Big banks", main.cmboMarkets.Text)
             Assert.Equal({"11", "12", "21"}, GridIDs(main))
+            ClickRow(main, 0)
             ClickRow(main, 1)
             main.TSB_RemoveCompanyFromWatchList.PerformClick() : Pump()
             Assert.Equal({"11", "21"}, GridIDs(main))
@@ -232,6 +234,32 @@ Partial Public Class MideRoTests
             ' Mono's WebBrowser keeps no page without a browser engine: the page was built when nothing was logged on the way.
             Assert.DoesNotContain("LoadAnnouncement", IO.File.ReadAllText(Root & "/ErrorLog.txt"))
             shown.Close()
+            CloseMain(main)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub P5TheDataBoxAndTheChartValuesWindowShowWhatTheyAreHanded()
+        Using AnswerDialogs()
+            Dim main As frm_Main = StartWithQuotes()
+            ClickRow(main, 0)
+            Dim chart As frm_Chart = main.m_ActiveChartControl
+            For Each item As ToolStripMenuItem In {main.DataBoxToolStripMenuItem, main.ChartValuesToolStripMenuItem}
+                If item.Checked Then item.PerformClick()
+                item.PerformClick()
+            Next
+            Assert.True(cls_Globals.DataBoxScreen.Visible AndAlso cls_Globals.ChartValuesScreen.Visible)
+            Dim bars As New RalreVel.DataProvider.CommonDataProvider(Nothing)
+            bars.LoadBinary({"m_Open", "m_High", "m_Low", "m_Close", "m_Volume", "m_Date"}.Select(Function(name) DirectCast(Field(chart, name), Double())).ToArray())
+            cls_Globals.DataBoxScreen.RefreshDataEditorData("Alpha", bars)
+            Dim box As TenTec.Windows.iGridLib.iGrid = cls_Globals.DataBoxScreen.IGrid1
+            Assert.EndsWith(" Alpha", cls_Globals.DataBoxScreen.Text)
+            Assert.Equal({Date.Today.AddDays(-1).ToString("yyyy-MM-dd"), "14.0000", "16.0000", "13.0000", "15.0000", "3000"}, Enumerable.Range(0, 6).Select(Function(c) CStr(box.Rows(0).Cells(c).Value)).ToArray())
+            Assert.Equal({"15.0000", "14.0000", "13.0000"}, Enumerable.Range(0, box.Rows.Count).Select(Function(r) CStr(box.Rows(r).Cells(4).Value)).ToArray())
+            chart.OnMouseMoveChartValues("ALF", "Date=2026-01-02;Open=12;High=14")
+            Dim values As String()() = Field(cls_Globals.ChartValuesScreen, "m_SSS")
+            Assert.Equal({"DATE=2026-01-02", "OPEN=12", "HIGH=14"}, values.Select(Function(v) String.Join("=", v)).ToArray())
+            Assert.Equal("ALF", Field(cls_Globals.ChartValuesScreen, "m_CompanyName"))
             CloseMain(main)
         End Using
     End Sub
