@@ -22,6 +22,9 @@ Partial Public Class MideRoTests
         Return StartMain()
     End Function
 
+    ''' <summary>The dialogs answered, disposed by Finish (Mono's finalizer fails on a dialog's toolbar images).</summary>
+    Private Shared ReadOnly Answered As New List(Of Form)
+
     ''' <summary>Acts once on the first open window of type T (that matches).</summary>
     Private Shared Function Answer(Of T As Form)(ByVal act As Action(Of T), Optional ByVal match As Func(Of T, Boolean) = Nothing) As Timer
         Dim timer As New Timer With {.Interval = 100}
@@ -29,6 +32,7 @@ Partial Public Class MideRoTests
                                    Dim form As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) match Is Nothing OrElse match(f))
                                    If form Is Nothing Then Return
                                    timer.Stop()
+                                   Answered.Add(form)
                                    act(form)
                                End Sub
         timer.Start()
@@ -57,6 +61,15 @@ Partial Public Class MideRoTests
         Return Nothing
     End Function
 
+    ''' <summary>Closes the main window and disposes the dialogs answered.</summary>
+    Private Shared Sub Finish(ByVal main As frm_Main)
+        CloseMain(main)
+        For Each form As Form In Answered
+            form.Dispose()
+        Next
+        Answered.Clear()
+    End Sub
+
     Private Shared Sub Pump(Optional ByVal times As Integer = 10)
         For i As Integer = 1 To times
             Application.DoEvents()
@@ -70,7 +83,20 @@ Partial Public Class MideRoTests
 
     ''' <summary>A private field of a window (what it holds or was handed).</summary>
     Private Shared Function Field(ByVal target As Object, ByVal name As String) As Object
-        Return target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(target)
+        Dim type As Type = target.GetType()
+        While type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public) Is Nothing
+            type = type.BaseType
+        End While
+        Return type.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(target)
+    End Function
+
+    ''' <summary>Answers the next file dialog as the user does: types the file's name and presses Open or Save.</summary>
+    Private Shared Function ChooseFile(ByVal path As String) As Timer
+        Return Answer(Of Form)(Sub(f)
+                                   Dim dialog As Object = Field(f, "owner")
+                                   DirectCast(Field(dialog, "fileNameComboBox"), ComboBox).Text = path
+                                   DirectCast(Field(dialog, "openSaveButton"), Button).PerformClick()
+                               End Sub, Function(f) f.GetType().Name = "DialogForm")
     End Function
 
     ''' <summary>The quotes the chart window read for its company and handed to the chart control.</summary>
@@ -133,7 +159,7 @@ Partial Public Class MideRoTests
             End Using
             Assert.Equal(21, chart.CompanyID)
             Assert.Equal({23.0, 24, 25}, Closes(chart))
-            CloseMain(main)
+            Finish(main)
         End Using
     End Sub
 
@@ -205,7 +231,7 @@ Partial Public Class MideRoTests
             Dim lists As Data.DataTable = New cls_DatabaseOperation().GetAllWatchLists()
             Assert.Contains("Tech", lists.Rows.Cast(Of Data.DataRow).Select(Function(r) CStr(r("temp_watchlist_name"))))
             Assert.DoesNotContain(banks, lists.Rows.Cast(Of Data.DataRow).Select(Function(r) "WL:" & CStr(r("temp_watchlist_id"))))
-            CloseMain(main)
+            Finish(main)
         End Using
     End Sub
 
@@ -234,7 +260,7 @@ Partial Public Class MideRoTests
             ' Mono's WebBrowser keeps no page without a browser engine: the page was built when nothing was logged on the way.
             Assert.DoesNotContain("LoadAnnouncement", IO.File.ReadAllText(Root & "/ErrorLog.txt"))
             shown.Close()
-            CloseMain(main)
+            Finish(main)
         End Using
     End Sub
 
@@ -260,7 +286,34 @@ Partial Public Class MideRoTests
             Dim values As String()() = Field(cls_Globals.ChartValuesScreen, "m_SSS")
             Assert.Equal({"DATE=2026-01-02", "OPEN=12", "HIGH=14"}, values.Select(Function(v) String.Join("=", v)).ToArray())
             Assert.Equal("ALF", Field(cls_Globals.ChartValuesScreen, "m_CompanyName"))
-            CloseMain(main)
+            Finish(main)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub P6ChartTemplatesAreSavedOpenedAndListedAsRecent()
+        Using AnswerDialogs()
+            Dim main As frm_Main = StartWithQuotes()
+            ClickRow(main, 0)
+            Dim control As ChartControl.TickerChartChartControl = main.m_ActiveChartControl.TickerChartChartControl1
+            control.GetType().GetMethod("BuildControl", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control, Nothing)
+            Dim first As String = IO.Path.Combine(Root, "first.ttc"), second As String = IO.Path.Combine(Root, "second.ttc")
+            Using ChooseFile(first)
+                main.SaveChartTemplateAsToolStripMenuItem.PerformClick() : Pump()
+            End Using
+            Assert.True(IO.File.Exists(first))
+            IO.File.Copy(first, second)
+            Using ChooseFile(second)
+                main.OpenChartTemplateToolStripMenuItem.PerformClick() : Pump()
+            End Using
+            main.ChartTemplateToolStripMenuItem.ShowDropDown()
+            Assert.Equal({"second.ttc", "first.ttc"}, {main.TSMI_ChartTemplateLastLoaded1.Text, main.TSMI_ChartTemplateLastLoaded2.Text})
+            Assert.False(main.TSMI_ChartTemplateLastLoaded3.Visible)
+            main.TSMI_ChartTemplateLastLoaded2.PerformClick()
+            IO.File.Delete(first)
+            main.SaveChartTemplateToolStripMenuItem.PerformClick()
+            Assert.True(IO.File.Exists(first))
+            Finish(main)
         End Using
     End Sub
 
