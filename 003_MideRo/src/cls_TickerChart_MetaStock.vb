@@ -220,27 +220,27 @@ Public Class cls_TickerChart_MetaStock
                     Exit Sub        'No automatic updating
                 End If
 
-                For Each dataRowInMarketTable As DataRow In companiesData.Tables("Company").Rows()
+                For Each dataRowInMarketTable As DataRow In companiesData.Tables("Market").Rows()
                     Dim rowsInCompanyTable() As DataRow = companiesData.Tables("Company").Select("Market_ID=" & dataRowInMarketTable("Market_ID") & "")
 
                     ' 1800 is gated by the same fifteen-minute check as 900; companies without the
                     ' needed intraday data are skipped.
                     For Each updateDataType As String In updateDataTypes
                         If updateDataType = "900" Then
-                            If Not DB_Manager.HasFifteenMinutesData(dataRowInMarketTable("Ticker")) Then
+                            If Not DB_Manager.HasFifteenMinutesData(dataRowInMarketTable("Market_ID")) Then
                                 Continue For            'This company has no required intraday data
                             End If
                         ElseIf updateDataType = "1800" Then
-                            If Not DB_Manager.HasFifteenMinutesData(dataRowInMarketTable("Ticker")) Then
+                            If Not DB_Manager.HasFifteenMinutesData(dataRowInMarketTable("Market_ID")) Then
                                 Continue For            'This company has no required intraday data
                             End If
                         ElseIf updateDataType = "60" Then
-                            If Not DB_Manager.HasOneMinuteData(dataRowInMarketTable("Ticker")) Then
+                            If Not DB_Manager.HasOneMinuteData(dataRowInMarketTable("Market_ID")) Then
                                 Continue For            'This company has no required intraday data
                             End If
                         End If
 
-                        WriteMetaStockData(updateDataType, MarketEnghlishName(dataRowInMarketTable("Market_Name")), dataRowInMarketTable("Market_Abrv"), dataRowInMarketTable("Market_ID"), rowsInCompanyTable, isFullUpdate, caller, statusChangedDelegate, requestCancelledDelegate, errorOccuredDelegate, processingProgressDelegate, _
+                        WriteMetaStockData(updateDataType, MarketEnghlishName(dataRowInMarketTable("Market_Abrv")), dataRowInMarketTable("Market_Abrv"), dataRowInMarketTable("Market_ID"), rowsInCompanyTable, isFullUpdate, caller, statusChangedDelegate, requestCancelledDelegate, errorOccuredDelegate, processingProgressDelegate, _
                                             completedProgressDelegate)
                         ' Cancel is checked after each data type of each company row and ends the
                         ' whole run.
@@ -364,7 +364,7 @@ Public Class cls_TickerChart_MetaStock
             End Select
 
             'Open Security  ChartMarket with ticker file Read in all history data and add in this portfolio
-            Dim metaFileToUpdate As MiveDex.Metafile = GetSecurity(RegistryManger.MetaStockOutputDirectory + "\" + dataType + "\", CType(rowCompany("Ticker"), String), marketAbrv, indexName)
+            Dim metaFileToUpdate As MiveDex.Metafile = GetSecurity(RegistryManger.MetaStockOutputDirectory + "\" + dataType + "\", CType(rowCompany("Ticker"), String), marketAbrv, dataType)
 
             'If isFullUpdate is set, this function will delete all data, and read history as new 
             Dim isFullUpdateTicker As Boolean = isFullUpdate
@@ -382,17 +382,16 @@ Public Class cls_TickerChart_MetaStock
             Dim strDateTimeFormat As String = dataType
             Select Case dataType
                 Case "1440"
-                    strDateTimeFormat = "Day Avereage"
-                Case "1800"
-                    strDateTimeFormat = "30 min"
-                Case "900"
-                    strDateTimeFormat = "15 min"
+                    strDateTimeFormat = "q_dy"
+                Case "1800", "900"
+                    strDateTimeFormat = "q_qh"
+                Case "60"
+                    strDateTimeFormat = "q_mn"
             End Select
 
-            ' A marker file named Ticker_Format_Market.dat (for example "ABC_15 min_XX.dat")
-            ' forces a full rebuild. It is deleted so the rebuild happens once. For "60" the
-            ' format part stays "60".
-            Dim marketDataFilename As String = cls_Globals.pathMetaStockFullUpdateCompanies + "\" + String.Format("{0}_{1}_{2}.dat", rowCompany("Ticker"), strDateTimeFormat, marketAbrv)
+            ' A marker file named CompanyID_Interval_Market.bin (for example "12_q_qh_XX.bin"), which
+            ' the database writes, forces a full rebuild. It is deleted so the rebuild happens once.
+            Dim marketDataFilename As String = cls_Globals.pathMetaStockFullUpdateCompanies + "\" + String.Format("{0}_{1}_{2}.bin", rowCompany("Company_ID"), strDateTimeFormat, marketAbrv)
 
             If File.Exists(marketDataFilename) Then
                 isFullUpdateTicker = True
@@ -429,13 +428,13 @@ Public Class cls_TickerChart_MetaStock
             Dim eiInterval As ChartControl.cls_Globals.EnumIntervals = ChartControl.cls_Globals.EnumIntervals.FifteenMinutes
             Select Case dataType
                 Case "1440"
-                    eiInterval = ChartControl.cls_Globals.EnumIntervals.FifteenMinutes
+                    eiInterval = ChartControl.cls_Globals.EnumIntervals.Daily
 
                 Case "1800"
                     eiInterval = ChartControl.cls_Globals.EnumIntervals.HalfHour
 
                 Case "900"
-                    eiInterval = ChartControl.cls_Globals.EnumIntervals.Hourly
+                    eiInterval = ChartControl.cls_Globals.EnumIntervals.FifteenMinutes
 
                 Case "60"
                     eiInterval = ChartControl.cls_Globals.EnumIntervals.OneMinute
@@ -445,21 +444,21 @@ Public Class cls_TickerChart_MetaStock
             ' 5 holds the OLE Automation timestamps. All are indexed together by N.
             Dim dataGet As Double()()
             If isFullUpdateTicker Then
-                dataGet = DB_Manager.GetCompanyData(rowCompany("Ticker"), marketAbrv, eiInterval, -1, False, Nothing, 0)
+                dataGet = DB_Manager.GetCompanyData(rowCompany("Company_ID"), marketAbrv, eiInterval, -1, False, Nothing, 0)
             Else
                 Dim tmpDate As Integer = lastRecordDate
                 ' The yyyyMMdd integer is parsed to a date and floored to its whole OLE Automation
                 ' day number. Adding 1 moves the fetch start to the next day.
                 tmpDate = Math.Floor(Date.ParseExact(tmpDate.ToString(), "yyyyMMdd", CultureInfo.InvariantCulture, DateTimeStyles.None).ToOADate())
                 tmpDate = tmpDate + 1
-                dataGet = DB_Manager.GetCompanyData(rowCompany("Ticker"), marketAbrv, eiInterval, tmpDate, False, Nothing, 0)             'Dont use one more day for calculating EndDate
+                dataGet = DB_Manager.GetCompanyData(rowCompany("Company_ID"), marketAbrv, eiInterval, tmpDate, False, Nothing, 0)             'Dont use one more day for calculating EndDate
             End If
             ' Ends as the index of the last bar written, or -1 when the fetch returned nothing; in
             ' that case the bucket caches below are left as they are.
             Dim nDataGet As Integer = -1
             Dim dblDateTime As DateTime
             ' Daily files store only a date per record; intraday files also store an HHmmss time.
-            If metaFileToUpdate.TimeFrame = "Day" Then
+            If metaFileToUpdate.TimeFrame = "D" Then
                 For N As Integer = 0 To dataGet(0).Length - 1
                     dblDateTime = DateTime.FromOADate(dataGet(5)(N))
                     metaFileToUpdate.AddDailyQuote(GetMetaStockDataFormat(dblDateTime), CType(dataGet(0)(N), Single), CType(dataGet(1)(N), Single), CType(dataGet(2)(N), Single), CType(dataGet(3)(N), Single), CType(dataGet(4)(N), Single))
@@ -501,8 +500,8 @@ Public Class cls_TickerChart_MetaStock
                 Dim companySplits As DataRow() = DB_Manager.GetCompanyDailySplits(rowCompany("Company_ID"), "ReportDate")
 
                 For Each CompanySplit As DataRow In companySplits
-                    Dim splitValue As Single = CType(CompanySplit("SplitValue"), Single)
-                    Dim splitDate As Integer = GetMetaStockDataFormat(DateTime.FromOADate(CompanySplit("ReportDate")))
+                    Dim splitValue As Single = CType(CompanySplit("temp_P"), Single)
+                    Dim splitDate As Integer = GetMetaStockDataFormat(DateTime.FromOADate(CompanySplit("temp_date")))
                     metaFileToUpdate.Split(splitValue, splitDate)
                 Next
             End If
@@ -552,30 +551,30 @@ Public Class cls_TickerChart_MetaStock
 
                     For Each rowMarket As DataRow In DB_Manager.MarketTable.Rows
                         Dim newrowMarket As DataRow = dsList.Tables("Market").NewRow
-                        newrowMarket("Market_ID") = rowMarket("Company_ID")
-                        newrowMarket("Market_Name") = rowMarket("EnglishName")
-                        newrowMarket("Market_Abrv") = rowMarket("Company_Ticker")
+                        newrowMarket("Market_ID") = rowMarket("temp_market_id")
+                        newrowMarket("Market_Name") = rowMarket("temp_region_name_e")
+                        newrowMarket("Market_Abrv") = rowMarket("temp_markt_abrv")
                         dsList.Tables("Market").Rows.Add(newrowMarket)
                     Next
 
                     For Each rowCompany As DataRow In DB_Manager.CompanyTable.Rows
                         Dim newrowCompany As DataRow = dsList.Tables("Company").NewRow
 
-                        newrowCompany("Company_Name") = rowCompany("Company_Name")
-                        newrowCompany("Company_ID") = rowCompany("Company_ID")
+                        newrowCompany("Company_Name") = rowCompany("temp_company_name_e")
+                        newrowCompany("Company_ID") = rowCompany("temp_company_id")
                         ' The Market_ID column is chosen by the UI language, so company rows match
                         ' market IDs of that language.
                         If language = "en" Then
-                            newrowCompany("Market_ID") = rowCompany("Market_ID")
+                            newrowCompany("Market_ID") = rowCompany("temp_market_id")
                         Else
-                            newrowCompany("Market_ID") = rowCompany("Market_IDA")
+                            newrowCompany("Market_ID") = rowCompany("temp_market_id")
                         End If
 
                         If newrowCompany("Company_Name").Length > 45 Then
                             newrowCompany("Company_Name") = newrowCompany("Company_Name").Substring(0, 45)
                         End If
 
-                        newrowCompany("Ticker") = rowCompany("Company_Ticker")
+                        newrowCompany("Ticker") = rowCompany("temp_ticker")
 
                         ' Truncated tickers also form the security cache key and file name, so two
                         ' tickers sharing their first 14 characters map to the same security.
@@ -591,30 +590,31 @@ Public Class cls_TickerChart_MetaStock
 
                     For Each rowCompany As DataRow In dtCompanies.Rows
 
-                        Dim ticker As String = CType(rowCompany("Company_Ticker"), String)
+                        Dim ticker As String = CType(rowCompany("CompanySymbol"), String)
+                        Dim marketID As String = DB_Manager.GetMarketID(rowCompany("CompanyID"))
 
-                        Dim selectedRows() As DataRow = dsList.Tables("Company").Select("Ticker=" + ticker + "")
+                        Dim selectedRows() As DataRow = dsList.Tables("Market").Select("Market_ID='" + marketID + "'")
 
                         If selectedRows.Length < 1 Then
                             Dim rowMarket As DataRow = dsList.Tables("Market").NewRow
-                            rowMarket("Market_ID") = ticker
-                            rowMarket("Market_Name") = DB_Manager.GetEnglishMarketName(CInt(ticker))
-                            rowMarket("Market_Abrv") = DB_Manager.GetMarketAbrv(CType(rowCompany("Market_ID"), Integer))
+                            rowMarket("Market_ID") = marketID
+                            rowMarket("Market_Name") = DB_Manager.GetEnglishMarketName(CInt(marketID))
+                            rowMarket("Market_Abrv") = DB_Manager.GetMarketAbrv(CType(rowCompany("CompanyID"), Integer))
                             dsList.Tables("Market").Rows.Add(rowMarket)
                         End If
 
                         ' Each Company_ID is added once even if the query repeats it.
-                        Dim ExitedRow() As DataRow = dsList.Tables("Company").Select("Company_ID=" & rowCompany("Company_ID") & "")
+                        Dim ExitedRow() As DataRow = dsList.Tables("Company").Select("Company_ID=" & rowCompany("CompanyID") & "")
 
                         If ExitedRow.Length < 1 Then
                             Dim rowOrignalCompany As DataRow = dsList.Tables("Company").NewRow()
-                            rowOrignalCompany("Company_ID") = rowCompany("Company_ID")
+                            rowOrignalCompany("Company_ID") = rowCompany("CompanyID")
                             rowOrignalCompany("Ticker") = ticker
-                            rowOrignalCompany("Company_Name") = rowCompany("Company_Name")
+                            rowOrignalCompany("Company_Name") = rowCompany("CompanyName")
                             If rowOrignalCompany("Company_Name").Length > 45 Then
                                 rowOrignalCompany("Company_Name") = rowOrignalCompany("Company_Name").Substring(0, 45)
                             End If
-                            rowOrignalCompany("Market_ID") = rowCompany("Market_ID")
+                            rowOrignalCompany("Market_ID") = marketID
                             If rowOrignalCompany("Ticker").Length > 14 Then
                                 rowOrignalCompany("Ticker") = rowOrignalCompany("Ticker").Substring(0, 14)
                             End If
@@ -712,13 +712,13 @@ Public Class cls_TickerChart_MetaStock
 
                 Select Case interval
                     Case "60"
-                        secu = pf.NewSecurity(ticker, tmpTicketName, "Intra Day Trading")
+                        secu = pf.NewSecurity(ticker, tmpTicketName, "1min")
                     Case "1440"
-                        secu = pf.NewSecurity(ticker, tmpTicketName, "Day Avereage")
+                        secu = pf.NewSecurity(ticker, tmpTicketName, "daily")
                     Case "1800"
-                        secu = pf.NewSecurity(ticker, tmpTicketName, "30 Min Prices")
+                        secu = pf.NewSecurity(ticker, tmpTicketName, "30min")
                     Case "900"
-                        secu = pf.NewSecurity(ticker, tmpTicketName, "15 Min Prices")
+                        secu = pf.NewSecurity(ticker, tmpTicketName, "15min")
                 End Select
             End If
 
@@ -740,7 +740,7 @@ Public Class cls_TickerChart_MetaStock
 
             If Ticker_Exchange.Length <> 2 Then Exit Sub
 
-            Dim metafileMinutePrice As MiveDex.Metafile = GetSecurity(RegistryManger.MetaStockOutputDirectory + "\1min\", Ticker_Exchange(0), Ticker_Exchange(1), "1 Min")
+            Dim metafileMinutePrice As MiveDex.Metafile = GetSecurity(RegistryManger.MetaStockOutputDirectory + "\60\", Ticker_Exchange(0), Ticker_Exchange(1), "60")
             If metafileMinutePrice Is Nothing Then Exit Sub
             Dim strVolumeOrValue As String = volume
 
@@ -786,7 +786,7 @@ Public Class cls_TickerChart_MetaStock
 
             If Ticker_Exchange.Length <> 2 Then Exit Sub
 
-            Dim metafileFifteenMinutePrice As MiveDex.Metafile = GetSecurity(RegistryManger.MetaStockOutputDirectory + "\900\", Ticker_Exchange(0), Ticker_Exchange(1), "15 min Prices")
+            Dim metafileFifteenMinutePrice As MiveDex.Metafile = GetSecurity(RegistryManger.MetaStockOutputDirectory + "\900\", Ticker_Exchange(0), Ticker_Exchange(1), "900")
 
             If metafileFifteenMinutePrice Is Nothing Then Exit Sub
 
@@ -856,7 +856,7 @@ Public Class cls_TickerChart_MetaStock
                 Exit Sub  'If Metastock output directory is not set in registry
             End If
 
-            Dim metafileThirtyMinutePrice As MiveDex.Metafile = GetSecurity(dirPathThirtyMinutes, Ticker_Exchange(0), Ticker_Exchange(1), "30 Min Prices")
+            Dim metafileThirtyMinutePrice As MiveDex.Metafile = GetSecurity(dirPathThirtyMinutes, Ticker_Exchange(0), Ticker_Exchange(1), "1800")
 
             If metafileThirtyMinutePrice Is Nothing Then
                 Exit Sub  'If Metastock file is not loaded
@@ -914,7 +914,7 @@ Public Class cls_TickerChart_MetaStock
 
             If Ticker_Exchange.Length <> 2 Then Exit Sub
 
-            Dim metafileDailyPrice As MiveDex.Metafile = GetSecurity(RegistryManger.MetaStockOutputDirectory + "\1440\", Ticker_Exchange(0), Ticker_Exchange(1), "Daily Prices")
+            Dim metafileDailyPrice As MiveDex.Metafile = GetSecurity(RegistryManger.MetaStockOutputDirectory + "\1440\", Ticker_Exchange(0), Ticker_Exchange(1), "1440")
 
             If metafileDailyPrice Is Nothing Then Exit Sub
 

@@ -317,4 +317,40 @@ Partial Public Class MideRoTests
         End Using
     End Sub
 
+    ''' <summary>Pumps the window messages until the condition holds (at most a minute).</summary>
+    Private Shared Sub WaitUntil(ByVal done As Func(Of Boolean))
+        Dim limit As Date = Now.AddMinutes(1)
+        While Not done() AndAlso Now < limit
+            Pump(1)
+        End While
+    End Sub
+
+    <Fact>
+    Public Sub P10MetaStockUpdateExportsTheQuotesOfTheMarketsWithAnOutputFolder()
+        Using AnswerDialogs()
+            Dim main As frm_Main = StartWithQuotes()
+            Dim output As String = IO.Path.Combine(Root, "MetaStock")
+            IO.Directory.CreateDirectory(output & "/1440/AAA market")
+            cls_Globals.RegistryManger.MetaStockOutputDirectory = output
+            cls_Globals.RegistryManger.UpdateMetaStockDailyData = True
+            cls_Globals.RegistryManger.MetaStockUpdateDefaultValue = "ALL"
+            ' The code behind the stored-credentials gate of Data > Update MetaStock data.
+            Dim updater As frm_DataUpdater = frm_DataUpdater.Instance(main, "Update Metastock Data")
+            WaitUntil(Function() Not CBool(Field(updater, "m_Running")))
+            Dim day As Func(Of Integer, Integer) = Function(n) CInt(Date.Today.AddDays(n).ToString("yyyyMMdd"))
+            Dim alpha As MiveDex.Metafile = New MiveDex.Portfolio(output & "/1440/AAA market").Security("ALF")
+            Assert.Equal({day(-3), day(-1), 3}, {alpha.FirstRecordDate, alpha.LastRecordDate, alpha.FileRecordsCount})
+            Assert.True(New MiveDex.Portfolio(output & "/1440/AAA market").Exists("BET"))
+            Assert.False(IO.Directory.Exists(output & "/1440/BBB market"))
+            updater.Close()
+            cls_Globals.DB_Manager.InsertData(String.Format("{0:yyyy-MM-dd}|11|4000|0|15|17|14|16|N|0", Date.Today))
+            updater = frm_DataUpdater.Instance(main, "Update Metastock Data")
+            WaitUntil(Function() Not CBool(Field(updater, "m_Running")))
+            alpha = New MiveDex.Portfolio(output & "/1440/AAA market").Security("ALF")
+            Assert.Equal({day(-3), day(0), 4}, {alpha.FirstRecordDate, alpha.LastRecordDate, alpha.FileRecordsCount})
+            updater.Close()
+            Finish(main)
+        End Using
+    End Sub
+
 End Class
