@@ -233,7 +233,7 @@ Public Class cls_Registry
     End Property
     Public Property MetaStockUpdateDefaultValue As [String]
         Get
-            Return ReadRegistry("MetaStockUpdateDefaultValue", "0")
+            Return ReadRegistry("MetaStockUpdateDefaultValue", "=")
         End Get
         Set(value As [String])
             WriteRegistry("MetaStockUpdateDefaultValue", value)

@@ -208,12 +208,12 @@ Public Class frm_settings
                 ' and a "min1" row keeps isMinuteChecked true. Intraday updating can therefore be
                 ' shown as checked only if some market row has "min" or "min1", whatever the
                 ' registry says.
-                If rw("Lookup_Code") = "min" Or is1MinuteChecked Then
+                If rw("temp_has_one_minute") = "True" Or is1MinuteChecked Then
                     is1MinuteChecked = True
                     isMinuteChecked = True
 
                     Continue For
-                ElseIf rw("Lookup_Code") = "min1" Or isMinuteChecked Then
+                ElseIf rw("temp_has_fifteen_minutes") = "True" Or isMinuteChecked Then
                     isMinuteChecked = True
 
                     Continue For
@@ -255,9 +255,9 @@ Public Class frm_settings
             Me.cmbMetaMarkets.ValueMember = "ID"
             Me.cmbMetaMarkets.DataSource = MetaDataTable()
 
-            ' "DEFAULTFIRSTITEM" is a stored marker meaning "use the first market" rather than a
+            ' "=" is a stored marker meaning "use the first market" rather than a
             ' real ID.
-            If cls_Globals.RegistryManger.MetaStockUpdateDefaultValue = "DEFAULTFIRSTITEM" Then
+            If cls_Globals.RegistryManger.MetaStockUpdateDefaultValue = "=" Then
                 Me.cmbMetaMarkets.SelectedValue = cls_Globals.DB_Manager.GetFirstMarketID
             Else
                 Me.cmbMetaMarkets.SelectedValue = cls_Globals.RegistryManger.MetaStockUpdateDefaultValue
@@ -350,10 +350,10 @@ Public Class frm_settings
                 Exit Sub
             Else
                 Dim dt As DataTable = Nothing
-                ' The whole company table is used only when the selected ID equals "all
-                ' watchlists" in any letter case. Every other ID, including the "Markets" entry
-                ' and "WatchListID_" entries, goes to GetAllCompaniesByMarketID as it stands.
-                If cmbMetaMarkets.SelectedValue.ToString.ToLower = "all watchlists" Then
+                ' The whole company table is used only when the selected ID equals "ALL" (the
+                ' "Markets" entry) in any letter case. Every other ID, markets and "WL:" watch-list
+                ' entries, goes to GetAllCompaniesByMarketID as it stands.
+                If cmbMetaMarkets.SelectedValue.ToString.ToLower = "all" Then
                     dt = cls_Globals.DB_Manager.CompanyTable
                 Else
                     dt = cls_Globals.DB_Manager.GetAllCompaniesByMarketID(cmbMetaMarkets.SelectedValue)
@@ -466,9 +466,9 @@ Public Class frm_settings
     End Sub
 
     ''' <summary>
-    ''' Builds the combo list in this order: one "Markets" row, then each market keyed by Market_ID,
-    ''' then each watch list. Watch list IDs are prefixed so they cannot clash with market IDs;
-    ''' watch list 7 becomes "WatchListID_7".
+    ''' Builds the combo list in this order: one "Markets" row (every market, "ALL"), then each market
+    ''' keyed by its id, then each watch list. Watch list IDs are prefixed so they cannot clash with
+    ''' market IDs; watch list 7 becomes "WL:7".
     ''' </summary>
     Private Function MetaDataTable() As DataTable
         Try
@@ -479,27 +479,27 @@ Public Class frm_settings
             dt.Columns.Add(New DataColumn("DescriptionDisplay", GetType(String)))
 
             Dim rw As DataRow = dt.NewRow
-            rw.Item("ID") = "Markets"
+            rw.Item("ID") = "ALL"
             rw.Item("DescriptionDisplay") = std.ArabizingFormText("Markets", 39)
 
             dt.Rows.Add(rw)
 
             For Each row As DataRow In cls_Globals.DB_Manager.MarketTable.Rows
                 rw = dt.NewRow
-                rw.Item("ID") = row("Market_ID").ToString
+                rw.Item("ID") = row("temp_market_id").ToString
                 If cls_Globals.language = "en" Then
-                    rw.Item("DescriptionDisplay") = row("Description_ENG").ToString()
+                    rw.Item("DescriptionDisplay") = row("temp_region_name_e").ToString()
                 Else
-                    rw.Item("DescriptionDisplay") = row("Description_ARA").ToString()
+                    rw.Item("DescriptionDisplay") = row("temp_region_name_c").ToString()
                 End If
                 dt.Rows.Add(rw)
 
             Next
             For Each row As DataRow In tbl_WatchLists.Rows
                 rw = dt.NewRow
-                rw.Item("ID") = "WatchListID_" & row("Watch_List_ID").ToString()
+                rw.Item("ID") = intWatchList & row("temp_watchlist_id").ToString()
                 ' Watch lists always show their English description, whatever the language.
-                rw.Item("DescriptionDisplay") = row("Description_ENG").ToString
+                rw.Item("DescriptionDisplay") = row("temp_watchlist_name").ToString
                 dt.Rows.Add(rw)
             Next
 

@@ -353,4 +353,46 @@ Partial Public Class MideRoTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub P12TheSettingsDialogReadsAndWritesItsValuesInTheRegistry()
+        Dim registry As New cls_Registry With {.ProxyServerName = "proxy.one", .MetaStockUpdateDefaultValue = "="}
+        Using dialogs As Timer = AnswerDialogs(), message As Timer = Press("OK")
+            Dim main As frm_Main = StartWithQuotes()
+            Dim shown As New List(Of String)
+            Using Answer(Of frm_settings)(Sub(f)
+                                              shown.AddRange({f.txtbox_ServerName.Text, CStr(f.cmbMetaMarkets.SelectedValue)})
+                                              f.chk_UseDailyDataWithMetaStock.Checked = False
+                                              f.btn_OK.PerformClick()
+                                              f.chk_UseIntraday15minDataWithMetaStock.Checked = True
+                                              f.chkbox_IuseAutoUpdate.Checked = True
+                                              f.nud_interval.Value = 25
+                                              f.txtbox_MetaStockOutputDirectory.Text = "/data/ms"
+                                              f.cmbMetaMarkets.SelectedValue = "2"
+                                              f.chkbox_IuseProxyServer.Checked = True
+                                              f.txtbox_ServerName.Text = "proxy.two"
+                                              f.txtbox_ServerPort.Text = "8080"
+                                              f.rdbValue.Checked = True
+                                              f.btn_OK.PerformClick()
+                                          End Sub)
+                main.TSMI_Settings.PerformClick() : Pump()
+            End Using
+            Assert.Equal({"proxy.one", "1"}, shown)
+            Assert.Equal(1, message.Tag)
+            Assert.Equal({"True", "25", "False", "True", "/data/ms", "2", "True", "proxy.two", "8080", "True"},
+                         {registry.IUseAutomaticUpdate, registry.AutomaticUpdateInterval, registry.UpdateMetaStockDailyData, registry.UpdateMetaStock15minData, registry.MetaStockOutputDirectory,
+                          registry.MetaStockUpdateDefaultValue, registry.IUseProxyServer, registry.ProxyServerName, registry.ProxyServerPort, registry.UseValueOfSharesInCalculatingVolume}.Select(Function(v) CStr(v)).ToArray())
+            Assert.Equal(25 * 60000, main.Timer3.Interval)
+            Using Answer(Of frm_settings)(Sub(f)
+                                              shown.AddRange({CStr(f.nud_interval.Value), f.txtbox_MetaStockOutputDirectory.Text, CStr(f.cmbMetaMarkets.SelectedValue), CStr(f.chk_UseIntraday15minDataWithMetaStock.Checked)})
+                                              f.btn_Cancel.PerformClick()
+                                          End Sub)
+                main.TSMI_Settings.PerformClick() : Pump()
+            End Using
+            Assert.Equal({"25", "/data/ms", "2", "True"}, shown.Skip(2))
+            registry.IUseAutomaticUpdate = False
+            registry.IUseProxyServer = False
+            Finish(main)
+        End Using
+    End Sub
+
 End Class
