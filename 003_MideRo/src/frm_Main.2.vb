@@ -78,10 +78,10 @@ Partial Public Class frm_Main
                 TickerChartDefaultLanguage.ShowDialog()
                 ' The language is read again from RegistryManger after the dialog closes; if it is
                 ' still blank, language stays blank.
-                language = Trim(RegistryManger.TickerChartLanguage)
+                cls_Globals.language = Trim(RegistryManger.TickerChartLanguage)
             End If
 
-            ChartControl.cls_Globals.language = If(language = "ar", "ARABIC", "ENGLISH")
+            ChartControl.cls_Globals.language = If(cls_Globals.language = "ar", "ARABIC", "ENGLISH")
 
 
             ' Only the exact text "False" shows the first-run form; any other value, empty

@@ -268,7 +268,7 @@ Partial Public Class MideRoTests
     Public Sub P5TheDataBoxAndTheChartValuesWindowShowWhatTheyAreHanded()
         Using AnswerDialogs()
             Dim main As frm_Main = StartWithQuotes()
-            ClickRow(main, 0)
+            ClickRow(main, 1)
             Dim chart As frm_Chart = main.m_ActiveChartControl
             For Each item As ToolStripMenuItem In {main.DataBoxToolStripMenuItem, main.ChartValuesToolStripMenuItem}
                 If item.Checked Then item.PerformClick()
@@ -277,11 +277,11 @@ Partial Public Class MideRoTests
             Assert.True(cls_Globals.DataBoxScreen.Visible AndAlso cls_Globals.ChartValuesScreen.Visible)
             Dim bars As New RalreVel.DataProvider.CommonDataProvider(Nothing)
             bars.LoadBinary({"m_Open", "m_High", "m_Low", "m_Close", "m_Volume", "m_Date"}.Select(Function(name) DirectCast(Field(chart, name), Double())).ToArray())
-            cls_Globals.DataBoxScreen.RefreshDataEditorData("Alpha", bars)
+            cls_Globals.DataBoxScreen.RefreshDataEditorData("Beta", bars)
             Dim box As TenTec.Windows.iGridLib.iGrid = cls_Globals.DataBoxScreen.IGrid1
-            Assert.EndsWith(" Alpha", cls_Globals.DataBoxScreen.Text)
-            Assert.Equal({Date.Today.AddDays(-1).ToString("yyyy-MM-dd"), "14.0000", "16.0000", "13.0000", "15.0000", "3000"}, Enumerable.Range(0, 6).Select(Function(c) CStr(box.Rows(0).Cells(c).Value)).ToArray())
-            Assert.Equal({"15.0000", "14.0000", "13.0000"}, Enumerable.Range(0, box.Rows.Count).Select(Function(r) CStr(box.Rows(r).Cells(4).Value)).ToArray())
+            Assert.EndsWith(" Beta", cls_Globals.DataBoxScreen.Text)
+            Assert.Equal({Date.Today.AddDays(-1).ToString("yyyy-MM-dd"), "15.0000", "17.0000", "14.0000", "16.0000", "3000"}, Enumerable.Range(0, 6).Select(Function(c) CStr(box.Rows(0).Cells(c).Value)).ToArray())
+            Assert.Equal({"16.0000", "15.0000", "14.0000"}, Enumerable.Range(0, box.Rows.Count).Select(Function(r) CStr(box.Rows(r).Cells(4).Value)).ToArray())
             chart.OnMouseMoveChartValues("ALF", "Date=2026-01-02;Open=12;High=14")
             Dim values As String()() = Field(cls_Globals.ChartValuesScreen, "m_SSS")
             Assert.Equal({"DATE=2026-01-02", "OPEN=12", "HIGH=14"}, values.Select(Function(v) String.Join("=", v)).ToArray())
@@ -393,6 +393,70 @@ Partial Public Class MideRoTests
             registry.IUseProxyServer = False
             Finish(main)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub P14LanguageChoiceWhatsNewAboutAndTheLanguageSwitch()
+        ' A main window that other forms made through the default instance is closed first, so the start below is a first start.
+        Using AnswerDialogs()
+            Finish(StartMain())
+        End Using
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = DirectCast(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        Dim pages As Integer = 0, listener As New Net.HttpListener, whatsNewUrl As String = cls_Globals.checkForWhatsNewUrl
+        listener.Prefixes.Add("http://127.0.0.1:" & port & "/")
+        listener.Start()
+        Threading.Tasks.Task.Run(Sub()
+                                     Dim context As Net.HttpListenerContext = listener.GetContext()
+                                     pages += 1
+                                     Dim page() As Byte = Text.Encoding.UTF8.GetBytes("<html><img src=""new.png""></html>")
+                                     context.Response.OutputStream.Write(page, 0, page.Length)
+                                     context.Response.Close()
+                                 End Sub)
+        cls_Globals.checkForWhatsNewUrl = "http://127.0.0.1:" & port & "/whatsnew"
+        Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings", "TickerChartLanguage", "")
+        Microsoft.Win32.Registry.SetValue("HKEY_CURRENT_USER\Software\VB and VBA Program Settings", "DontShowWhatsNewVersionNumber", "")
+        Try
+            Dim main As frm_Main, version As String = "", aboutVersion As String = ""
+            Using language As Timer = Answer(Of frm_DefaultLanguage)(Sub(f)
+                                                                        f.cmboLanguage.SelectedIndex = 1
+                                                                        f.btnOK.PerformClick()
+                                                                    End Sub),
+                  login As Timer = Answer(Of frm_Login)(Sub(f) f.btnCancel.PerformClick()),
+                  whatsNew As Timer = Answer(Of frm_WhatsNew)(Sub(f) f.btnDontShow.PerformClick())
+                main = StartWithQuotes()
+                Assert.False(whatsNew.Enabled)
+            End Using
+            version = cls_Globals.DB_Manager.GetTickerChartTrendVersion()
+            Assert.Equal({"ar", "ar", "ARABIC", version}, {cls_Globals.RegistryManger.TickerChartLanguage, cls_Globals.language, ChartControl.cls_Globals.language, cls_Globals.RegistryManger.DontShowWhatsNewVersionNumber})
+            Assert.Equal(RightToLeft.Yes, main.RightToLeft)
+            Using Answer(Of frm_AboutTickerChart)(Sub(f)
+                                                      aboutVersion = f.lblVersion.Text
+                                                      f.btnOK.PerformClick()
+                                                  End Sub)
+                main.AboutTickerChartToolStripMenuItem.PerformClick() : Pump()
+            End Using
+            Assert.EndsWith(": " & version, aboutVersion)
+            Using message As Timer = Press("OK")
+                main.SwitchLanguageToArabicToolStripMenuItem.PerformClick() : Pump()
+                Assert.Equal(1, message.Tag)
+            End Using
+            Assert.Equal("ar", cls_Globals.language)
+            Finish(main)
+            Using AnswerDialogs()
+                main = StartMain()
+                Assert.Equal({"en", "ENGLISH"}, {cls_Globals.language, ChartControl.cls_Globals.language})
+                Assert.Equal(RightToLeft.No, main.RightToLeft)
+                Finish(main)
+            End Using
+            Assert.Equal(1, pages)
+        Finally
+            cls_Globals.checkForWhatsNewUrl = whatsNewUrl
+            listener.Stop()
+            cls_Globals.RegistryManger.TickerChartLanguage = "en"
+        End Try
     End Sub
 
 End Class
