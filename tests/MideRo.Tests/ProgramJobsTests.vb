@@ -459,4 +459,59 @@ Partial Public Class MideRoTests
         End Try
     End Sub
 
+    ''' <summary>The active chart window with its chart control built behind the password check (by reflection, as tests may), showing the company of that row.</summary>
+    Private Shared Function BuiltChart(ByVal main As frm_Main, ByVal row As Integer) As frm_Chart
+        ClickRow(main, 1 - row)
+        Dim control As ChartControl.TickerChartChartControl = main.m_ActiveChartControl.TickerChartChartControl1
+        control.GetType().GetMethod("BuildControl", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control, Nothing)
+        ClickRow(main, row)
+        Return main.m_ActiveChartControl
+    End Function
+
+    <Fact>
+    Public Sub P15TheToolbarsReachTheChartWindowsCalls()
+        Using AnswerDialogs()
+            Dim main As frm_Main = StartWithQuotes()
+            Dim chart As frm_Chart = BuiltChart(main, 1)
+            Dim control As ChartControl.TickerChartChartControl = chart.TickerChartChartControl1
+            Dim engine As RalreVel.FormulaChart = control.Chart.Chart
+            ' Interval and period as the user picks them (Mono's combo keeps the enum values as integers).
+            main.cmboIntervals.SelectedIndex = 1 : Pump()
+            main.cmboPeriods.SelectedIndex = 2 : Pump()
+            Dim period As ChartControl.cls_Globals.EnumPeriods = CType(main.cmboPeriods.ComboBox.SelectedValue, ChartControl.cls_Globals.EnumPeriods)
+            Assert.Equal({"Weekly", period.ToString()}, {chart.CompanyInterval.ToString(), chart.CompanyPeriod.ToString()})
+            Assert.Equal({"Weekly", period.ToString()}, {Field(control, "m_CompanyInterval").ToString(), Field(control, "m_CompanyPeriod").ToString()})
+            main.cmboIntervals.SelectedIndex = 0 : Pump()
+            main.LineToolStripMenuItem.PerformClick()
+            Assert.Equal(RalreVel.StockRenderType.CloseLine, control.ChartProperties.Chart_PriceStyle_Type)
+            Assert.True(main.LineToolStripMenuItem.Checked AndAlso Not main.CandlestickToolStripMenuItem.Checked)
+            Dim areas As Integer = engine.Areas.Count, packages As Integer = engine.MainArea.Packages.Count
+            main.RSIRelativeStringthIndexToolStripMenuItem.PerformClick()
+            main.PeriodsSimpleMAToolStripMenuItem.PerformClick()
+            Assert.Equal({areas + 1, packages + 1}, {engine.Areas.Count, engine.MainArea.Packages.Count})
+            Dim adjusted As Boolean = control.AdjustedData
+            main.TSP_Volume.PerformClick()
+            main.CompareWithSectorIndexToolStripMenuItem.PerformClick()
+            main.TSB_AdjustData.PerformClick() : Pump()
+            Assert.Equal({True, True, Not adjusted}, {control.ShowOverlayVolume, control.CompareWithSectorIndex, control.AdjustedData})
+            main.ShrinkToolStripButton.PerformClick()
+            Assert.Equal(1.0F, control.ExtendRatio)
+            main.ExpandToolStripButton.PerformClick()
+            Assert.Equal(0.0F, control.ExtendRatio)
+            ' Drawings exported, removed and imported again.
+            control.ObjectManager.AddObject(New RalreVel.TickerDrawing.LineObject With {.ControlPoints = {New RalreVel.ObjectPoint(Date.Today.AddDays(-3).ToOADate(), 14), New RalreVel.ObjectPoint(Date.Today.AddDays(-1).ToOADate(), 16)}})
+            Dim file As String = IO.Path.Combine(Root, "drawings.tcd")
+            Using ChooseFile(file)
+                main.ExportTechnicalDrawingsToolStripMenuItem.PerformClick() : Pump()
+            End Using
+            main.ThisCompanyDrawingsToolStripMenuItem.PerformClick()
+            Assert.Equal(0, control.TechnicalDrawingsCount())
+            Using ChooseFile(file)
+                main.ImportTechnicalDrawingsToolStripMenuItem.PerformClick() : Pump()
+            End Using
+            Assert.Equal(1, control.TechnicalDrawingsCount())
+            Finish(main)
+        End Using
+    End Sub
+
 End Class
