@@ -29,7 +29,7 @@ Partial Public Class MideRoTests
     Private Shared Function Answer(Of T As Form)(ByVal act As Action(Of T), Optional ByVal match As Func(Of T, Boolean) = Nothing) As Timer
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
-                                   Dim form As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) match Is Nothing OrElse match(f))
+                                   Dim form As T = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso (match Is Nothing OrElse match(f)))
                                    If form Is Nothing Then Return
                                    timer.Stop()
                                    Answered.Add(form)
@@ -510,6 +510,38 @@ Partial Public Class MideRoTests
                 main.ImportTechnicalDrawingsToolStripMenuItem.PerformClick() : Pump()
             End Using
             Assert.Equal(1, control.TechnicalDrawingsCount())
+            Finish(main)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub P16TheFileMenuSavesTheChartAsAPictureAndPreviewsItsPrint()
+        Using AnswerDialogs()
+            Dim main As frm_Main = StartWithQuotes()
+            Dim chart As frm_Chart = BuiltChart(main, 0)
+            main.FileToolStripMenuItem.ShowDropDown()
+            Assert.True(main.SaveChartAsPictureToolStripMenuItem.Enabled AndAlso main.PrintPreviewToolStripMenuItem.Enabled)
+            main.FileToolStripMenuItem.HideDropDown()
+            Dim file As String = IO.Path.Combine(Root, "chart.png")
+            Using ChooseFile(file)
+                main.SaveChartAsPictureToolStripMenuItem.PerformClick() : Pump()
+            End Using
+            Using picture As New Drawing.Bitmap(file)
+                Assert.Equal(chart.TickerChartChartControl1.Chart.Width, picture.Width)
+            End Using
+            ' The preview opens (closed with the message box Mono shows without a printer) once it is shown modal.
+            Dim previewed As Boolean
+            Dim idle As EventHandler = Sub(o, e)
+                                           If Not Application.OpenForms.OfType(Of PrintPreviewDialog)().Any(Function(f) f.Visible AndAlso f.Modal) Then Return
+                                           previewed = True
+                                           For Each open As Form In Application.OpenForms.OfType(Of Form)().Where(Function(f) f.Modal).ToArray()
+                                               open.Close()
+                                           Next
+                                       End Sub
+            AddHandler Application.Idle, idle
+            main.PrintPreviewToolStripMenuItem.PerformClick()
+            RemoveHandler Application.Idle, idle
+            Assert.True(previewed)
             Finish(main)
         End Using
     End Sub
