@@ -546,4 +546,24 @@ Partial Public Class MideRoTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub P17TheCustomMessageBoxShowsItsButtonsAndReturnsThePressedOne()
+        If cls_Globals.RegistryManger Is Nothing Then cls_Globals.RegistryManger = New cls_Registry
+        Dim shown As New List(Of String)
+        Dim press = Function(button As Func(Of frmCustomMsgBox, Button)) Answer(Of frmCustomMsgBox)(Sub(f)
+                                                                              shown.Add(f.Text & ":" & String.Join(",", {f.btnOK, f.btnYes, f.btnNo, f.btnCancel}.Where(Function(b) b.Visible).Select(Function(b) b.Name)))
+                                                                              button(f).PerformClick()
+                                                                          End Sub)
+        Using question As New frmCustomMsgBox("Delete", "Delete <b>Tech</b>?", MsgBoxStyle.Question, "yn"), note As New frmCustomMsgBox("Saved", "Saved.", MsgBoxStyle.Information, "o")
+            Using press(Function(f) f.btnNo)
+                Assert.Equal(DialogResult.No, question.ShowDialog())
+            End Using
+            Using press(Function(f) f.btnOK)
+                Assert.Equal(DialogResult.OK, note.ShowDialog())
+            End Using
+            Assert.NotNull(question.picMsgBoxStyle.Image)
+        End Using
+        Assert.Equal({"Delete:btnYes,btnNo,btnCancel", "Saved:btnOK"}, shown)
+    End Sub
+
 End Class
