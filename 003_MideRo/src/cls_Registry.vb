@@ -531,7 +531,7 @@ Public Class cls_Registry
     End Property
     Public Property TickerChartLanguageIsSwitched As [String]
         Get
-            Return ReadRegistry("TickerChartLanguageIsSwitched", "-1")
+            Return ReadRegistry("TickerChartLanguageIsSwitched", "False")
         End Get
         Set(value As [String])
             WriteRegistry("TickerChartLanguageIsSwitched", value)
