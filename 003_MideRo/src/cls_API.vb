@@ -136,7 +136,9 @@ Public Class cls_TcpClient
             ' terminal is not running. In that case the whole process exits unless
             ' waitCompactRepair is set.
             Dim managerMutex As New Threading.Mutex(True, "Global\BELNEREN_TICKER_CHART3_SERVER", createdNew)
-            If createdNew = True And cls_Globals.waitCompactRepair = False Then Environment.Exit(0)
+            ' Named mutexes are not shared between processes under Mono, where the terminal's can't be seen: the client
+            ' keeps trying to reconnect there instead.
+            If createdNew = True And cls_Globals.waitCompactRepair = False And Type.GetType("Mono.Runtime") Is Nothing Then Environment.Exit(0)
             managerMutex.Close()
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
@@ -155,7 +157,9 @@ Public Class cls_TcpClient
 
         Try
             'starts waiting for data
-            If Not m_TcpClient.Connected Then Threading.Thread.Sleep(3000) : Reconnect() : Return
+            ' A failed connect is tried again by the idle check (IsIdle): a reconnect from here started one more
+            ' endless chain of attempts at every idle check while the server stayed away.
+            If Not m_TcpClient.Connected Then Return
             Dim stream As System.Net.Sockets.NetworkStream = m_TcpClient.GetStream()
             ' The VB array bound is the upper index, so this allocates ReceiveBufferSize + 1 bytes
             ' (e.g. 8192 gives 8193).
@@ -249,7 +253,7 @@ Public Class cls_TcpClient
                 sb.Append(Replace(v, vbNewLine, "")).Append("|")
             Next
             valueStr = sb.ToString
-            If valueStr.Length > 2 Then valueStr = valueStr.Remove(valueStr.Length - 2, 2)
+            If valueStr.Length > 0 Then valueStr = valueStr.Remove(valueStr.Length - 1, 1)
 
 
             ' The doubled braces are literal braces in String.Format.
@@ -270,7 +274,7 @@ Public Class cls_TcpClient
             Dim firstIndex As Integer = -1
             ' The search resumes where the last unmatched search stopped, so old text is not
             ' scanned again.
-            firstIndex = IndexOf(residualMsg, delimitor, startIndex)
+            firstIndex = IndexOf(residualMsg, "OR>:|^SZQ&S", startIndex)
             If firstIndex < 0 Then 'didn't find it, look for 1 key left just to be safe
                 ' This backs off by one delimiter length so that a delimiter split across two
                 ' reads is still found. For example, a buffer of 20 characters and a delimiter of
@@ -283,20 +287,20 @@ Public Class cls_TcpClient
             End If
 
             Do While firstIndex > -1
-                Dim firstMsg As String = residualMsg.ToString(0, firstIndex + 5)
-                residualMsg = residualMsg.Remove(0, firstIndex + 5)
+                Dim firstMsg As String = residualMsg.ToString(0, firstIndex + 11)
+                residualMsg = residualMsg.Remove(0, firstIndex + 11)
 
                 If firstMsg.Length >= 10 Then 'This in here just to get rid of invalid small input which are the position markers
                     If firstMsg.StartsWith(delimitor) = False Then Continue Do
                     If firstMsg.EndsWith("OR>:|^SZQ&S") = False Then Continue Do
-                    firstMsg = firstMsg.Substring(5) 'Remove the 1st delimitor part
-                    firstMsg = firstMsg.Substring(0, firstMsg.Length - 5) 'Remove the 2nd delimitor part
+                    firstMsg = firstMsg.Substring(11) 'Remove the 1st delimitor part
+                    firstMsg = firstMsg.Substring(0, firstMsg.Length - 11) 'Remove the 2nd delimitor part
 
                     ' This runs on the socket callback thread, not the UI thread, so handlers that
                     ' touch Windows Forms controls must marshal with Invoke.
                     RaiseEvent DataReceived(firstMsg)
 
-                    firstIndex = IndexOf(residualMsg, delimitor, 0)  'Look for the next delimitor
+                    firstIndex = IndexOf(residualMsg, "OR>:|^SZQ&S", 0)  'Look for the next delimitor
                 End If
             Loop
         Catch ex As Exception

@@ -88,18 +88,18 @@ Public Class cls_DataLoader
             rows = cls_Globals.DB_Manager.GetAllMarketsTimeTags
 
             For Each dataRow As DataRow In rows.Rows
-                fullUserProduct &= dataRow("MarketCode") & "," & dataRow("TimeTag") & "," & "0" & "_"
-                fullUserProduct &= dataRow("MarketCode") & "," & dataRow("TimeTag") & "_"
+                fullUserProduct &= dataRow("temp_market_id") & "," & dataRow("temp_last_daily_update") & "," & "0" & "_"
+                fullUserProduct &= dataRow("temp_market_id") & "," & dataRow("temp_last_daily_update") & "_"
                 If cls_Globals.RegistryManger.UpdateIntradayData Then
                     If cls_Globals.RegistryManger.Update1minData Then
-                        If dataRow("Is_RT") = "Y" Then
-                            fullUserProduct &= dataRow("MarketCode") & "," & dataRow("TimeTag") & "," & "1" & "_"
-                        ElseIf dataRow("Is_RT") = "N" Then
-                            fullUserProduct &= dataRow("MarketCode") & "," & dataRow("TimeTag") & "," & "2" & "_"
+                        If dataRow("temp_has_one_minute") = "True" Then
+                            fullUserProduct &= dataRow("temp_market_id") & "," & dataRow("temp_last_daily_update") & "," & "1" & "_"
+                        ElseIf dataRow("temp_has_one_minute") = "False" Then
+                            fullUserProduct &= dataRow("temp_market_id") & "," & dataRow("temp_last_daily_update") & "," & "2" & "_"
                         End If
                     ElseIf cls_Globals.RegistryManger.Update15minData Then
-                        If dataRow("Is_RT") = "Y" Then
-                            fullUserProduct &= dataRow("MarketCode") & "," & dataRow("TimeTag") & "," & "3" & "_"
+                        If dataRow("temp_has_one_minute") = "True" Then
+                            fullUserProduct &= dataRow("temp_market_id") & "," & dataRow("temp_last_daily_update") & "," & "3" & "_"
                         End If
                     End If
                 End If
@@ -143,7 +143,7 @@ Public Class cls_DataLoader
             Dim arrNotes = New Collections.ArrayList
 
             If File.Exists(cls_Globals.pathDataDownloadedFile) Then
-                socket_msg = File.ReadAllText(cls_Globals.pathTickerChart & "TickerChartTrend.dat", System.Text.Encoding.UTF8)
+                socket_msg = File.ReadAllText(cls_Globals.pathDataDownloadedFile, System.Text.Encoding.UTF8)
             End If
 
 
@@ -180,7 +180,7 @@ Public Class cls_DataLoader
                 sm_Logos = Mid(socket_msg, 29, socket_msg.LastIndexOf("cf#:022|") - 2)
                 If httpRequestCancelled Then Throw New Exception("REQUEST CANCELLED") '2
 
-            ElseIf Mid(socket_msg, 20, 13) = "tt(ms)::020|" AndAlso socket_msg.IndexOf("cf#:022") <> -1 Then
+            ElseIf Mid(socket_msg, 20, 12) = "tt(ms)::020|" AndAlso socket_msg.IndexOf("cf#:022") <> -1 Then
 
                 Dim ii As Integer = -1
 

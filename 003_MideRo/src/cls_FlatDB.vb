@@ -1478,7 +1478,7 @@ Public Class cls_FlatDB
             ' Get the files in the directory and copy them to the new location.
             Dim files As IO.FileInfo() = dir.GetFiles()
             For Each file As IO.FileInfo In files
-                If file.Extension <> ".tcdb" Then Continue For
+                If file.Extension <> ".dat" Then Continue For
                 Dim temppath As String = IO.Path.Combine(destDirName, file.Name)
                 file.CopyTo(temppath, True)
             Next

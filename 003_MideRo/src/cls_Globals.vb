@@ -39,7 +39,7 @@ Public Class cls_Globals
     Friend Shared pathTechnicalDrawingBacks As String = cls_Globals.pathTickerChart + "\TechnicalDrawingBacks\"
     Friend Shared pathTechnicalDrawing As String = cls_Globals.pathTickerChart + "\TechnicalDrawing\"
     Friend Shared pathCompanyZoom As String = cls_Globals.pathTickerChart + "\CompanyZoom\"
-    Friend Shared pathDataDownloadedFile As String = cls_Globals.pathTickerChart + "\DataDownloaded\"
+    Friend Shared pathDataDownloadedFile As String = cls_Globals.pathTickerChart + "\DataDownloaded\TickerChartTrend.dat"
     Friend Shared pathNotesOnServer As String = cls_Globals.pathTickerChartServer + "/news/tickernotes/"
     Friend Shared pathNotes As String = cls_Globals.pathTickerChart + "\notes\"
 

@@ -923,7 +923,7 @@ NoDate:
                 Dim subscriptionExpiryFromTC As String = String.Empty
                 Dim intraday1minFromTC As String = String.Empty
 
-                If Mid(socketLog, 20, 7) = "getfile" Then
+                If Mid(socketLog, 20, 7) = "getfile" AndAlso Mid(socketLog, 20, 13) <> "getfilezipped" Then
                     headerFromTC = Mid(socketLog, 1, 17)
                     strategiesFromTC = Mid(socketLog, 29, socketLog.LastIndexOf("|") - 2)
                 Else
@@ -933,37 +933,37 @@ NoDate:
                             index = 1
                             headerFromTC = Mid(socketLog, index, 17)
                             index = headerFromTC.Length + 2 + 13 + 2 + 1
-                            encryptedFromTC = Mid(socketLog, index, socketLog.IndexOf("#") - index + 1)
+                            encryptedFromTC = Mid(socketLog, index, socketLog.IndexOf("ie#:001|") - index + 1)
                             cls_Globals.isDataEncrypted = encryptedFromTC
                             index += encryptedFromTC.Length + 5 + 8
-                            timeTagsFromTC = Mid(socketLog, index, socketLog.IndexOf("@") - index + 1)
+                            timeTagsFromTC = Mid(socketLog, index, socketLog.IndexOf("un#:") - index + 1)
                             index += timeTagsFromTC.Length + 5 + 8 + 1
-                            reservedFromTC1 = Mid(socketLog, index + 1, socketLog.IndexOf("%") - index + 2)
+                            reservedFromTC1 = Mid(socketLog, index + 1, socketLog.IndexOf("kn#:003|") - index + 2)
                             index += reservedFromTC1.Length + 5 + 10
-                            categoryFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("&") - index + 2)
+                            categoryFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("cn#:008|") - index + 2)
                             index += categoryFromTC.Length + 5 + 9
-                            companyFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("%") - index + 2)
+                            companyFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("id#:002|") - index + 2)
                             index += companyFromTC.Length + 5 + 7
-                            splitFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("^") - index + 2)
+                            splitFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("ur#:002|") - index + 2)
                             index += splitFromTC.Length + 5 + 7
-                            reservedFromTC2 = Mid(socketLog, index + 1, socketLog.IndexOf("~") - index + 2)
+                            reservedFromTC2 = Mid(socketLog, index + 1, socketLog.IndexOf("ct#:002|") - index + 2)
                             index += reservedFromTC2.Length + 5 + 7 + 5
-                            dataFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("*") - index + 2)
-                            dataFromTC &= Mid(socketLog, index + dataFromTC.Length + 8 + 1, socketLog.IndexOf("=") - (index + dataFromTC.Length + 8) + 2)
+                            dataFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("wa#:005|") - index + 2)
+                            dataFromTC &= Mid(socketLog, index + dataFromTC.Length + 8 + 1, socketLog.IndexOf("aa#:005|") - (index + dataFromTC.Length + 8) + 2)
                             index += dataFromTC.Length + 8 + 5 + 10
-                            intradayFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("!") - index + 2)
+                            intradayFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("ak#:006|") - index + 2)
                             index += intradayFromTC.Length + 5 + 11 + 4
-                            intraday1minFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("]") - index + 2)
+                            intraday1minFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("da#:006|") - index + 2)
                             index += intraday1minFromTC.Length + 5 + 11 + 1
-                            marketAnnFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("{") - index + 2)
+                            marketAnnFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("et#:006|") - index + 2)
                             index += marketAnnFromTC.Length + 5 + 20
-                            subscriptionExpiryFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("$") - index + 2)
+                            subscriptionExpiryFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("iu#:005|") - index + 2)
                             index += subscriptionExpiryFromTC.Length + 5 + 9
-                            company1minFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("^") - index + 2)
+                            company1minFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("en#:005|") - index + 2)
                             index += company1minFromTC.Length + 5 + 9
-                            companyIdsFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("}") - index + 2)
+                            companyIdsFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("pu#:003|") - index + 2)
                             index += companyIdsFromTC.Length + 5 + 5
-                            companyRealTimeFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("@") - index + 2)
+                            companyRealTimeFromTC = Mid(socketLog, index + 1, socketLog.IndexOf("te#:003|") - index + 2)
                         Else
                             socketLog = ""
                         End If

@@ -81,7 +81,7 @@ Public Class frm_ActivationCode
 
             If Trim(Content) = "" Then
 
-                MsgBox(ArabizingFormText("Activation Failed!", 40), ArabizingFormText("Critical", 2), ArabizingFormText("Failure", 0))
+                MsgBox(ArabizingFormText("Activation Failed!", 40), MsgBoxStyle.Critical, ArabizingFormText("Failure", 0))
 
                 Throw New Exception("Failure")
 
@@ -97,7 +97,7 @@ Public Class frm_ActivationCode
 
             ElseIf Content.Substring(0, 7) = "FAILURE" Then
 
-                MsgBox(DecodeUTF8(Content.Substring(7)), ArabizingFormText("Critical", 2), ArabizingFormText("Messages", 0))
+                MsgBox(DecodeUTF8(Content.Substring(7)), MsgBoxStyle.Critical, ArabizingFormText("Messages", 0))
 
             End If
 

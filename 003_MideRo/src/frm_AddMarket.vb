@@ -176,7 +176,7 @@ Public Class frm_AddMarket
             ' With Singleline, ".*?" also matches across line breaks. Groups are 1 id, 2 url, 3
             ' Language, 4 the text between the inner market tags, 5 SourceName and 6 UpdaterName.
             ' Only groups 1 to 4 are used below.
-            Dim objRegEx As Regex = New Regex("<market id=(.*?) url=(.*?) Language=(.*?) < ^ market > (.*?) </ ^ market > SourceName=(.*?) UpdaterName=(.*?) </ ^ market >", RegexOptions.Singleline)
+            Dim objRegEx As Regex = New Regex("<market id=(.*?) url=(.*?) Language=(.*?) < \^ market > (.*?) </ \^ market > SourceName=(.*?) UpdaterName=(.*?) </ \^ market >", RegexOptions.Singleline)
             Dim objMatches As MatchCollection = objRegEx.Matches(m_XML_Markets)
 
             ' This covers an empty download or text without a matching block. The Finally still
@@ -207,9 +207,9 @@ Public Class frm_AddMarket
                     ll.AutoSize = True
                     ll.Text = ArabizingFormText("Add åÐÇ ÇáÓæÞ ÇáÌÏíÏÉ ÅÖÇÝå", 1)
 
-                    Dim llnk As New LinkLabel.Link
-                    ' Group 3 is handed to frm_AddMarketUpdator when the link is clicked.
-                    llnk.LinkData = objMatch.Groups.Item(3).Value
+                    Dim llnk As New LinkLabel.Link(0, ll.Text.Length)
+                    ' Group 2, the zip's url, is handed to frm_AddMarketUpdator when the link is clicked.
+                    llnk.LinkData = objMatch.Groups.Item(2).Value
                     ll.Links.Add(llnk)
 
                     AddHandler ll.LinkClicked, AddressOf LinkLabel_LinkClicked
@@ -217,6 +217,8 @@ Public Class frm_AddMarket
                     ll.Location = New Point(240, 6 + pos)
 
                     pnlAvailableMarkets.Controls.Add(ll)
+                    ' Above its label: a long url stretches the label under the link.
+                    ll.BringToFront()
 
                 End If
 

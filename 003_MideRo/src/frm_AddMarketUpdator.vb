@@ -102,7 +102,7 @@ Friend Class frm_AddMarketUpdator
 			Else
 				Dim frm As New frm_ImportFromFile(m_TmpZippedFile)
 				frm.ShowDialog(Me)
-				Me.Close()
+				Me.DialogResult = System.Windows.Forms.DialogResult.OK
 			End If
 
 		Catch ex As Exception

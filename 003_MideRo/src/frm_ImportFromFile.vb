@@ -102,8 +102,8 @@ Public Class frm_ImportFromFile
                     Me.Invoke(updateDelegate, New Object() {"lblStatus", "Text", ArabizingFormText("Clean Up...", 4)})
                     ' Cleanup errors are swallowed so that a leftover Temp directory does not hide
                     ' a successful import.
-                    If System.IO.Directory.Exists(pathTickerChart & "\Temp") Then
-                        System.IO.Directory.Delete(pathTickerChart & "\Temp", True)
+                    If System.IO.Directory.Exists(m_ExtractedFile) Then
+                        System.IO.Directory.Delete(m_ExtractedFile, True)
                     End If
                 Catch ex As Exception
 
@@ -217,6 +217,8 @@ Done:
                         Case "UpdateMarketList"
                             frm_Main.FillMarketsAndWatchLists()
                             frm_Main.cmboMarkets.SelectedValue = value
+                            ' The combo raises no change when the refill already selected this market (the first one).
+                            frm_Main.FillCompaniesGrid(value)
                     End Select
             End Select
             ' DoEvents lets the form repaint after each marshalled update.

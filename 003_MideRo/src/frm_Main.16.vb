@@ -201,7 +201,7 @@ Partial Public Class frm_Main
             Dim newChart As frm_Chart = New frm_Chart()
 
 
-            newChart.CompanyID = rows(0)("CompanyID")
+            newChart.CompanyID = rows(0)("temp_company_id")
             newChart.CompanyInterval = ChartControl.cls_Globals.EnumIntervals.OneMinute
             newChart.CompanyPeriod = ChartControl.cls_Globals.EnumPeriods.All
             isBooting = True

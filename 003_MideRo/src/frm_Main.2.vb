@@ -125,6 +125,7 @@ Partial Public Class frm_Main
             InitAnnouncementGrid()
 
             MetaStockManager = New cls_TickerChart_MetaStock
+            LiveClient = New cls_LiveClient(Me, AddressOf onPushRealTimeData, AddressOf OnReloadLiveChart, AddressOf OnOpenNewChart, AddressOf OnShowHideTickerChart, AddressOf OnCloseChartCenter, AddressOf OnRecieveRealTimeData, AddressOf OnRefreshStatusStrip, AddressOf OnShowDownoladingLiveDataImage)
 
             cls_Globals.ServerLogger = ServerLogger.Instance()
             DrawingToolStrip = DrawingsQuickAccessToolStrip

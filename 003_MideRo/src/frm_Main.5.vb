@@ -73,7 +73,7 @@ Partial Public Class frm_Main
                         ' Assumes the first control of each tabbed document is a frm_Chart.
                         Dim m_dr As DataRow = cls_Globals.DB_Manager.CompanyInfoByID(CStr(DirectCast(m_dockPanel.Controls(0), frm_Chart).CompanyID))
                         'check if licence is authorized for this market
-                        If Not cls_Globals.LiveClient.IsAuthorizedMarket(cls_Globals.DB_Manager.MarketAbrv(m_dr("Market"))) Then
+                        If Not cls_Globals.LiveClient.IsAuthorizedMarket(cls_Globals.DB_Manager.MarketAbrv(m_dr("temp_market_id"))) Then
                             ' Charts for markets the licence does not cover are not reloaded.
                             Continue For
                         End If
@@ -272,9 +272,9 @@ Partial Public Class frm_Main
                 Exit Sub
             End If
 
-            Dim m_CompanyId As String = m_clc_dr(0)("CompanyID")
-            ' Only "1", after trimming, counts as delayed.
-            Dim m_IsDelayed As Boolean = IIf(m_clc_dr(0)("IsDelayed").ToString.Trim = "1", True, False)
+            Dim m_CompanyId As String = m_clc_dr(0)("temp_company_id")
+            ' Only "Y", after trimming, marks an index, which the chart window takes as such.
+            Dim m_IsDelayed As Boolean = IIf(m_clc_dr(0)("temp_is_index").ToString.Trim = "Y", True, False)
 
             Dim _LastUpdate As String = Nothing _
             , _AverageTradedVolume As String = Nothing _
@@ -342,7 +342,7 @@ Partial Public Class frm_Main
                 ' A push whose first key part does not match the chart's interval kind is ignored
                 ' for that chart.
                 If informationParts(0) <> currentInterval Then Continue For
-                m_chartCtrl.pushRealTimeData(_dict("pushData"), currentInterval, m_IsDelayed, _LastUpdate, _AverageTradedVolume, _Close, _High, _Low, _Open, _Value)
+                m_chartCtrl.pushRealTimeData(_dict("pushData"), currentInterval, m_IsDelayed, _LastUpdate, _Open, _High, _Low, _Close, _AverageTradedVolume, _Value)
 
             Next
         Catch ex As Exception

@@ -1,7 +1,7 @@
 // Stand-in for the maker's live data server (the local terminal that cls_LiveClient / cls_TcpClient talk to): TCP on
 // 127.0.0.1, frames between FrameStart and FrameEnd holding "command DATA_SEP id DATA_SEP data", JSON commands in.
-// It sends a heartbeat and a last-quote update of every company every 1.5 s, moving each last price from the
-// data folder's last close, and answers the client's requests.
+// It sends a heartbeat, a last-quote update of every company and the same quotes as trend data every 1.5 s, moving
+// each last price from the data folder's last close, and answers the client's requests.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -24,7 +24,7 @@ namespace Servers
         public const string MsgSplit = "@@";
         // Sent by the server.
         public const string COP_HEARTBEAT = "HEARTBEAT", COP_RESET_TOOLS_UPDATE = "RESET_TOOLS_UPDATE",
-            COP_PushPress_UPDATE = "PushPress_UPDATE", COP_SEND_HIST_DATA = "SEND_HIST_DATA", COP_SEND_HIST_1MIN_DATA = "SEND_HIST_1MIN_DATA";
+            COP_PushPress_UPDATE = "PushPress_UPDATE", COP_SEND_TREND_DATA = "SEND_TREND_DATA", COP_SEND_HIST_DATA = "SEND_HIST_DATA", COP_SEND_HIST_1MIN_DATA = "SEND_HIST_1MIN_DATA";
         // Sent by the program and answered or followed here; other commands are only logged.
         public const string COP_GetSubscribedMarkets = "GetSubscribedMarkets",
             COP_Subscribe_All_Companies_Full_Day = "Subscribe_All_Companies_Full_Day",
@@ -38,7 +38,7 @@ namespace Servers
     class Live
     {
         class Client { public NetworkStream Stream; public bool Paused; }
-        class Last { public string Ticker, Market; public double Open, High, Low, Close, Volume, Value; }
+        class Last { public string Id, Ticker, MarketId, Market; public double Open, High, Low, Close, Volume, Value; }
 
         readonly string dir;
         readonly TcpListener listener;
@@ -56,7 +56,7 @@ namespace Servers
             foreach (var c in db.Companies)
             {
                 var q = db.Daily.LastOrDefault(d => d.Company == c[0]);
-                if (q != null) lasts.Add(new Last { Ticker = c[2], Market = db.Market(c[3])[1], Open = q.Close, High = q.Close, Low = q.Close, Close = q.Close });
+                if (q != null) lasts.Add(new Last { Id = c[0], Ticker = c[2], MarketId = c[3], Market = db.Market(c[3])[1], Open = q.Close, High = q.Close, Low = q.Close, Close = q.Close });
             }
             listener = new TcpListener(IPAddress.Loopback, port);
             listener.Start();
@@ -162,14 +162,17 @@ namespace Servers
 
         static string Pair(string key, string value) { return "\"" + key + "\":\"" + value + "\""; }
 
-        /// <summary>Every 1.5 s: a heartbeat, then each company's last quote with its price moved a little
-        /// (frm_Main.onPushRealTimeData reads pushKey "ReadRealTime*ticker*market", pushData and the prices).</summary>
+        /// <summary>Every 1.5 s: a heartbeat, each company's quote of the day with its last price moved a little
+        /// (frm_Main.onPushRealTimeData reads pushKey "ReadRealTime*ticker*market", the chart's topic in pushData and the
+        /// prices), then the same quotes of the day as trend data for the program's database (cls_LiveClient.ProcessTrendData).</summary>
         void Tick()
         {
             while (true)
             {
                 Thread.Sleep(1500);
                 var pushes = new List<string>();
+                var trend = Web.Sections();
+                string today = DateTime.Now.ToString("yyyy-MM-dd", Data.Inv);
                 foreach (var l in lasts)
                 {
                     l.Close = Math.Round(l.Close * (1 + (random.NextDouble() - 0.5) / 500), 2);
@@ -179,17 +182,24 @@ namespace Servers
                     l.Volume += volume;
                     l.Value = Math.Round(l.Value + volume * l.Close, 2);
                     string key = "ReadRealTime*" + l.Ticker + "*" + l.Market;
-                    pushes.Add(key + Proto.MsgSplit + "{" + string.Join(",", Pair("pushKey", key), Pair("pushData", l.Ticker),
-                        Pair("LastUpdate", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss", Data.Inv)), Pair("Open", Data.Num(l.Open)),
+                    pushes.Add(key + Proto.MsgSplit + "{" + string.Join(",", Pair("pushKey", key), Pair("pushData", "DAY." + l.Ticker + "." + l.Market),
+                        Pair("LastUpdate", today), Pair("Open", Data.Num(l.Open)),
                         Pair("High", Data.Num(l.High)), Pair("Low", Data.Num(l.Low)), Pair("Close", Data.Num(l.Close)),
                         Pair("AverageTradedVolume", Data.Num(l.Volume)), Pair("Value", Data.Num(l.Value))) + "}");
+                    trend["daily"].Append(today + "|" + l.Id + "|" + string.Join("|", new[] { l.Volume, l.Value, l.Open, l.High, l.Low, l.Close }
+                        .Select(Data.Num)) + "|N|" + l.MarketId + "\r\n");
                 }
+                foreach (var l in lasts.GroupBy(x => x.MarketId).Select(g => g.First()))
+                    trend["expiry"].Append(Web.Expiry(new[] { l.MarketId, l.Market }) + "\r\n");
+                string trendData = Web.Sectioned("getfilezipped", trend);
                 Client[] now;
                 lock (clients) now = clients.ToArray();
                 foreach (var c in now)
                 {
                     Send(c, Proto.COP_HEARTBEAT, "", "");
-                    if (!c.Paused) foreach (string p in pushes) Send(c, Proto.COP_PushPress_UPDATE, "", p);
+                    if (c.Paused) continue;
+                    foreach (string p in pushes) Send(c, Proto.COP_PushPress_UPDATE, "", p);
+                    Send(c, Proto.COP_SEND_TREND_DATA, "", trendData);
                 }
             }
         }

@@ -263,9 +263,7 @@ namespace Servers
         /// one-minute quotes, 3 fifteen-minute quotes; each only what is newer than the tag.</summary>
         static string DataLoader(Data db, string query)
         {
-            var sections = new Dictionary<string, StringBuilder>();
-            foreach (string name in new[] { "tags", "industries", "companies", "splits", "daily", "quarter", "minute", "announcements" })
-                sections[name] = new StringBuilder();
+            var sections = Sections();
             var quarter = db.Quarter();
             foreach (string token in query.Split('&')[0].Split('_'))
             {
@@ -279,6 +277,7 @@ namespace Servers
                     sections["tags"].Append("MARKET_LAST_DAILY_UPDATE|" + market[1] + "|" + db.LastTag(db.Daily, market) + "\r\n")
                         .Append("MARKET_LAST_INTRADAY_UPDATE|" + market[1] + "|" + db.LastTag(quarter, market) + "\r\n")
                         .Append("MARKET_LAST_INTRADAY_ONE_MINUTE_UPDATE|" + market[1] + "|" + db.LastTag(db.Minute, market) + "\r\n");
+                    sections["expiry"].Append(Expiry(market) + "\r\n");
                     foreach (var c in db.CompaniesOf(market)) sections["companies"].Append(string.Join("|", c) + "|Y\r\n");
                     foreach (var i in db.Industries.Where(i => db.CompaniesOf(market).Any(c => c[1] == i[0] || c[6] == i[0])))
                         sections["industries"].Append(string.Join("|", i) + "|Y\r\n");
@@ -295,8 +294,31 @@ namespace Servers
                     sb.Append(qt.Time.ToString(t[2] == "0" ? "yyyy-MM-dd" : "yyyy-MM-dd HH:mm:ss", Data.Inv) + "|" + qt.Company + "|" +
                         string.Join("|", new[] { qt.Volume, qt.Value, qt.Open, qt.High, qt.Low, qt.Close }.Select(Data.Num)) + "|N|" + market[0] + "\r\n");
             }
-            // Each section is its data, its marker, then filler up to where ProcessData starts the next one.
-            var msg = new StringBuilder("TickerChartTrend|" + Fill(2) + "tt(ms)::020|" + Fill(3) + "T" + "ie#:001|" + Fill(5));
+            return Sectioned("tt(ms)::020|", sections);
+        }
+
+        /// <summary>The empty sections of a sectioned message, by name.</summary>
+        public static Dictionary<string, StringBuilder> Sections()
+        {
+            var sections = new Dictionary<string, StringBuilder>();
+            foreach (string name in new[] { "tags", "industries", "companies", "splits", "daily", "quarter", "minute", "announcements", "expiry" })
+                sections[name] = new StringBuilder();
+            return sections;
+        }
+
+        /// <summary>A market's subscription line: none is sold here, so it expired at the program's own default date. It
+        /// ends in "|": the two characters of the next marker that the parser takes with a section make a fourth field.</summary>
+        public static string Expiry(string[] market)
+        {
+            return market[0] + "|" + market[1] + "|1970-01-01|";
+        }
+
+        /// <summary>The sections in the positions the program's parsers read (cls_DataLoader.ProcessData for a DataLoader
+        /// answer, kind "tt(ms)::020|"; cls_LiveClient.ProcessTrendData for the live server's trend data, "getfilezipped").
+        /// Each section is its data, its marker, then filler up to where the parser starts the next one.</summary>
+        public static string Sectioned(string kind, Dictionary<string, StringBuilder> sections)
+        {
+            var msg = new StringBuilder("TickerChartTrend|" + Fill(2) + kind + Fill(15 - kind.Length) + "T" + "ie#:001|" + Fill(5));
             msg.Append(sections["tags"]).Append("un#:004|" + Fill(7));
             msg.Append("kn#:003|" + Fill(9));
             msg.Append(sections["industries"]).Append("cn#:008|" + Fill(8));
@@ -307,7 +329,7 @@ namespace Servers
             msg.Append(sections["quarter"]).Append("ak#:006|" + Fill(14));
             msg.Append(sections["minute"]).Append("da#:006|" + Fill(11));
             msg.Append(sections["announcements"]).Append("et#:006|" + Fill(19));
-            msg.Append("iu#:005|" + Fill(8) + "en#:005|" + Fill(8) + "pu#:003|" + Fill(4) + "te#:003|" + Fill(2) + "cf#:022|");
+            msg.Append(sections["expiry"].ToString().TrimEnd()).Append("iu#:005|" + Fill(8) + "en#:005|" + Fill(8) + "pu#:003|" + Fill(4) + "te#:003|" + Fill(2) + "cf#:022|");
             return msg.ToString();
         }
 
