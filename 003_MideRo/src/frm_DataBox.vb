@@ -55,7 +55,7 @@ Public Class frm_DataBox
         Try
             Me.Text = cls_TextTranslation.ArabizingFormText("frm_DataBox", 0)
             Me.IGrid1.Cols.Item(0).Text = cls_TextTranslation.ArabizingFormText("Ticker", 1)
-            Me.IGrid1.Cols.Item(1).Text = cls_TextTranslation.ArabizingFormText("IchimokuKinko", 2)
+            Me.IGrid1.Cols.Item(1).Text = cls_TextTranslation.ArabizingFormText("Open", 2)
             Me.IGrid1.Cols.Item(2).Text = cls_TextTranslation.ArabizingFormText("High", 3)
             Me.IGrid1.Cols.Item(3).Text = cls_TextTranslation.ArabizingFormText("Low", 4)
             Me.IGrid1.Cols.Item(4).Text = cls_TextTranslation.ArabizingFormText("Close", 5)

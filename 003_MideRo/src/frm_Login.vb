@@ -148,7 +148,7 @@ Public Class frm_Login
             strContent = wb.GetPageContent(Url)
 
             If Trim(strContent) = "" Then
-                Using MsgBox As New frmCustomMsgBox(cls_TextTranslation.ArabizingFormText("جاري الإتصال بقاعدة البيانات... انتظر لحظات لو سمحت", cls_TextTranslation.FormText.FailedConnectToServer), cls_TextTranslation.ArabizingFormText("Cant connect to TickerChart server right now, Please try later", cls_TextTranslation.FormText.FailedConnectToServerEn), MsgBoxStyle.Critical, "TickerChart")
+                Using MsgBox As New frmCustomMsgBox(cls_TextTranslation.ArabizingFormText("جاري الإتصال بقاعدة البيانات... انتظر لحظات لو سمحت", cls_TextTranslation.FormText.FailedConnectToServer), cls_TextTranslation.ArabizingFormText("Cant connect to TickerChart server right now, Please try later", cls_TextTranslation.FormText.FailedConnectToServerEn), MsgBoxStyle.Critical, "o")
                     MsgBox.ShowDialog(Me)
                 End Using
 
@@ -162,7 +162,7 @@ Public Class frm_Login
                 Me.Close()
 
             ElseIf strContent.Substring(0, 7) = "Error01" Then
-                Using frm As New frmCustomMsgBox(cls_TextTranslation.ArabizingFormText("رسالة خطأ", cls_TextTranslation.FormText.ErrorMessage), cls_Globals.DecodeUTF8(strContent.Substring(7)), MsgBoxStyle.Critical, "TickerChart")
+                Using frm As New frmCustomMsgBox(cls_TextTranslation.ArabizingFormText("رسالة خطأ", cls_TextTranslation.FormText.ErrorMessage), cls_Globals.DecodeUTF8(strContent.Substring(7)), MsgBoxStyle.Critical, "o")
                     frm.ShowDialog(Me)
                 End Using
 

@@ -280,6 +280,7 @@ Partial Public Class MideRoTests
             cls_Globals.DataBoxScreen.RefreshDataEditorData("Beta", bars)
             Dim box As TenTec.Windows.iGridLib.iGrid = cls_Globals.DataBoxScreen.IGrid1
             Assert.EndsWith(" Beta", cls_Globals.DataBoxScreen.Text)
+            Assert.Equal({"Ticker", "Open", "High"}, Enumerable.Range(0, 3).Select(Function(c) box.Cols(c).Text).ToArray())
             Assert.Equal({Date.Today.AddDays(-1).ToString("yyyy-MM-dd"), "15.0000", "17.0000", "14.0000", "16.0000", "3000"}, Enumerable.Range(0, 6).Select(Function(c) CStr(box.Rows(0).Cells(c).Value)).ToArray())
             Assert.Equal({"16.0000", "15.0000", "14.0000"}, Enumerable.Range(0, box.Rows.Count).Select(Function(r) CStr(box.Rows(r).Cells(4).Value)).ToArray())
             chart.OnMouseMoveChartValues("ALF", "Date=2026-01-02;Open=12;High=14")

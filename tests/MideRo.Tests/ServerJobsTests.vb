@@ -176,7 +176,12 @@ Partial Public Class MideRoTests
                                                For Each form As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                                    ' With no PIN stored the activation window asks for one first: cancelled, as a user without one does.
                                                    If TypeOf form Is frm_Login AndAlso form IsNot login Then DirectCast(form, frm_Login).btnCancel.PerformClick()
-                                                   If TypeOf form Is frmCustomMsgBox OrElse form.GetType().Name = "MessageBoxForm" Then
+                                                   If TypeOf form Is frmCustomMsgBox Then
+                                                       ' The login's refusal offers OK alone.
+                                                       Dim box As frmCustomMsgBox = DirectCast(form, frmCustomMsgBox)
+                                                       shown.Add(form.Text & ":" & String.Join(",", {box.btnOK, box.btnYes, box.btnNo, box.btnCancel}.Where(Function(b) b.Visible).Select(Function(b) b.Name)))
+                                                       form.Close()
+                                                   ElseIf form.GetType().Name = "MessageBoxForm" Then
                                                        shown.Add(form.Text)
                                                        form.Close()
                                                    End If
@@ -189,14 +194,14 @@ Partial Public Class MideRoTests
                     GetType(Control).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(login.txtPassword, {New KeyEventArgs(Keys.Enter)})
                     login.txtPassword.Text = "1234"
                     login.btnOK.PerformClick()
-                    Assert.Equal({"رسالة خطأ"}, shown)
+                    Assert.Equal({"رسالة خطأ:btnOK"}, shown)
                     login.Close()
 
                     Dim activation As New frm_ActivationCode
                     activation.Show()
                     activation.txtActivationCode.Text = "12345"
                     activation.btnOK.PerformClick()
-                    Assert.Equal({"رسالة خطأ", "Messages"}, shown)
+                    Assert.Equal({"رسالة خطأ:btnOK", "Messages"}, shown)
                     activation.Close()
                 End Using
                 Assert.Contains("?UserName=USER&PinCode=1234&", Assert.Single(Requests(log, "ActivateTickerChart", 1)))
