@@ -182,7 +182,7 @@ Public Class frm_AddMarket
             ' This covers an empty download or text without a matching block. The Finally still
             ' hides the waiting image after Exit Sub.
             If objMatches.Count < 1 Then
-                MsgBox(ArabizingFormText("There is no available markets!", 2), ArabizingFormText("", 2), ArabizingFormText("", 0))
+                MsgBox(ArabizingFormText("There is no available markets!", 2), MsgBoxStyle.OkOnly, ArabizingFormText("", 0))
                 Exit Sub
             End If
 
