@@ -405,6 +405,8 @@ Partial Class frm_Main
                 DB_Manager.DeleteWatchList(cls_Globals.RegistryManger.SelectedWatchList)
                 FillMarketsAndWatchLists()
                 Me.cmboMarkets.SelectedValue = Me.cmboMarkets.Items(mySelectedIndex)("ID")
+                ' The refilled combo may already stand at that item, so no change event shows it.
+                cmboMarkets_SelectedValueChanged(cmboMarkets, EventArgs.Empty)
             End If
 
         Catch ex As Exception

@@ -236,6 +236,30 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
+    Public Sub P3DeletingTheListAfterTheOnlyMarketShowsThatMarket()
+        Dim sharedDB As String = cls_Globals.flatDBPath
+        cls_Globals.flatDBPath = Root & "/DB" & Guid.NewGuid().ToString("N") & "/"
+        Try
+            Using dialogs As Timer = AnswerDialogs(), confirm As Timer = Press("Yes")
+                cls_Globals.RegistryManger = New cls_Registry
+                cls_Globals.DB_Manager = New cls_DatabaseOperation
+                cls_Globals.DB_Manager.ImportMarket(MarketFolder("1", "AAA"))
+                cls_Globals.DB_Manager.InsertCompany("11|0|ALF|1|Alpha|Alpha|5|N|Y")
+                cls_Globals.RegistryManger.SelectedWatchList = "WL:" & cls_Globals.DB_Manager.AddRenameWatchList("WL:7", "Solo")
+                Dim main As frm_Main = StartMain()
+                Assert.Equal("Solo", main.cmboMarkets.Text)
+                main.TSB_DeleteSelectedWatchList.PerformClick() : Pump()
+                ' The combo is refilled at the market already, so the grid and the stored selection follow it without a change event.
+                Assert.Equal({"1", "1"}, {main.cmboMarkets.SelectedValue, cls_Globals.RegistryManger.SelectedWatchList})
+                Assert.Equal({"11"}, GridIDs(main))
+                Finish(main)
+            End Using
+        Finally
+            cls_Globals.flatDBPath = sharedDB
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub P4TheAnnouncementsPanelListsTheMarketsAnnouncementsAndOneOpens()
         Using AnswerDialogs()
             Dim main As frm_Main = StartWithQuotes()
