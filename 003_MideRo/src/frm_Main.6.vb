@@ -404,8 +404,11 @@ Partial Class frm_Main
 
                 DB_Manager.DeleteWatchList(cls_Globals.RegistryManger.SelectedWatchList)
                 FillMarketsAndWatchLists()
+                ' The refilled combo may already stand at that item and raise no change, so the item is
+                ' selected quietly and then shown once.
+                isBooting = True
                 Me.cmboMarkets.SelectedValue = Me.cmboMarkets.Items(mySelectedIndex)("ID")
-                ' The refilled combo may already stand at that item, so no change event shows it.
+                isBooting = False
                 cmboMarkets_SelectedValueChanged(cmboMarkets, EventArgs.Empty)
             End If
 
