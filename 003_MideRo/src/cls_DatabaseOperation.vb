@@ -1119,7 +1119,7 @@ Public Class cls_DatabaseOperation
     ''' </summary>
     Public Sub InsertMarketAnn(ByVal dataInsertUpdate As String)
         Try
-            Dim pattern As String = "<row Id=""([0-9A-Za-z]{1,32})"" Announcement_ID=""([0-9/\-: ]{8,19})"" Market_ABBR=""([0-9A-Za-z]{0,})"" Source=""([0-9a-zA-Z%]+)"" Symbol=""([0-9A-Za-z*]{0,})"" Src_CN=""([A-Za-z0-9%@:. ]{0,})"">(.*?)</row>"
+            Dim pattern As String = "<row Id=""([0-9A-Za-z]{1,32})"" Announcement_ID=""([0-9/\-: ]{8,19})"" Market_ABBR=""([0-9A-Za-z]{0,})"" Source=""([0-9a-zA-Z%]+)"" Symbol=""([0-9A-Za-z*]{0,})"" Src_CN=""([^""]{0,})"">(.*?)</row>"
             ' Singleline lets "." cross line breaks, so one row may span several lines. The lazy
             ' "(.*?)", the announcement's text, stops each match at the first "</row>" after the attributes.
             Dim rgxAnnouncement As New Text.RegularExpressions.Regex(pattern, Text.RegularExpressions.RegexOptions.Singleline)

@@ -168,7 +168,7 @@ Public Class cls_Registry
     End Property
     Public Property MarketAnnSelectedOptions As [String]
         Get
-            Return ReadRegistry("MarketAnnSelectedOptions", "-1,1,2,3,4,5")
+            Return ReadRegistry("MarketAnnSelectedOptions", "Last")
         End Get
         Set(value As [String])
             WriteRegistry("MarketAnnSelectedOptions", value)

@@ -146,9 +146,9 @@ Partial Public Class frm_Main
             'MarketAnn (ShowLastDays, ShowCurrCompany)
             txtMarketAnnLastDays.Text = CInt(cls_Globals.RegistryManger.MarketAnnLastDays)
             Select Case cls_Globals.RegistryManger.MarketAnnSelectedOptions
-                Case "showLast"
+                Case "Last"
                     rdoMarketAnnShowLast.Checked = True
-                Case "showCompanyOnly"
+                Case "Selected"
                     rdoMarketAnnShowSelectedCompany.Checked = True
             End Select
             chkShowAllLanguages.Checked = cls_Globals.RegistryManger.MarketAnnShowAllLanguages
