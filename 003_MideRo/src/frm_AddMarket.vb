@@ -40,7 +40,7 @@ Public Class frm_AddMarket
             ' ----------------------------------------
             ' Form Language
             ' ---------------------------------------
-            If language = "English" Then
+            If language = "en" Then
                 ' English keeps the designer's left-to-right layout.
                 Exit Sub
             End If

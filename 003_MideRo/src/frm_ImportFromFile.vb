@@ -23,7 +23,7 @@ Public Class frm_ImportFromFile
     Private Sub SetCtrlDirection()
         Try
             ' Only non-English layouts switch the form and progress bar to right-to-left.
-            If language = "EN" Then
+            If language = "en" Then
                 Exit Sub
             End If
             Me.RightToLeftLayout = True

@@ -14,7 +14,7 @@ Public Class frm_Login
 
     Private Sub SetCtrlDirection()
         Try
-            If language = "english" Then Exit Sub
+            If language = "en" Then Exit Sub
 
             Me.RightToLeftLayout = True
             Me.RightToLeft = Windows.Forms.RightToLeft.Yes
