@@ -185,6 +185,8 @@ Partial Public Class MideRoTests
         Dim log As New Concurrent.ConcurrentQueue(Of String)
         Using servers As Process = StartServers(log)
             Try
+                ' English, as the main window sets it at its start.
+                cls_Globals.language = "en"
                 Dim login As New frm_Login, shown As New List(Of String)
                 Using timer As New Timer With {.Interval = 100}
                     AddHandler timer.Tick, Sub()
@@ -209,14 +211,14 @@ Partial Public Class MideRoTests
                     GetType(Control).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(login.txtPassword, {New KeyEventArgs(Keys.Enter)})
                     login.txtPassword.Text = "1234"
                     login.btnOK.PerformClick()
-                    Assert.Equal({"رسالة خطأ:btnOK"}, shown)
+                    Assert.Equal({"Error Message:btnOK"}, shown)
                     login.Close()
 
                     Dim activation As New frm_ActivationCode
                     activation.Show()
                     activation.txtActivationCode.Text = "12345"
                     activation.btnOK.PerformClick()
-                    Assert.Equal({"رسالة خطأ:btnOK", "Messages"}, shown)
+                    Assert.Equal({"Error Message:btnOK", "Messages"}, shown)
                     activation.Close()
                 End Using
                 Assert.Contains("?UserName=USER&PinCode=1234&", Assert.Single(Requests(log, "ActivateTickerChart", 1)))
