@@ -2217,9 +2217,9 @@ Public Class cls_DatabaseOperation
             Select Case companyPeriod
                 Case ChartControl.cls_Globals.EnumPeriods.OneDay
                     iDays = 1
-                Case ChartControl.cls_Globals.EnumPeriods.OneWeek
+                Case ChartControl.cls_Globals.EnumPeriods.TwoDays
                     iDays = 2
-                Case ChartControl.cls_Globals.EnumPeriods.OneMonth
+                Case ChartControl.cls_Globals.EnumPeriods.ThreeDays
                     iDays = 3
                 Case ChartControl.cls_Globals.EnumPeriods.OneWeek
                     iDays = 7

@@ -396,15 +396,15 @@ Public Class cls_FlatDB
                     ' reads the whole file.
                     minRetrivedRecordsCount *= 1
                 Case ChartControl.cls_Globals.EnumIntervals.FiveMinutes
-                    strInterval = "q_5n"
+                    strInterval = "q_mn"
                     minRetrivedRecordsCount *= 5
 
                 Case ChartControl.cls_Globals.EnumIntervals.TenMinutes
-                    strInterval = "q_hr"
+                    strInterval = "q_mn"
                     minRetrivedRecordsCount *= 10
 
                 Case ChartControl.cls_Globals.EnumIntervals.TwentyMinutes
-                    strInterval = "q_4h"
+                    strInterval = "q_mn"
                     minRetrivedRecordsCount *= 20
 
                 Case ChartControl.cls_Globals.EnumIntervals.FifteenMinutes
@@ -412,11 +412,11 @@ Public Class cls_FlatDB
                     minRetrivedRecordsCount *= 1
 
                 Case ChartControl.cls_Globals.EnumIntervals.HalfHour
-                    strInterval = "q_2h"
+                    strInterval = "q_qh"
                     minRetrivedRecordsCount *= 2
 
                 Case ChartControl.cls_Globals.EnumIntervals.Hourly
-                    strInterval = "q_hr"
+                    strInterval = "q_qh"
                     minRetrivedRecordsCount *= 4
 
                 Case ChartControl.cls_Globals.EnumIntervals.Daily
@@ -424,19 +424,19 @@ Public Class cls_FlatDB
                     minRetrivedRecordsCount *= 1
 
                 Case ChartControl.cls_Globals.EnumIntervals.Weekly
-                    strInterval = "q_5d"
+                    strInterval = "q_dy"
                     minRetrivedRecordsCount *= 5
 
                 Case ChartControl.cls_Globals.EnumIntervals.Monthly
-                    strInterval = "q_mn"
+                    strInterval = "q_dy"
                     minRetrivedRecordsCount = -1
 
                 Case ChartControl.cls_Globals.EnumIntervals.Quarterly
-                    strInterval = "q_3m"
+                    strInterval = "q_dy"
                     minRetrivedRecordsCount = -1
 
                 Case ChartControl.cls_Globals.EnumIntervals.Yearly
-                    strInterval = "q_yr"
+                    strInterval = "q_dy"
                     minRetrivedRecordsCount = -1
 
 
