@@ -2,8 +2,9 @@
 // is bound to. IDataProvider hands out a column (OPEN, HIGH, LOW, CLOSE, VOLUME, DATE as OLE dates) by name;
 // CommonDataProvider holds the columns loaded with LoadBinary in the order 004 passes them. A data manager
 // gives the provider of a symbol: MemoryDataManager the ones merged into it (else its inner manager's),
-// RandomDataManager a random walk of daily bars. DataCycle names the bar length the chart is set to; the
-// data is shown as it comes, one bar a row.
+// RandomDataManager a random walk of daily bars. DataCycle names the bar length the chart is set to: for a
+// week, month, quarter or year the provider hands out the bound (daily) rows grouped one bar a calendar period;
+// shorter cycles are shown as they come, one bar a row.
 using System;
 using System.Collections.Generic;
 
@@ -95,8 +96,39 @@ namespace RalreVel.DataProvider
             get
             {
                 double[] column;
-                return columns.TryGetValue(name, out column) ? column : new double[0];
+                return columns.TryGetValue(name, out column) ? Grouped(name.ToUpperInvariant(), column) : new double[0];
             }
+        }
+
+        /// <summary>For a week (from Sunday), month, quarter or year cycle, one bar a calendar period of the rows:
+        /// open of the first, highest high, lowest low, summed volume, the last row's close, date and others.</summary>
+        double[] Grouped(string name, double[] column)
+        {
+            double[] dates;
+            if (DataCycle == null || DataCycle.CycleBase < DataCycleBase.Weekly || !columns.TryGetValue("DATE", out dates))
+                return column;
+            var bars = new List<double>();
+            long last = long.MinValue;
+            for (int i = 0; i < dates.Length && i < column.Length; i++)
+            {
+                DateTime d = DateTime.FromOADate(dates[i]);
+                long key = DataCycle.CycleBase == DataCycleBase.Weekly ? d.Date.AddDays(-(int)d.DayOfWeek).Ticks
+                    : DataCycle.CycleBase == DataCycleBase.Monthly ? d.Year * 12 + d.Month
+                    : DataCycle.CycleBase == DataCycleBase.Quarterly ? d.Year * 4 + (d.Month - 1) / 3 : d.Year;
+                double v = column[i];
+                if (key != last)
+                    bars.Add(v);
+                else if (name == "HIGH")
+                    bars[bars.Count - 1] = Math.Max(bars[bars.Count - 1], v);
+                else if (name == "LOW")
+                    bars[bars.Count - 1] = Math.Min(bars[bars.Count - 1], v);
+                else if (name == "VOLUME")
+                    bars[bars.Count - 1] += v;
+                else if (name != "OPEN")
+                    bars[bars.Count - 1] = v;
+                last = key;
+            }
+            return bars.ToArray();
         }
 
         public int Count
