@@ -12,13 +12,7 @@ Partial Public Class MideRoTests
         cls_Globals.flatDBPath = Root & "/DB" & Guid.NewGuid().ToString("N") & "/"
         cls_Globals.RegistryManger = New cls_Registry With {.SelectedWatchList = "3"}
         cls_Globals.DB_Manager = New cls_DatabaseOperation
-        Dim folder As String = IO.Path.Combine(Root, "import3")
-        IO.Directory.CreateDirectory(folder)
-        Dim bytes() As Byte = Text.Encoding.UTF8.GetBytes(Join({"3", "CCC", "CCC c", "CCC market", "", "", "", "", "True", "True"}, vbCrLf))
-        Dim flat As New cls_FlatDB
-        flat.EncryptDecryptData(bytes)
-        IO.File.WriteAllBytes(IO.Path.Combine(folder, flat.MD5("DBmarket")), bytes)
-        cls_Globals.DB_Manager.ImportMarket(folder)
+        cls_Globals.DB_Manager.ImportMarket(MarketFolder("3", "CCC", True))
         cls_Globals.DB_Manager.InsertCompany(Join({"31|0|DEL|3|Delta|Delta|7|N|Y", "32|0|EPS|3|Epsilon|Epsilon|7|N|Y"}, vbNewLine))
         cls_Globals.DB_Manager.InsertData(Join(daily, vbCrLf))
         cls_Globals.DB_Manager.InsertIntradayData(Join(fifteenMinutes, vbCrLf))

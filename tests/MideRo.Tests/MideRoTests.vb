@@ -52,12 +52,12 @@ Public Class MideRoTests
         Application.DoEvents()
     End Sub
 
-    ''' <summary>A market as an imported market file holds it: ten lines in a folder of its own, scrambled like the flat database.</summary>
-    Private Shared Function MarketFolder(ByVal id As String, ByVal abrv As String) As String
+    ''' <summary>A market as an imported market file holds it: ten lines in a folder of its own, scrambled like the flat database (the last two: it has intraday data).</summary>
+    Private Shared Function MarketFolder(ByVal id As String, ByVal abrv As String, Optional ByVal intraday As Boolean = False) As String
         Dim folder As String = IO.Path.Combine(Root, "import" & id)
         IO.Directory.CreateDirectory(folder)
         Dim flat As New cls_FlatDB
-        Dim bytes() As Byte = Text.Encoding.UTF8.GetBytes(Join({id, abrv, abrv & " c", abrv & " market", "", "", "", "", "False", "False"}, vbCrLf))
+        Dim bytes() As Byte = Text.Encoding.UTF8.GetBytes(Join({id, abrv, abrv & " c", abrv & " market", "", "", "", "", CStr(intraday), CStr(intraday)}, vbCrLf))
         flat.EncryptDecryptData(bytes)
         IO.File.WriteAllBytes(IO.Path.Combine(folder, flat.MD5("DBmarket")), bytes)
         Return folder

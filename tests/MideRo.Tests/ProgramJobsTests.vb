@@ -52,6 +52,19 @@ Partial Public Class MideRoTests
         Return timer
     End Function
 
+    ''' <summary>Reads each message box shown while it runs into texts and closes it as the user does (Mono's keeps its text in a field).</summary>
+    Private Shared Function ReadMessages(ByVal texts As List(Of String)) As Timer
+        Dim timer As New Timer With {.Interval = 100}
+        AddHandler timer.Tick, Sub()
+                                   For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
+                                       texts.Add(box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box))
+                                       box.Close()
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
     Private Shared Function FindButton(ByVal parent As Control, ByVal text As String) As Button
         For Each c As Control In parent.Controls
             If TypeOf c Is Button AndAlso c.Visible AndAlso c.Text.Replace("&", "") = text Then Return c

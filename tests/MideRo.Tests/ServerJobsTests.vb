@@ -93,20 +93,13 @@ Partial Public Class MideRoTests
                     Assert.Equal({"100", "101", "102"}, Enumerable.Range(0, main.IGrid1.Rows.Count).Select(Function(i) CStr(main.IGrid1.Rows(i).Cells("ID").Value)).OrderBy(Function(id) id))
                     Assert.Equal(45, Quotes(101, ChartControl.cls_Globals.EnumIntervals.OneMinute)(0).Length)
 
-                    ' A list with no entries is said so (Mono's message box keeps its text in a field).
-                    Dim said As String = Nothing
-                    Using answer As New Timer With {.Interval = 100}
-                        AddHandler answer.Tick, Sub()
-                                                    For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
-                                                        said = box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box)
-                                                        box.Close()
-                                                    Next
-                                                End Sub
-                        answer.Start()
+                    ' A list with no entries is said so.
+                    Dim said As New List(Of String)
+                    Using ReadMessages(said)
                         GetType(frm_AddMarket).GetField("m_XML_Markets", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(add, "")
                         GetType(frm_AddMarket).GetMethod("HideWaitingImage", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(add, Nothing)
                     End Using
-                    Assert.Equal("There is no available markets!", said)
+                    Assert.Equal("There is no available markets!", Assert.Single(said))
                     add.Close()
                     CloseMain(main)
                 End Using

@@ -11,15 +11,7 @@ Partial Public Class MideRoTests
             For Each language As String In expected.Keys
                 registry.TickerChartLanguage = language
                 Dim texts As New List(Of String)
-                ' The message box is read and closed as the user closes it (Mono's keeps its text in a field).
-                Dim message As New Timer With {.Interval = 100}
-                AddHandler message.Tick, Sub()
-                                             For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
-                                                 texts.Add(box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box))
-                                                 box.Close()
-                                             Next
-                                         End Sub
-                Using dialogs As Timer = AnswerDialogs(), reader As Timer = message
+                Using AnswerDialogs()
                     Dim main As frm_Main = StartWithQuotes()
                     texts.Add(main.FileToolStripMenuItem.Text)
                     Using Answer(Of frm_settings)(Sub(f)
@@ -28,12 +20,11 @@ Partial Public Class MideRoTests
                                                   End Sub)
                         main.TSMI_Settings.PerformClick() : Pump()
                     End Using
-                    message.Start()
-                    Using Answer(Of frm_WatchList)(Sub(f)
-                                                       f.txtSuggestion.Text = "XYZ"
-                                                       f.TSB_Add.PerformClick()
-                                                       f.btnCancel.PerformClick()
-                                                   End Sub)
+                    Using reader As Timer = ReadMessages(texts), watchList As Timer = Answer(Of frm_WatchList)(Sub(f)
+                                                                                                                     f.txtSuggestion.Text = "XYZ"
+                                                                                                                     f.TSB_Add.PerformClick()
+                                                                                                                     f.btnCancel.PerformClick()
+                                                                                                                 End Sub)
                         main.TSB_NewWatchList.PerformClick() : Pump()
                     End Using
                     Using whatsNew As New frm_WhatsNew
