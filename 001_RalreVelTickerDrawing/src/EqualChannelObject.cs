@@ -149,9 +149,9 @@ namespace RalreVel.TickerDrawing {
                 locationState = 1;
             }
 
-            // Distance is always positive, so once C crosses to the other side of A-B the offset
-            // sign is flipped here instead.
-            if (lfSide != isLeftSid) {
+            // Distance is always positive and GetParallelLine offsets to the negative side of A-B,
+            // so when C lies on the positive side the offset sign is flipped here.
+            if (isLeftSid) {
                 k *= -1;
             }
 
