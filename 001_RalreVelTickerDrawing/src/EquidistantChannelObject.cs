@@ -88,7 +88,7 @@ namespace RalreVel.TickerDrawing {
                 return;
             }
 
-            if (ind == 2 && oldDistance != -1) {
+            if ((ind == 2 && oldDistance != -1) || locationState == -1) {
 
                 oldDistance = GraphicsUtil.Line.LineToPointDistance2D(pointA, pointB, pointC);
             }
