@@ -85,17 +85,10 @@ namespace RalreVel.TickerDrawing
             float channelWidthInScreen = p3.X - p1.X;
             float channelHeightInScreen = p3.Y - p1.Y;
 
-            // The offset needs to be non-zero on both axes; a purely horizontal or vertical offset
-            // draws nothing. This returns before the p1 == p3 check, so that branch never runs
-            // when reached through here.
-            if (channelWidthInScreen == 0 || channelHeightInScreen == 0)
-                return;
-
-            // The price per level is taken between the first two points, while the screen offset
-            // comes from the third point, so the labels and the drawn geometry use different
-            // spans.
-            double channelHeightInPhys = ControlPoints[1].Y - ControlPoints[0].Y;
-            double yValue = ControlPoints[1].Y;
+            // The price per level is taken between the first and third points, matching the
+            // screen offset used for the drawn geometry.
+            double channelHeightInPhys = ControlPoints[2].Y - ControlPoints[0].Y;
+            double yValue = ControlPoints[0].Y;
 
             points.Clear();
 
