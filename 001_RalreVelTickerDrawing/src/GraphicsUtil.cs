@@ -132,12 +132,11 @@ namespace RalreVel.TickerDrawing
             float e = 2 * y;
             float h = 2 * y;
             float StartAngleDeg = (int)((180 / Math.PI) * Math.Atan2(y2 - y1, x2 - x1));
-            // This end angle is stored as ArcF's SweepAngle, so it is passed to DrawArc as a sweep
-            // rather than an absolute end angle.
+            // ArcF's SweepAngle is the span from the start angle to this absolute end angle.
             float EndAngleDeg = (int)((180 / Math.PI) * Math.Atan2(y3 - y1, x3 - x1));
            
             
-            return new ArcF( new RectangleF(new PointF(a,b), new SizeF(e,h)), StartAngleDeg, EndAngleDeg);
+            return new ArcF( new RectangleF(new PointF(a,b), new SizeF(e,h)), StartAngleDeg, EndAngleDeg - StartAngleDeg);
         }
 
         /// <summary>
@@ -436,11 +435,11 @@ namespace RalreVel.TickerDrawing
             using (System.Drawing.Drawing2D.GraphicsPath path = new System.Drawing.Drawing2D.GraphicsPath())
             {
                 path.AddArc(rect.X, rect.Y, roundedCornersWidth * 2, roundedCornersheight * 2, -180, 90);
-                path.AddArc(rect.X + rect.Width - roundedCornersWidth, rect.Y,
+                path.AddArc(rect.X + rect.Width - roundedCornersWidth * 2, rect.Y,
                     roundedCornersWidth * 2, roundedCornersheight * 2, 270, 90);
-                path.AddArc(rect.X + rect.Width - roundedCornersWidth, rect.Y + rect.Height - roundedCornersheight,
+                path.AddArc(rect.X + rect.Width - roundedCornersWidth * 2, rect.Y + rect.Height - roundedCornersheight * 2,
                     roundedCornersWidth * 2, roundedCornersheight * 2, 0, 90);
-                path.AddArc(rect.X, rect.Y + rect.Height - roundedCornersheight,
+                path.AddArc(rect.X, rect.Y + rect.Height - roundedCornersheight * 2,
                     roundedCornersWidth * 2, roundedCornersheight * 2, 90, 90);
                 path.CloseFigure();
                 g.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality;
