@@ -109,7 +109,7 @@ namespace RalreVel.TickerDrawing
     {
       return new ObjectInit[]
                {
-                 new ObjectInit("Pitch Fork", typeof(PitchForkBase), "InitFork", "Channel",
+                 new ObjectInit("Pitch Fork", typeof(PitchForkObject), "InitFork", "Channel",
                                 "ChannelCross")
                };
     }
