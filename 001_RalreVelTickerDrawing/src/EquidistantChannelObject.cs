@@ -103,7 +103,7 @@ namespace RalreVel.TickerDrawing {
                 locationState = 1;
             }
 
-            if (lfSide != isLeftSid) {
+            if (isLeftSid) {
                 k *= -1;
             }
 
