@@ -104,7 +104,7 @@ namespace ChartDrawing.Tests
         public static IEnumerable<object[]> Families()
         {
             double[] one = { 20, 110 }, two = { 10, 105, 30, 117 }, three = { 10, 105, 25, 117, 40, 108 };
-            double[] channel = { 10, 105, 40, 112, 25, 118 }, fork = { 10, 110, 25, 118, 30, 104 }, band = { 10, 110, 40, 112 };
+            double[] channel = { 10, 105, 40, 112, 25, 118 }, below = { 10, 105, 40, 112, 25, 100 }, level = { 10, 105, 40, 112, 25, 105 }, fork = { 10, 110, 25, 118, 30, 104 }, band = { 10, 110, 40, 112 };
             return new[]
             {
                 new object[] { typeof(TextAreaObject), "InitText", one },
@@ -124,7 +124,9 @@ namespace ChartDrawing.Tests
                 new object[] { typeof(TickerFibonacciProjectionObject), "InitFibo", three },
                 new object[] { typeof(TickerPercentProjectionObject), "InitFibo", three },
                 new object[] { typeof(FiboChannelObject), "InitFibo", channel },
+                new object[] { typeof(FiboChannelObject), "InitFibo", level },
                 new object[] { typeof(EqualChannelObject), "InitChannel", channel },
+                new object[] { typeof(EqualChannelObject), "InitChannel", below },
                 new object[] { typeof(EquidistantChannelObject), "", channel },
                 new object[] { typeof(MultiChannelObject), "InitChannel", channel },
                 new object[] { typeof(FiboFanObject), "InitFan", two },
@@ -162,6 +164,19 @@ namespace ChartDrawing.Tests
             var pixels = Draw(o);
             foreach (ObjectPoint p in o.ControlPoints)
                 Assert.True(ChangedNear(pixels.Item1, pixels.Item2, o.ToPointF(p)), type.Name + " left " + o.ToPointF(p) + " unchanged");
+        }
+
+        [Fact]
+        public void D1_ChannelDrawsThroughItsThirdPointFromTheFirstPaint()
+        {
+            ObjectManager manager;
+            ChartWinControl chart = NewChart(out manager);
+            Bitmap before = Render(chart);
+            BaseObject o = Create(typeof(EquidistantChannelObject), "", new double[] { 10, 105, 40, 112, 25, 100 });
+            ObjectPoint c = o.ControlPoints[2];
+            manager.Objects.Add(o);
+            Bitmap after = Render(chart);
+            Assert.True(ChangedNear(before, after, o.ToPointF(c)));
         }
 
         [Fact]
