@@ -1,6 +1,6 @@
 // Plain stand-in for the maker's chart engine (not in the project; no registry serves it): the data a chart
 // is bound to. IDataProvider hands out a column (OPEN, HIGH, LOW, CLOSE, VOLUME, DATE as OLE dates) by name;
-// CommonDataProvider holds the columns loaded with LoadBinary in the order 004 passes them. A data manager
+// CommonDataProvider holds the columns loaded with LoadBinary in the order ChartControl passes them. A data manager
 // gives the provider of a symbol: MemoryDataManager the ones merged into it (else its inner manager's),
 // RandomDataManager a random walk of daily bars. DataCycle names the bar length the chart is set to: for a
 // week, month, quarter or year the provider hands out the bound (daily) rows grouped one bar a calendar period;

@@ -1,5 +1,5 @@
 // Plain stand-in for the maker's chart engine (not in the project; no registry serves it): the engine's own
-// drawings that 004 names and 001 doesn't hold - lines, shapes, circles, cycles, grid, regression line, price
+// drawings that ChartControl names and RalreVel.TickerDrawing doesn't hold - lines, shapes, circles, cycles, grid, regression line, price
 // line, sine, spiral, head and shoulders, ABCD pattern, image and label. Each draws its plain shape from its
 // control points with LinePen; nothing more.
 using System;

@@ -1,6 +1,6 @@
 // Plain stand-in for the maker's chart engine (not in the project; no registry serves it): the value types
 // the drawings are made of - ObjectPoint (OLE date, price), PenMapper, BrushMapper, FontMapper and the small
-// enums. Written from their callers in 001/004; it makes real pens, brushes and fonts, and copies of its mappers.
+// enums. Written from their callers in RalreVel.TickerDrawing and ChartControl; it makes real pens, brushes and fonts, and copies of its mappers.
 using System.Drawing;
 using System.Drawing.Drawing2D;
 

@@ -2,7 +2,7 @@ Imports RalreVel.TickerDrawing
 Imports RalreVel.TickerForm
 
 ''' <summary>
-''' The chart control (004) on the engine stand-in: built behind its licence check, bound to 120 daily bars.
+''' The chart control (ChartControl) on the engine stand-in: built behind its licence check, bound to 120 daily bars.
 ''' Errors the control swallows go to ChartErrors.log beside the runner, so each job also asks that nothing new
 ''' was written there.
 ''' </summary>

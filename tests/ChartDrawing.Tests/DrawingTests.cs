@@ -14,14 +14,14 @@ using Xunit;
 
 namespace ChartDrawing.Tests
 {
-    /// <summary>001's drawings on a chart bound to 60 daily bars; points are (bar, price) pairs.</summary>
+    /// <summary>RalreVel.TickerDrawing's drawings on a chart bound to 60 daily bars; points are (bar, price) pairs.</summary>
     public class DrawingTests
     {
         static readonly DateTime Day0 = new DateTime(2024, 1, 1);
 
         static DrawingTests()
         {
-            // 004 hands the like mark its image; here a blue square.
+            // ChartControl hands the like mark its image; here a blue square.
             ImagedMarkObject.LikeImage = new Bitmap(16, 16);
             using (Graphics g = Graphics.FromImage(ImagedMarkObject.LikeImage))
                 g.Clear(Color.Blue);
@@ -55,7 +55,7 @@ namespace ChartDrawing.Tests
             return bitmap;
         }
 
-        /// <summary>Made as 004's catalogue makes a drawing: its type, then its init method.</summary>
+        /// <summary>Made as ChartControl's catalogue makes a drawing: its type, then its init method.</summary>
         static BaseObject Create(Type type, string init, double[] barPrice)
         {
             var o = (BaseObject)Activator.CreateInstance(type);

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The program (003) on a flat database and a registry in a temp folder: the program's folders (cls_Globals' paths
+''' The program (MideRo) on a flat database and a registry in a temp folder: the program's folders (cls_Globals' paths
 ''' under the start-up folder) and Mono's registry store are pointed there before anything is read.
 ''' </summary>
 Public Class MideRoTests

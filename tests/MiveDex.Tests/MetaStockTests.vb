@@ -1,6 +1,6 @@
 ''' <summary>
 ''' MetaStock folders made in a temporary folder through Portfolio, Metafile and SymbolList,
-''' called as 003's cls_TickerChart_MetaStock calls them.
+''' called as MideRo's cls_TickerChart_MetaStock calls them.
 ''' </summary>
 Public Class MetaStockTests
     Implements IDisposable
