@@ -367,7 +367,7 @@ Public Class SplitColorsControl
         AddSplitButton.NotifyDefault(False)
     End Sub
     Private Sub LineSizePanel_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LineSizePanel.MouseClick
-        Dim last_норм As Integer = -1
+        Dim nearestIndex As Integer = -1
         Dim dist As Double = Double.MaxValue
         Dim t As Double
         For I = 0 To xs.Length - 1
@@ -376,13 +376,13 @@ Public Class SplitColorsControl
             t = cls_Globals.Distance(New Point(e.X, LineSizePanel.Height / 2), New Point(xs(I) + LineSizeHandlePanel.Width / 2, LineSizePanel.Height / 2))
             If t < dist Then
                 dist = t
-                last_норм = I
+                nearestIndex = I
             End If
         Next
         ' Raises LineSizeChanged only when the handle actually moves to a different stop.
-        If LineSizeHandlePanel.Location.X <> xs(last_норм) Then
-            ls = last_норм + 1
-            LineSizeHandlePanel.Location = New Point(xs(last_норм), LineSizeHandlePanel.Location.Y)
+        If LineSizeHandlePanel.Location.X <> xs(nearestIndex) Then
+            ls = nearestIndex + 1
+            LineSizeHandlePanel.Location = New Point(xs(nearestIndex), LineSizeHandlePanel.Location.Y)
             RaiseEvent LineSizeChanged(Me, New EventArgs)
         End If
     End Sub
@@ -400,7 +400,7 @@ Public Class SplitColorsControl
         End If
     End Sub
     Private Sub LineStylePanel_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LineStylePanel.MouseClick
-        Dim last_норм As Integer = -1
+        Dim nearestIndex As Integer = -1
         Dim dist As Double = Double.MaxValue
         Dim t As Double
         ' Three stops: left end, 30, and the right end, which is 85 - 21 - 1 = 63 with the
@@ -410,12 +410,12 @@ Public Class SplitColorsControl
             t = cls_Globals.Distance(New Point(e.X, LineStylePanel.Height / 2), New Point(xs2(I) + LineStyleHandlePanel.Width / 2, LineStylePanel.Height / 2))
             If t < dist Then
                 dist = t
-                last_норм = I
+                nearestIndex = I
             End If
         Next
-        If LineStyleHandlePanel.Location.X <> xs2(last_норм) Then
-            lis = last_норм + 1
-            LineStyleHandlePanel.Location = New Point(xs2(last_норм), LineStyleHandlePanel.Location.Y)
+        If LineStyleHandlePanel.Location.X <> xs2(nearestIndex) Then
+            lis = nearestIndex + 1
+            LineStyleHandlePanel.Location = New Point(xs2(nearestIndex), LineStyleHandlePanel.Location.Y)
             RaiseEvent LineStyleChanged(Me, New EventArgs)
         End If
     End Sub

@@ -105,8 +105,8 @@ Public NotInheritable Class TechnicalDrawingDefaultsManager
         ElseIf TypeOf obj Is Single() Then
             Dim fl_arr As Single() = obj
             Dim fl_arr_xml As New XmlArray
-            For Each so_sign As Single In fl_arr
-                fl_arr_xml.Add(so_sign)
+            For Each singleValue As Single In fl_arr
+                fl_arr_xml.Add(singleValue)
             Next
             Return fl_arr_xml
         Else

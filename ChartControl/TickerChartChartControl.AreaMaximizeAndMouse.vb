@@ -278,23 +278,23 @@ Partial Public Class TickerChartChartControl
             ' changed, so each step starts from the user's layout.
             ChartWinControl1.AreaPercent = m_AreaPercent
             lastCalcualtedAreaHeights.Clear()
-            Dim iajsa As Integer
-            For iajsa = 0 To selected - 1
-                Dim area As RalreVel.FormulaArea = ChartWinControl1.Chart.Areas(iajsa)
-                area.Rect.Height = area.Rect.Height - dec(iajsa)
+            Dim areaIndex As Integer
+            For areaIndex = 0 To selected - 1
+                Dim area As RalreVel.FormulaArea = ChartWinControl1.Chart.Areas(areaIndex)
+                area.Rect.Height = area.Rect.Height - dec(areaIndex)
             Next
             Dim ara As RalreVel.FormulaArea = ChartWinControl1.Chart.Areas(selected)
             ara.Rect.Height = ara.Rect.Height + inc
-            For iajsa = selected + 1 To ChartWinControl1.Chart.Areas.Count - 1
-                Dim area As RalreVel.FormulaArea = ChartWinControl1.Chart.Areas(iajsa)
-                area.Rect.Height = area.Rect.Height - dec(iajsa)
+            For areaIndex = selected + 1 To ChartWinControl1.Chart.Areas.Count - 1
+                Dim area As RalreVel.FormulaArea = ChartWinControl1.Chart.Areas(areaIndex)
+                area.Rect.Height = area.Rect.Height - dec(areaIndex)
             Next
-            For Each arsa1 As RalreVel.FormulaArea In ChartWinControl1.Chart.Areas
+            For Each area As RalreVel.FormulaArea In ChartWinControl1.Chart.Areas
                 ' HeightPercent is a percentage of the control height. Example: 150 px in a 500 px
                 ' control gives 30. Each value is cached so ReloadLastCalculatedHeights can
                 ' reapply it.
-                arsa1.HeightPercent = arsa1.Rect.Height / ChartWinControl1.Height * 100
-                lastCalcualtedAreaHeights.Add(arsa1, arsa1.HeightPercent)
+                area.HeightPercent = area.Rect.Height / ChartWinControl1.Height * 100
+                lastCalcualtedAreaHeights.Add(area, area.HeightPercent)
             Next
             ChartWinControl1.NeedRedraw()
         Catch ex As Exception
@@ -312,18 +312,18 @@ Partial Public Class TickerChartChartControl
     End Sub
     Private Sub RecalculateLastHeights()
         lastCalcualtedAreaHeights.Clear()
-        For Each arsa1 As RalreVel.FormulaArea In ChartWinControl1.Chart.Areas
+        For Each area As RalreVel.FormulaArea In ChartWinControl1.Chart.Areas
             ' This stores a 0 to 1 fraction, not a percentage as DoBuildFream does. Both go into
             ' the same cache.
-            arsa1.HeightPercent = arsa1.Rect.Height / ChartWinControl1.Height
-            lastCalcualtedAreaHeights.Add(arsa1, arsa1.HeightPercent)
+            area.HeightPercent = area.Rect.Height / ChartWinControl1.Height
+            lastCalcualtedAreaHeights.Add(area, area.HeightPercent)
         Next
     End Sub
     Private Sub ReloadLastCalculatedHeights()
         If lastCalcualtedAreaHeights.Count = 0 Then Return
-        For Each arsa1 As RalreVel.FormulaArea In ChartWinControl1.Chart.Areas
-            If lastCalcualtedAreaHeights.ContainsKey(arsa1) Then
-                arsa1.HeightPercent = lastCalcualtedAreaHeights(arsa1)
+        For Each area As RalreVel.FormulaArea In ChartWinControl1.Chart.Areas
+            If lastCalcualtedAreaHeights.ContainsKey(area) Then
+                area.HeightPercent = lastCalcualtedAreaHeights(area)
             End If
         Next
 
@@ -584,7 +584,7 @@ Partial Public Class TickerChartChartControl
 #End Region
 #Region "Mouse Events"
 
-    Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ChartWinControl1.MouseDown, lblCompanySymbol.MouseDown
+    Private Sub ChartOrLabel_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ChartWinControl1.MouseDown, lblCompanySymbol.MouseDown
         Try
 
 
@@ -609,7 +609,7 @@ Partial Public Class TickerChartChartControl
 
         End Try
     End Sub
-    Private Sub Form1_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ChartWinControl1.MouseUp, lblCompanySymbol.MouseUp
+    Private Sub ChartOrLabel_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ChartWinControl1.MouseUp, lblCompanySymbol.MouseUp
         Try
 
             ' An empty cache means no animated layout survives, so the min/max indexes are reset
@@ -624,7 +624,7 @@ Partial Public Class TickerChartChartControl
 
         End Try
     End Sub
-    Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ChartWinControl1.MouseMove, lblCompanySymbol.MouseMove
+    Private Sub ChartOrLabel_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles ChartWinControl1.MouseMove, lblCompanySymbol.MouseMove
         Try
             ' The context menu, the properties dialogs and the drawing operations act on the last
             ' point the pointer was seen at.

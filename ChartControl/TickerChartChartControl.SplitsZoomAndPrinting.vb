@@ -327,26 +327,26 @@ Partial Public Class TickerChartChartControl
             s.RestoreDirectory = True
             If s.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 Dim ss As String = s.FileName
-                Dim sss As ImageFormat = ImageFormat.Png
+                Dim saveFormat As ImageFormat = ImageFormat.Png
                 ' FilterIndex is 1-based and must follow the order of the Filter string. The
                 ' format comes from the chosen filter, not from the typed extension.
                 Select Case s.FilterIndex
                     Case 1
-                        sss = ImageFormat.Png
+                        saveFormat = ImageFormat.Png
                     Case 2
-                        sss = ImageFormat.Bmp
+                        saveFormat = ImageFormat.Bmp
                     Case 3
-                        sss = ImageFormat.Jpeg
+                        saveFormat = ImageFormat.Jpeg
                     Case 4
-                        sss = ImageFormat.Gif
+                        saveFormat = ImageFormat.Gif
                     Case 5
-                        sss = ImageFormat.Wmf
+                        saveFormat = ImageFormat.Wmf
                     Case 6
-                        sss = ImageFormat.Tiff
+                        saveFormat = ImageFormat.Tiff
 
                 End Select
-                Dim pp As Bitmap = Me.GetChartBitmap
-                pp.Save(s.FileName, sss)
+                Dim chartImage As Bitmap = Me.GetChartBitmap
+                chartImage.Save(s.FileName, saveFormat)
 
             End If
         Catch ex As Exception

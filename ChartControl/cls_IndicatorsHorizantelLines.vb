@@ -111,15 +111,15 @@ Public Class cls_IndicatorsHorizantelLines
     ''' </summary>
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
         If obj Is Nothing Then Return False
-        Dim cond4 As Integer
+        Dim colorAndRegionMatch As Integer
 
         If obj.Color.Equals(Me.Color) AndAlso CType(Me.Region, enum_Region).Equals(obj.Region) Then
-            cond4 = 1
+            colorAndRegionMatch = 1
         Else
-            cond4 = 0
+            colorAndRegionMatch = 0
         End If
 
-        Return If((cond4 <> 0 AndAlso CType(Me.Value = obj.Value, [Boolean]) AndAlso CType(Me.Filled = obj.Filled, [Boolean])), True, False)
+        Return If((colorAndRegionMatch <> 0 AndAlso CType(Me.Value = obj.Value, [Boolean]) AndAlso CType(Me.Filled = obj.Filled, [Boolean])), True, False)
     End Function
 
     Public Overridable Function ToObject() As Object

@@ -245,8 +245,8 @@ Public Class cntrl_TrViTabControl
             End If
             active_header = lbl
             active_header.Font = New Font(active_header.Font.Name, active_header.Font.Size, FontStyle.Bold)
-            Dim tmp_tabyield As Object = active_header.Tag
-            tmp_tabyield.Visible = True
+            Dim shownTab As Object = active_header.Tag
+            shownTab.Visible = True
             Refresh()
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
