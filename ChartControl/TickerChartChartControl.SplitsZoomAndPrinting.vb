@@ -326,7 +326,6 @@ Partial Public Class TickerChartChartControl
             s.FilterIndex = 1
             s.RestoreDirectory = True
             If s.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Dim ss As String = s.FileName
                 Dim saveFormat As ImageFormat = ImageFormat.Png
                 ' FilterIndex is 1-based and must follow the order of the Filter string. The
                 ' format comes from the chosen filter, not from the typed extension.
@@ -464,8 +463,7 @@ so:
             g.DrawString(lblCompanySymbol.Text, f, labelBrush, labelX, labelY)
             g.Flush()
             ' The heading strip is placed above the chart image.
-            Dim b As Bitmap = MergeBitmap(labelBM, chartBM)
-            Return b
+            Return MergeBitmap(labelBM, chartBM)
         Catch ex As Exception
             ErrorLog(ex)
             GoTo so
@@ -486,9 +484,8 @@ so:
             g.DrawRectangle(Pens.Black, 0, 0, w - 1, h - 1)
             g.DrawImage(Pic1, 0, 0)
             g.DrawImage(pic2, 0, Pic1.Height)
-            Dim fg As Image = fianlBM
             g.Dispose()
-            Return fg
+            Return fianlBM
         Catch ex As Exception
             ErrorLog(ex)
             GoTo so

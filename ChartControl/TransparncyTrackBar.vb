@@ -55,7 +55,7 @@ Public Class TransparncyTrackBar
         'Initializes component.
         InitializeComponent()
         'Sets max and min values.
-        maxTransValue = CInt(255)
+        maxTransValue = 255
         transValue = 0
         image = New Bitmap(CType(TransperncyBarPanel.BackgroundImage.Clone, Image))
     End Sub

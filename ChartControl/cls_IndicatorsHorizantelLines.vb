@@ -113,7 +113,7 @@ Public Class cls_IndicatorsHorizantelLines
         If obj Is Nothing Then Return False
         Dim colorAndRegionMatch As Integer
 
-        If obj.Color.Equals(Me.Color) AndAlso CType(Me.Region, enum_Region).Equals(obj.Region) Then
+        If obj.Color.Equals(Me.Color) AndAlso Me.Region.Equals(obj.Region) Then
             colorAndRegionMatch = 1
         Else
             colorAndRegionMatch = 0
