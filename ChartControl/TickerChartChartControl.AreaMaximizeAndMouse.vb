@@ -601,7 +601,7 @@ Partial Public Class TickerChartChartControl
                 If objectSelected IsNot Nothing Then Exit Sub
                 If Object_Manager.SelectedObject IsNot Nothing Then Exit Sub
                 If hitInfo.Formula IsNot Nothing Then Exit Sub
-                If hitInfo.HitType <> 4 Then Exit Sub
+                If hitInfo.HitType <> FormulaHitType.AxisY Then Exit Sub
             End If
 
         Catch ex As Exception
