@@ -35,22 +35,22 @@ Friend Class EMasterFileRecord
     ''' </summary>
     Public Sub Initialize(ByRef data() As Byte, ByRef recNum As Short)
         Dim base As Long
-        Dim dummy As EMasterFileDescriptor
-        dummy = New EMasterFileDescriptor
+        Dim desc As EMasterFileDescriptor
+        desc = New EMasterFileDescriptor
 
-        base = (recNum + 1) * dummy.MASTER_RECORD_LENGTH
-        id_code = Functions.readString(data, base + dummy.ID_CODE, dummy.ID_CODE_LEN)
+        base = (recNum + 1) * desc.MASTER_RECORD_LENGTH
+        id_code = Functions.readString(data, base + desc.ID_CODE, desc.ID_CODE_LEN)
         ' fileNum and recordCount each come from a single byte, so each ranges from 0 to 255.
-        fileNum = data(base + dummy.FILE_NUM)
-        recordCount = data(base + dummy.RECORD_COUNT)
-        symbol = Functions.readString(data, base + dummy.SYMBOL_0, dummy.SYMBOL_LEN)
-        issueName = Functions.readString(data, base + dummy.ISSUE_NAME_0, dummy.ISSUE_NAME_LEN)
-        timeFrame = Chr(data(base + dummy.TIME_FRAME))
-        firstDate = Functions.CVStofloat(data, (base + dummy.FIRST_DATE_0))
-        lastDate = Functions.CVStofloat(data, (base + dummy.LAST_DATE_0))
-        firstdatelng = Functions.readDateCVSLng(data, (base + dummy.FIRST_DATE_LNG_0))
-        Starttime = Functions.CVStofloat(data, (base + dummy.START_TIME))
-        Stoptime = Functions.CVStofloat(data, (base + dummy.STOP_TIME))
+        fileNum = data(base + desc.FILE_NUM)
+        recordCount = data(base + desc.RECORD_COUNT)
+        symbol = Functions.readString(data, base + desc.SYMBOL_0, desc.SYMBOL_LEN)
+        issueName = Functions.readString(data, base + desc.ISSUE_NAME_0, desc.ISSUE_NAME_LEN)
+        timeFrame = Chr(data(base + desc.TIME_FRAME))
+        firstDate = Functions.CVStofloat(data, (base + desc.FIRST_DATE_0))
+        lastDate = Functions.CVStofloat(data, (base + desc.LAST_DATE_0))
+        firstdatelng = Functions.readDateCVSLng(data, (base + desc.FIRST_DATE_LNG_0))
+        Starttime = Functions.CVStofloat(data, (base + desc.START_TIME))
+        Stoptime = Functions.CVStofloat(data, (base + desc.STOP_TIME))
     End Sub
 
     Public Function getFileName() As String

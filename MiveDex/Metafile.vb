@@ -298,8 +298,8 @@ Public Class Metafile
             xmfr = New XMasterFileRecord
             Dim ndx As New XMasterFileDescriptor()
             Dim XMASTER() As Byte = ReadFile(path & "XMASTER")
-            Dim buf1(1) As Byte
-            Dim buf2(1) As Byte
+            Dim nextFileBytes(1) As Byte
+            Dim fileCountBytes(1) As Byte
             ' CShort throws OverflowException when LastRecNum is above 32767.
             Dim nlastrec As Long = CShort(LastRecNum)
             ' The file count is stored little-endian in two header bytes, hence low byte +
@@ -318,15 +318,15 @@ Public Class Metafile
             xmfr.fileNum = nlastrec
             ' The record number is split into low and high bytes so it can be written
             ' little-endian.
-            buf1(0) = CByte(nlastrec And &HFFL)
-            buf1(1) = CByte((nlastrec And &HFF00L) >> 8)
-            buf2(0) = CByte(nfiles And &HFFL)
-            buf2(1) = CByte((nfiles And &HFF00L) >> 8)
+            nextFileBytes(0) = CByte(nlastrec And &HFFL)
+            nextFileBytes(1) = CByte((nlastrec And &HFF00L) >> 8)
+            fileCountBytes(0) = CByte(nfiles And &HFFL)
+            fileCountBytes(1) = CByte((nfiles And &HFF00L) >> 8)
             Dim ByteArray() As Byte = XMasterByteArray(xmfr)
             WriteTo(ByteArray, path, "XMASTER", 0, True)
-            WriteTo(buf2, path, "XMASTER", ndx.NUM_FILES_0 + 1, False)
-            WriteTo(buf2, path, "XMASTER", ndx.NNUM_FILES_0 + 1, False)
-            WriteTo(buf1, path, "XMASTER", ndx.NEXT_FILE_0 + 1, False)
+            WriteTo(fileCountBytes, path, "XMASTER", ndx.NUM_FILES_0 + 1, False)
+            WriteTo(fileCountBytes, path, "XMASTER", ndx.NNUM_FILES_0 + 1, False)
+            WriteTo(nextFileBytes, path, "XMASTER", ndx.NEXT_FILE_0 + 1, False)
             CreateFile(path, xmfr.getFileName)
             Select Case interval
                 Case "1min", "15min", "30min"
@@ -503,7 +503,7 @@ Public Class Metafile
         Dim dateEMasterAddress As Integer
         Dim timeMasterAddress As Integer
         Dim timeEMasterAddress As Integer
-        Dim bEMaster() As Byte
+        Dim quoteBytes() As Byte
         Dim newFileLast() As Byte
         Dim newFileFirst() As Byte
         Dim newEFileLast() As Byte
@@ -588,7 +588,7 @@ Public Class Metafile
                 ' Need to be protected when File is shared.END
                 ' Need to be protected when File is shared.START
                 If Not Me.QuoteData Is Nothing Then
-                    bEMaster = QuoteByteArray(Me.QuoteData, Me.RecCount, Me.TimeFrame)
+                    quoteBytes = QuoteByteArray(Me.QuoteData, Me.RecCount, Me.TimeFrame)
                     newFileRecordCount = New Byte(1) {}
                     If isAppend Then
                         ' The stored count includes the header record, hence the +1. For
@@ -607,7 +607,7 @@ Public Class Metafile
                         ' Quote bytes go after the header record, at 1-based position RecLen +
                         ' 1. When isAppend is set, they are appended after the existing
                         ' records instead of overwriting them.
-                        WriteTo(bEMaster, IO.Path.GetDirectoryName(FileIn), IO.Path.GetFileName(FileIn), Me.RecLen + 1, isAppend)
+                        WriteTo(quoteBytes, IO.Path.GetDirectoryName(FileIn), IO.Path.GetFileName(FileIn), Me.RecLen + 1, isAppend)
                     End If
                     blockData1.ReleaseMutex()
                     'Need to be protected when File is shared.END
@@ -653,7 +653,7 @@ Public Class Metafile
 
 
             If Not Me.QuoteData Is Nothing Then
-                bEMaster = QuoteByteArray(Me.QuoteData, Me.RecCount, Me.TimeFrame)
+                quoteBytes = QuoteByteArray(Me.QuoteData, Me.RecCount, Me.TimeFrame)
                 newFileRecordCount = New Byte(3) {}
                 If isAppend Then
                     newFileRecordCount(0) = (Me.QuoteData.Count() + Me.FileRecordsCount + 1) And &HFF
@@ -665,7 +665,7 @@ Public Class Metafile
                 Dim blockData1 As New Mutex(False, "Data File " & Me.Symbol)
                 blockData1.WaitOne()
                 WriteTo(newFileRecordCount, IO.Path.GetDirectoryName(FileIn), IO.Path.GetFileName(FileIn), 3, False)
-                WriteTo(bEMaster, IO.Path.GetDirectoryName(FileIn), IO.Path.GetFileName(FileIn), Me.RecLen + 1, isAppend)
+                WriteTo(quoteBytes, IO.Path.GetDirectoryName(FileIn), IO.Path.GetFileName(FileIn), Me.RecLen + 1, isAppend)
                 blockData1.ReleaseMutex()
             End If
         End If
@@ -862,29 +862,29 @@ Public Class Metafile
 
         Dim pdata As System.Diagnostics.Process
         Dim phndl As IntPtr
-        Dim c As IntPtr()
+        Dim childWindows As IntPtr()
         Dim id As UInt32
         Dim hwnd As IntPtr
-        Dim strThru As System.Text.StringBuilder
-        Dim sOut As String
+        Dim titleBuffer As System.Text.StringBuilder
+        Dim title As String
         Dim strLen As Int32
         ' Only processes with this exact name are searched. Every child window whose title
         ' contains companyName receives the command.
         For Each pdata In System.Diagnostics.Process.GetProcessesByName("MsWin")
             phndl = pdata.MainWindowHandle
-            c = GetChildWindows(phndl)
-            For Each hwnd In c
+            childWindows = GetChildWindows(phndl)
+            For Each hwnd In childWindows
                 id = 0
                 GetWindowThreadProcessId(hwnd, id)
                 strLen = GetWindowTextLength(hwnd)
                 If strLen >= 1 Then
                     ' The buffer is one character larger than the title length to leave room
                     ' for the terminating null.
-                    strThru = New System.Text.StringBuilder(strLen + 1)
-                    GetWindowText(hwnd, strThru, strLen + 1)
-                    sOut = strThru.ToString
-                    If sOut.Trim.Length >= 1 Then
-                        If sOut.Contains(companyName) Then
+                    titleBuffer = New System.Text.StringBuilder(strLen + 1)
+                    GetWindowText(hwnd, titleBuffer, strLen + 1)
+                    title = titleBuffer.ToString
+                    If title.Trim.Length >= 1 Then
+                        If title.Contains(companyName) Then
                             ' And binds tighter than Or, so row fills the high word and col
                             ' the low word. With row 0, the value equals col, &H1696.
                             targetLParam = row << 16 Or col And &HFFFF

@@ -34,30 +34,30 @@ Public Class SymbolList
             records(i).Initialize(buff, i, version)
         Next
 
-        ' Builds the distinct exchanges in first-seen order. x always equals ExchangeList.Length,
+        ' Builds the distinct exchanges in first-seen order. nextSlot always equals ExchangeList.Length,
         ' the next free slot. With no records, ExchangeList stays Nothing.
-        Dim x As Int64 = 0
+        Dim nextSlot As Int64 = 0
         Dim d As Int64
-        Dim y As Boolean
+        Dim found As Boolean
         Dim j As Int64
         For d = 0 To count - 1
             If ExchangeList Is Nothing Then
                 ReDim ExchangeList(0)
-                ExchangeList(x) = records(d).exchange
-                x = x + 1
+                ExchangeList(nextSlot) = records(d).exchange
+                nextSlot = nextSlot + 1
             Else
-                y = False
+                found = False
                 For j = 0 To ExchangeList.Length - 1
                     If ExchangeList(j) = records(d).exchange Then
-                        y = True
+                        found = True
                         ' Jumping j to the last index ends the inner loop after a match.
                         j = ExchangeList.Length - 1
                     End If
                 Next
-                If y = False Then
+                If found = False Then
                     ReDim Preserve ExchangeList(ExchangeList.Length)
-                    ExchangeList(x) = records(d).exchange
-                    x = x + 1
+                    ExchangeList(nextSlot) = records(d).exchange
+                    nextSlot = nextSlot + 1
                 End If
             End If
 
