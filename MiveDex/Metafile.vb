@@ -392,7 +392,7 @@ Public Class Metafile
             If Not buf Is Nothing AndAlso buf.Length > 0 Then
                 Dim records As Integer = buf.Length / ndx.MASTER_RECORD_LENGTH - 1
                 While symbol_exists < 0 AndAlso fileindex < records
-                    If Symbol = readString(buf, (fileindex + 1) * ndx.MASTER_RECORD_LENGTH + ndx.SYMBOL_0, 14) Then
+                    If Symbol = readString(buf, (fileindex + 1) * ndx.MASTER_RECORD_LENGTH + ndx.SYMBOL_0, ndx.SYMBOL_LEN) Then
                         symbol_exists = fileindex
                     End If
                     fileindex += 1
