@@ -54,10 +54,7 @@ Friend Class EMasterFileRecord
     End Sub
 
     Public Function getFileName() As String
-        Dim s As String
-
         ' The number is not padded, so fileNum 7 gives "F7.DAT".
-        s = FPREFIX & CStr(fileNum) & FSUFFIX
-        getFileName = s
+        Return FPREFIX & CStr(fileNum) & FSUFFIX
     End Function
 End Class

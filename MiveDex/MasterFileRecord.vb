@@ -91,7 +91,6 @@ Friend Class MasterFileRecord
 
     Public Function getFileName() As String
         ' No zero padding is applied, so fileNum 7 gives "F7.DAT".
-        Dim fname As String = FPREFIX & fileNum & FSUFFIX
-        Return fname
+        Return FPREFIX & fileNum & FSUFFIX
     End Function
 End Class

@@ -87,8 +87,7 @@ Class XMasterFileRecord ' This class is for reading and writing records from Mas
     Return Trim(myString)
   End Function
   Private Function readChar(ByRef buffer() As Byte, ByRef offset As Integer) As String
-    Dim myString As String = Chr(buffer(offset))
-    Return myString
+    Return Chr(buffer(offset))
   End Function
 
 
