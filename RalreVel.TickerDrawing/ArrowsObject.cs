@@ -145,7 +145,7 @@ namespace RalreVel.TickerDrawing
             // A brush style of None forces alpha 0, so only the outline shows.
             int ar = Brush.BrushStyle == BrushMapperStyle.None ? 0 : Brush.Alpha;
             Color c = Color.FromArgb(ar, Brush.Color.R, Brush.Color.G, Brush.Color.B);
-            switch ((ArrowsObject.ItemType)ItemID)
+            switch (ItemID)
             {
                 // The control point is the centre of the shaft's base. The shaft is 2 Width wide
                 // and 2 Width long, the head is 5 Width wide, and the tip is 5 Width out. With

@@ -160,9 +160,9 @@ namespace RalreVel.TickerDrawing
                     g.FillPath(
                         new SolidBrush(
                             Color.FromArgb(this.Transparet,
-                            (int)pens[i].Color.R,
-                            (int)pens[i].Color.G,
-                            (int)pens[i].Color.B)
+                            pens[i].Color.R,
+                            pens[i].Color.G,
+                            pens[i].Color.B)
                         ), path);
                     path.Dispose();
 

@@ -166,12 +166,12 @@ namespace RalreVel.TickerDrawing
                 // many entries as timeSplit.
                 if (TopLable)
                     g.DrawString(timeSplit[i].ToString(), ObjectFont.TextFont,
-                        new SolidBrush(Color.FromArgb((int)ObjectFont.TextBrush.Alpha,
+                        new SolidBrush(Color.FromArgb(ObjectFont.TextBrush.Alpha,
                              pens[i].Color)), p_1.X - s.Width / 2,
                             p_1.Y - s.Height - 2);
                 if (BottomLable)
                     g.DrawString(timeSplit[i].ToString(), ObjectFont.TextFont,
-                        new SolidBrush(Color.FromArgb((int)ObjectFont.TextBrush.Alpha,
+                        new SolidBrush(Color.FromArgb(ObjectFont.TextBrush.Alpha,
                              pens[i].Color)), p_1.X - s.Width / 2,
                             p_2.Y + 2);
                 p1 = p_1;
@@ -195,13 +195,13 @@ namespace RalreVel.TickerDrawing
                 // centred on the line.
                 if (LeftLable)
                     g.DrawString(split[i].ToString(), ObjectFont.TextFont,
-                        new SolidBrush(Color.FromArgb((int)ObjectFont.TextBrush.Alpha,
+                        new SolidBrush(Color.FromArgb(ObjectFont.TextBrush.Alpha,
                              pens[i].Color)),
                             p1_.X - s.Width - 2,
                             p1_.Y - s.Height / 2);
                 if (RightLable)
                     g.DrawString(split[i].ToString(), ObjectFont.TextFont,
-                        new SolidBrush(Color.FromArgb((int)ObjectFont.TextBrush.Alpha,
+                        new SolidBrush(Color.FromArgb(ObjectFont.TextBrush.Alpha,
                              pens[i].Color)),
                             p2_.X + 2,
                             p1_.Y - s.Height / 2);
@@ -364,7 +364,7 @@ namespace RalreVel.TickerDrawing
 
 
                     g.DrawString(strings[i], ObjectFont.TextFont,
-                        new SolidBrush(Color.FromArgb((int)ObjectFont.TextBrush.Alpha,
+                        new SolidBrush(Color.FromArgb(ObjectFont.TextBrush.Alpha,
                         pens[i].Color.R, pens[i].Color.G, pens[i].Color.B)),
                         new RectangleF(pp, ObjectFont.Measure(g, strings[i])));
 

@@ -534,9 +534,9 @@ namespace RalreVel.TickerDrawing
             using (System.Drawing.Drawing2D.PathGradientBrush brush = new System.Drawing.Drawing2D.PathGradientBrush(path))
             {
                 brush.CenterColor = Color.FromArgb(50,
-                    (int)shadingColor.R, (int)shadingColor.G, (int)shadingColor.B);
+                    shadingColor.R, shadingColor.G, shadingColor.B);
                 brush.SurroundColors = new Color[] { Color.FromArgb(60,
-                    (int)shadingColor.R, (int)shadingColor.G, (int)shadingColor.B) };
+                    shadingColor.R, shadingColor.G, shadingColor.B) };
                 g.FillPath(brush, path);
             }
         }
@@ -559,9 +559,9 @@ namespace RalreVel.TickerDrawing
                 using (System.Drawing.Drawing2D.PathGradientBrush brush = new System.Drawing.Drawing2D.PathGradientBrush(path))
                 {
                     brush.CenterColor = Color.FromArgb(50, 
-                        (int)shadingColor.R, (int)shadingColor.G, (int)shadingColor.B);
+                        shadingColor.R, shadingColor.G, shadingColor.B);
                     brush.SurroundColors = new Color[] { Color.FromArgb(60, 
-                        (int)shadingColor.R, (int)shadingColor.G, (int)shadingColor.B)};
+                        shadingColor.R, shadingColor.G, shadingColor.B)};
                     g.FillPath(brush, path);
                 }
 

@@ -165,7 +165,7 @@ namespace RalreVel.TickerDrawing
                 {
                     // The level price is measured from phys1 toward the other point. Example:
                     // phys1 100, height 20, split 0.618 gives 87.64.
-                    double p = phys1.Y - (heightInPhys * (double)splits[i]);
+                    double p = phys1.Y - (heightInPhys * splits[i]);
                     float yInScreen = Area.AxisY.CalcY(p);
                     String t1 = String.Concat(Math.Abs(splits[i] * 100), "%");
                     String t2 = System.Math.Round(p, RoundDigits).ToString();
@@ -183,7 +183,7 @@ namespace RalreVel.TickerDrawing
                                 break;
                         }
 
-                        float w = Area.AxisY.CalcY(phys1.Y - (heightInPhys * (double)splits[q]));
+                        float w = Area.AxisY.CalcY(phys1.Y - (heightInPhys * splits[q]));
                         // The band spans from the previous visible level to this one, with alpha
                         // taken from Transparet and color taken from this level's pen.
                         g.FillRectangle(new SolidBrush(Color.FromArgb(Transparet, pens[i].Color.R, pens[i].Color.G, pens[i].Color.B)), new RectangleF(start_x, w, width + afterWidth, System.Math.Abs(yInScreen - w)));

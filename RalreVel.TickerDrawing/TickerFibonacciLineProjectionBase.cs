@@ -78,9 +78,9 @@ namespace RalreVel.TickerDrawing
                 {
                     // The price is rounded to 2 digits before conversion, so the line sits on the
                     // labelled price; RoundDigits is not used here.
-                    float yInScreen = Area.AxisY.CalcY(Math.Round(p + (double)(heightInPhys * (double)splits[i]), 2));
+                    float yInScreen = Area.AxisY.CalcY(Math.Round(p + (heightInPhys * splits[i]), 2));
                     String t1 = String.Concat(Math.Abs(splits[i] * 100), "%");
-                    String t2 = Math.Round(p + (double)(heightInPhys * (double)splits[i]), 2).ToString();
+                    String t2 = Math.Round(p + (heightInPhys * splits[i]), 2).ToString();
                     if (i > 0)
                     {
                         int q = -1;
@@ -92,7 +92,7 @@ namespace RalreVel.TickerDrawing
                                 break;
                         }
 
-                        float w = Area.AxisY.CalcY(Math.Round(p + (double)(heightInPhys * (double)splits[q]), 2));
+                        float w = Area.AxisY.CalcY(Math.Round(p + (heightInPhys * splits[q]), 2));
                         // The rectangle top is yInScreen, which is correct only when this level is
                         // above the previous one on screen.
                         g.FillRectangle(new SolidBrush(Color.FromArgb(Transparet, Pens[i].Color.R, Pens[i].Color.G, Pens[i].Color.B)), new RectangleF(start_x, yInScreen, width, System.Math.Abs(yInScreen - w)));

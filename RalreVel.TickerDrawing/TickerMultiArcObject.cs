@@ -100,14 +100,14 @@ namespace RalreVel.TickerDrawing
                             gp.AddArc(new RectangleF(p.X - (dist * prevSplit), p.Y - (dist * prevSplit), dist * 2 * prevSplit, dist * 2 * prevSplit), angle, 180);
                             gp.AddArc(new RectangleF(p.X - (dist * curSplit), p.Y - (dist * curSplit), dist * 2 * curSplit, dist * 2 * curSplit), angle, 180);
                             g.FillPath(new SolidBrush(
-                                Color.FromArgb(Transparet * (pens[i].Width == 0 ? 0 : 1), (int)pens[i].Color.R, (int)pens[i].Color.G, (int)pens[i].Color.B)), gp);
+                                Color.FromArgb(Transparet * (pens[i].Width == 0 ? 0 : 1), pens[i].Color.R, pens[i].Color.G, pens[i].Color.B)), gp);
                             gp.Dispose();
                         }
                         else
                         {
                             if (pens[i].Width > 0)
                             g.FillPie(new SolidBrush(
-                                Color.FromArgb(Transparet, (int)pens[i].Color.R, (int)pens[i].Color.G, (int)pens[i].Color.B)), p.X - (dist * curSplit), p.Y - (dist * curSplit), dist * 2 * curSplit, dist * 2 * curSplit, angle, 180);
+                                Color.FromArgb(Transparet, pens[i].Color.R, pens[i].Color.G, pens[i].Color.B)), p.X - (dist * curSplit), p.Y - (dist * curSplit), dist * 2 * curSplit, dist * 2 * curSplit, angle, 180);
                         }
                     }
                     catch (Exception)
