@@ -73,9 +73,9 @@ namespace RalreVel.TickerDrawing
             p.Width = 2;
 
             path.AddPolygon(points);
-            bool bre = path.IsVisible(new Point(X, Y));
+            bool hit = path.IsVisible(new Point(X, Y));
             path.Dispose();
-            return bre || IsClickOnHighlight(X, Y);
+            return hit || IsClickOnHighlight(X, Y);
         }
 
         /// <summary>

@@ -81,17 +81,17 @@ namespace RalreVel.TickerDrawing
             PointF prevP = PointF.Empty;
             // Cleared on every draw so hit testing never sees rays from an earlier position.
             this.rays.Clear();
-            float x = 100;
+            float offset = 100;
             Pen p1 = new Pen(Color.Gray, 0.3f);
 
-            PointF up = new PointF(start.X, start.Y - x);
-            PointF down = new PointF(start.X, start.Y + x);
+            PointF up = new PointF(start.X, start.Y - offset);
+            PointF down = new PointF(start.X, start.Y + offset);
 
             for (int i = 0; i < split.Length; i++)
             {
-                PointF rd = new PointF(end.X, (start.Y + (end.Y - start.Y) * split[i]));
+                PointF target = new PointF(end.X, (start.Y + (end.Y - start.Y) * split[i]));
                 // Extended far past the end point so the ray reaches the canvas edge at any zoom.
-                PointF p = GraphicsUtil.GetRayAcrossPoints(start, rd, 100000);
+                PointF p = GraphicsUtil.GetRayAcrossPoints(start, target, 100000);
 
                 // A zero-width pen hides its ray: it is not drawn, not shaded, not hit-testable,
                 // and the next wedge spans back to the last visible ray.

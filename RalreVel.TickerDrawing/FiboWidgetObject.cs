@@ -124,7 +124,7 @@ namespace RalreVel.TickerDrawing
             PointF last1 = PointF.Empty;
             PointF last2 = PointF.Empty;
 
-            float B = 0;
+            float prevRadius = 0;
 
             // When both ends coincide, the arcs would have no span, so only the two legs are
             // drawn.
@@ -142,7 +142,7 @@ namespace RalreVel.TickerDrawing
                     start.Y + (end2.Y - start.Y) * split[i]
                  );
                 // The arc radius is the longer of the two leg distances at this level.
-                float A = Dist(start, p1) > Dist(start, p2) ? (float)Dist(start, p1) : (float)Dist(start, p2);
+                float radius = Dist(start, p1) > Dist(start, p2) ? (float)Dist(start, p1) : (float)Dist(start, p2);
                 if (i > 0)
                 {
                     GraphicsPath path = new GraphicsPath();
@@ -150,10 +150,10 @@ namespace RalreVel.TickerDrawing
                     // Each band is closed by the previous arc, a line out to this level, this
                     // level's arc, and a line back. A radius of zero is replaced by 1 so the arc
                     // stays drawable.
-                    GraphicsUtil.AddArc(path, last1, last2, B == 0 ? 1 : B,
+                    GraphicsUtil.AddArc(path, last1, last2, prevRadius == 0 ? 1 : prevRadius,
                         last1.Y < start.Y || last2.X < last1.X);
                     path.AddLine(last2, p2);
-                    GraphicsUtil.AddArc(path, p1, p2, A == 0 ? 1 : A,
+                    GraphicsUtil.AddArc(path, p1, p2, radius == 0 ? 1 : radius,
                         p1.Y < start.Y || p2.X < p1.X);
                     path.AddLine(p1, last1);
 
@@ -168,11 +168,11 @@ namespace RalreVel.TickerDrawing
 
 
                 }
-                GraphicsUtil.DrawArc(g, pens[i].GetPen(), p1, p2, A == 0 ? 1 : A,
+                GraphicsUtil.DrawArc(g, pens[i].GetPen(), p1, p2, radius == 0 ? 1 : radius,
                     p1.Y < start.Y || p2.X < p1.X);
                 last2 = p2;
                 last1 = p1;
-                B = A;
+                prevRadius = radius;
             }
         }
 

@@ -161,10 +161,10 @@ namespace RalreVel.TickerDrawing
         }
 
         /// <summary>
-        /// Both arrays are static and shared by every instance. ps is rebuilt only when the line
+        /// Both arrays are static and shared by every instance. linePens is rebuilt only when the line
         /// count changes.
         /// </summary>
-        static PenMapper[] ps;
+        static PenMapper[] linePens;
         static PenMapper[] pens;
 
         TickerFibonacciLineProjectionBase fb;
@@ -197,20 +197,20 @@ namespace RalreVel.TickerDrawing
             // middle line get width 2. With 6 lines these are indices 0, 5 and 3. With an odd
             // count such as 11, the middle pick falls back to index 0, so only 0 and 10 are
             // widened.
-            if (ps == null || ps.Length != split.Length)
+            if (linePens == null || linePens.Length != split.Length)
             {
-                ps = new PenMapper[split.Length];
+                linePens = new PenMapper[split.Length];
                 int c = 0;
-                for (int i = 0; i < ps.Length; i++)
+                for (int i = 0; i < linePens.Length; i++)
                 {
-                    ps[i] = pens[c];
+                    linePens[i] = pens[c];
                     c++;
                     if (c >= pens.Length)
                         c = 0;
                 }
-                ps[0].Width = 2;
-                ps[ps.Length - 1].Width = 2;
-                ps[ps.Length % 2 == 0 ? (ps.Length / 2) : 0].Width = 2;
+                linePens[0].Width = 2;
+                linePens[linePens.Length - 1].Width = 2;
+                linePens[linePens.Length % 2 == 0 ? (linePens.Length / 2) : 0].Width = 2;
             }
 
             int currentIndex = Manager.Objects.IndexOf(this);
@@ -221,7 +221,7 @@ namespace RalreVel.TickerDrawing
 
             fb = new TickerFibonacciLineProjectionBase();
             fb.Split = split;
-            fb.Pens = ps;
+            fb.Pens = linePens;
             fb.ObjectFont = this.ObjectFont;
             fb.LinePen = this.LinePen;
             fb.Area = this.Area;

@@ -124,19 +124,19 @@ namespace RalreVel.TickerDrawing
             float y2 = p1.Y;
             float x3 = p2.X;
             float y3 = p2.Y;
-            // Radius truncated to whole pixels; a and b below are the top-left corner of the
+            // Radius truncated to whole pixels; left and top below are the top-left corner of the
             // bounding square.
-            float y = (int)Math.Sqrt((x2 - x1) * (x2 - x1) + (y2 - y1) * (y2 - y1)); //radius for both points
-            float a = x1 - y;
-            float b = y1 - y; 
-            float e = 2 * y;
-            float h = 2 * y;
+            float radius = (int)Math.Sqrt((x2 - x1) * (x2 - x1) + (y2 - y1) * (y2 - y1)); //radius for both points
+            float left = x1 - radius;
+            float top = y1 - radius; 
+            float width = 2 * radius;
+            float height = 2 * radius;
             float StartAngleDeg = (int)((180 / Math.PI) * Math.Atan2(y2 - y1, x2 - x1));
             // ArcF's SweepAngle is the span from the start angle to this absolute end angle.
             float EndAngleDeg = (int)((180 / Math.PI) * Math.Atan2(y3 - y1, x3 - x1));
            
             
-            return new ArcF( new RectangleF(new PointF(a,b), new SizeF(e,h)), StartAngleDeg, EndAngleDeg - StartAngleDeg);
+            return new ArcF( new RectangleF(new PointF(left,top), new SizeF(width,height)), StartAngleDeg, EndAngleDeg - StartAngleDeg);
         }
 
         /// <summary>
@@ -376,10 +376,10 @@ namespace RalreVel.TickerDrawing
             float ry = rect.Height / 2;
             // The angle argument is ignored; the point is always taken at 30 degrees on the
             // ellipse.
-            float angleRad = 30;//30 is beginning of not evenly curved part of ellipse
+            float angleDeg = 30;//30 is beginning of not evenly curved part of ellipse
             PointF center = new PointF(rect.X + rx, rect.Y + ry);
-            PointF pt = new PointF(center.X + rx * (float)Math.Cos(angleRad * Math.PI / 180),
-                center.Y + ry * (float)Math.Sin(angleRad * Math.PI / 180));
+            PointF pt = new PointF(center.X + rx * (float)Math.Cos(angleDeg * Math.PI / 180),
+                center.Y + ry * (float)Math.Sin(angleDeg * Math.PI / 180));
 
             return pt;
         }

@@ -89,12 +89,12 @@ namespace RalreVel.TickerDrawing {
             if (pointA.Equals(pointB)||pointA.Equals(pointC)) {
                 return;
             }
-            double oldDistance = GraphicsUtil.Line.LineToPointDistance2D(pointA, pointB, pointC,true);
+            double distance = GraphicsUtil.Line.LineToPointDistance2D(pointA, pointB, pointC,true);
             
             for (int level = 0; level < split.Length; level++) {
                 // Offsets from the extended ray rather than segment A-B, so each line already
                 // spans the area.
-                GraphicsUtil.Line l = GraphicsUtil.GetParallelLine(rayStart, rayEnd, (float)(split[level] * oldDistance));
+                GraphicsUtil.Line l = GraphicsUtil.GetParallelLine(rayStart, rayEnd, (float)(split[level] * distance));
                 lines.Add(l);
             }
         }        
@@ -107,12 +107,12 @@ namespace RalreVel.TickerDrawing {
             PointF pointC = ToPointF(ControlPoints[2]);
 
             // Extended 20000 px past each end so the base line crosses the visible area.
-            PointF orthPoint = GraphicsUtil.GetRayAcrossPoints(pointB, pointA, 20000);
-            PointF orthPoint2 = GraphicsUtil.GetRayAcrossPoints(pointA, pointB, 20000);
+            PointF rayStart = GraphicsUtil.GetRayAcrossPoints(pointB, pointA, 20000);
+            PointF rayEnd = GraphicsUtil.GetRayAcrossPoints(pointA, pointB, 20000);
             
-            g.DrawLine(LinePen.GetPen(), orthPoint, orthPoint2);
+            g.DrawLine(LinePen.GetPen(), rayStart, rayEnd);
 
-            CalcLines(orthPoint, orthPoint2);                     
+            CalcLines(rayStart, rayEnd);                     
 
             for (int level = 0; level < lines.Count; level++) {
                 Pen pen = Pens[level].GetPen();

@@ -39,9 +39,9 @@ namespace RalreVel.TickerDrawing
             GraphicsPath gfxpath = new GraphicsPath();
             Pen pen = LinePen.GetPen();
             gfxpath.AddLines(this.ToPoints(ControlPoints));
-            bool o = gfxpath.IsOutlineVisible(new Point(X, Y), MeasurementPen);
+            bool hit = gfxpath.IsOutlineVisible(new Point(X, Y), MeasurementPen);
             gfxpath.Dispose();
-            return o||IsClickOnHighlight(X,Y);
+            return hit||IsClickOnHighlight(X,Y);
         }
         public override RectangleF GetMaxRect()
         {

@@ -45,9 +45,9 @@ namespace RalreVel.TickerDrawing
             // The ellipse starts at the control point as its top-left corner, the same rectangle
             // Draw uses, so hits match what is drawn.
             gfxpath.AddEllipse(new RectangleF(p, new SizeF(sz,sz)));
-            bool o = gfxpath.IsVisible(new Point(X, Y));
+            bool hit = gfxpath.IsVisible(new Point(X, Y));
             gfxpath.Dispose();
-            return o;
+            return hit;
            
            
         }

@@ -45,9 +45,9 @@ namespace RalreVel.TickerDrawing
             start_x = 0f;
             width = 0f;
             afterWidth = 0f;
-            PointF empty = PointF.Empty;
-            ObjectPoint empty1 = ObjectPoint.Empty;
-            PointF empty2 = PointF.Empty;
+            PointF swapPoint = PointF.Empty;
+            ObjectPoint swapPhys = ObjectPoint.Empty;
+            PointF endTimePoint = PointF.Empty;
             float x = 0f;
             // Each case sets start_x to the leftmost point, width to the horizontal span, and
             // afterWidth to the distance from the right point to the chart's end time.
@@ -57,27 +57,27 @@ namespace RalreVel.TickerDrawing
                     {
                         start_x = p1.X;
                         width = p2.X - p1.X;
-                        empty2 = ToPointF(new ObjectPoint(Manager.Canvas.Chart.EndTime.ToOADate(), ControlPoints[1].Y));
-                        afterWidth = empty2.X - p2.X;
+                        endTimePoint = ToPointF(new ObjectPoint(Manager.Canvas.Chart.EndTime.ToOADate(), ControlPoints[1].Y));
+                        afterWidth = endTimePoint.X - p2.X;
                         splits = Split;
                         pens = Pens;
 
                         // Swapping puts the later-in-time point into p1/phys1, so levels are
                         // measured from that end.
-                        empty = p1;
+                        swapPoint = p1;
                         p1 = p2;
-                        p2 = empty;
-                        empty1 = phys1;
+                        p2 = swapPoint;
+                        swapPhys = phys1;
                         phys1 = phys2;
-                        phys2 = empty1;
+                        phys2 = swapPhys;
                         break;
                     }
                 case 2:
                     {
                         start_x = p2.X;
                         width = p1.X - p2.X;
-                        empty2 = ToPointF(new ObjectPoint(Manager.Canvas.Chart.EndTime.ToOADate(), ControlPoints[0].Y));
-                        afterWidth = empty2.X - p1.X;
+                        endTimePoint = ToPointF(new ObjectPoint(Manager.Canvas.Chart.EndTime.ToOADate(), ControlPoints[0].Y));
+                        afterWidth = endTimePoint.X - p1.X;
                         for (int i = 0; i < Split.Length; i++)
                         {
                             // Negating and reversing turns the levels around so they grow in the
@@ -94,20 +94,20 @@ namespace RalreVel.TickerDrawing
                     {
                         start_x = p1.X;
                         width = p2.X - p1.X;
-                        empty2 = ToPointF(new ObjectPoint(Manager.Canvas.Chart.EndTime.ToOADate(), ControlPoints[1].Y));
-                        afterWidth = empty2.X - p2.X;
+                        endTimePoint = ToPointF(new ObjectPoint(Manager.Canvas.Chart.EndTime.ToOADate(), ControlPoints[1].Y));
+                        afterWidth = endTimePoint.X - p2.X;
                         for (int i = 0; i < Split.Length; i++)
                         {
                             splits[i] = Split[i] * -1;
                             pens[i] = Pens[i];
                         }
 
-                        empty = p1;
+                        swapPoint = p1;
                         p1 = p2;
-                        p2 = empty;
-                        empty1 = phys1;
+                        p2 = swapPoint;
+                        swapPhys = phys1;
                         phys1 = phys2;
-                        phys2 = empty1;
+                        phys2 = swapPhys;
 
                         Array.Reverse(splits);
                         Array.Reverse(pens);
@@ -117,8 +117,8 @@ namespace RalreVel.TickerDrawing
                     {
                         start_x = p2.X;
                         width = p1.X - p2.X;
-                        empty2 = ToPointF(new ObjectPoint(Manager.Canvas.Chart.EndTime.ToOADate(), ControlPoints[0].Y));
-                        afterWidth = empty2.X - p1.X;
+                        endTimePoint = ToPointF(new ObjectPoint(Manager.Canvas.Chart.EndTime.ToOADate(), ControlPoints[0].Y));
+                        afterWidth = endTimePoint.X - p1.X;
                         splits = Split;
                         pens = Pens;
                         break;
@@ -140,8 +140,8 @@ namespace RalreVel.TickerDrawing
             {
                 // With extension, x reaches the chart's end time; the Y value 0.0 is irrelevant
                 // because only the X coordinate is used.
-                empty2 = ToPointF(new ObjectPoint(Manager.Canvas.Chart.EndTime.ToOADate(), 0.0));
-                x = empty2.X - (start_x + width);
+                endTimePoint = ToPointF(new ObjectPoint(Manager.Canvas.Chart.EndTime.ToOADate(), 0.0));
+                x = endTimePoint.X - (start_x + width);
                 // If the end time lies at or left of start_x, nothing is drawn; the assignments
                 // before return have no effect on output.
                 if (start_x >= (start_x + width + x))

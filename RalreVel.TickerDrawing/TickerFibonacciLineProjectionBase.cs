@@ -33,7 +33,7 @@ namespace RalreVel.TickerDrawing
             PointF p1 = ToPointF(ControlPoints[0]);
             PointF p2 = ToPointF(ControlPoints[1]);
             PointF p3 = ToPointF(ControlPoints[2]);
-            ObjectPoint phys2 = ControlPoints[2];
+            ObjectPoint phys3 = ControlPoints[2];
             height = Math.Abs(p1.Y - p2.Y);
             double heightInPhys = Math.Abs(ControlPoints[0].Y - ControlPoints[1].Y);
             // A zero screen height between the first two points means there is nothing to project,
@@ -51,7 +51,7 @@ namespace RalreVel.TickerDrawing
             // Levels span horizontally between the second and third points, whichever is leftmost.
             start_x = p2.X < p3.X ? p2.X : p3.X;
             start_y = p3.Y;
-            double p = phys2.Y;
+            double p = phys3.Y;
             width = Math.Abs(p2.X - p3.X);
             
             // For a downward move on screen (p1 above p2), the level sign is flipped and the order

@@ -42,14 +42,14 @@ namespace RalreVel.TickerDrawing
             if (p2.Y < p.Y)
                 angle = 180;
 
-            GraphicsPath g = new GraphicsPath();
+            GraphicsPath path = new GraphicsPath();
             // drawinRects holds the rectangles from the last Draw, so only visible levels can be
             // hit.
             foreach (RectangleF rect in drawinRects)
-                g.AddArc(rect, angle, 180);
-            bool b= g.IsOutlineVisible(new Point(X,Y),new Pen(Brushes.Green,3));
-            g.Dispose();
-            return b||IsClickOnHighlight(X,Y);
+                path.AddArc(rect, angle, 180);
+            bool hit= path.IsOutlineVisible(new Point(X,Y),new Pen(Brushes.Green,3));
+            path.Dispose();
+            return hit||IsClickOnHighlight(X,Y);
         }
         public override RectangleF GetMaxRect()
         {

@@ -105,22 +105,22 @@ namespace RalreVel.TickerDrawing
 
 		private void Convert()
 		{
-			IntervalsBase Tirone;
+			IntervalsBase intervals;
 			// This string must match the init method name registered in RegObject. Any other value
 			// yields a quadrant tool.
 			if (ObjectType.InitMethod == "InitTironeLevels")
-				Tirone = new TironeIntervalsObject();
+				intervals = new TironeIntervalsObject();
 			else
-				Tirone = new QuadrantIntervalObject();
+				intervals = new QuadrantIntervalObject();
 
-			Tirone.InitInterval();
-			Tirone.LinePen = LinePen;
+			intervals.InitInterval();
+			intervals.LinePen = LinePen;
 			
-			Tirone.ControlPoints = ControlPoints;
+			intervals.ControlPoints = ControlPoints;
 			int Index = Manager.Objects.IndexOf(this);
 			Manager.Objects.Remove(this);
 			// Reinserting at the same index keeps this tool's place in the drawing order.
-			Manager.Objects.Insert(Index, Tirone);
+			Manager.Objects.Insert(Index, intervals);
 			
 		}
 		public override void Draw(Graphics g)

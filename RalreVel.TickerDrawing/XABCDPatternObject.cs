@@ -64,20 +64,20 @@ namespace RalreVel.TickerDrawing
 
              Pen pen = LinePen.GetPen();
              // The clone is used for the dashed guides, so the shared pen keeps its style.
-             Pen penver = (Pen)pen.Clone();
-             penver.DashStyle = DashStyle.Dash;
-             penver.Width = 0.5F;
+             Pen dashPen = (Pen)pen.Clone();
+             dashPen.DashStyle = DashStyle.Dash;
+             dashPen.Width = 0.5F;
 
              Color TransparentBrushColor = Color.FromArgb((Brush.BrushStyle == BrushMapperStyle.Hollow) ? 0 : Brush.Alpha, Brush.Color.R, Brush.Color.G, Brush.Color.B);
             
            
 
-            g.DrawLine(penver, B, D);
+            g.DrawLine(dashPen, B, D);
 
             g.FillPolygon(Brush.GetBrush(), new PointF[] { C, D, E });
             g.DrawPolygon(pen, new PointF[] { C, D, E });
 
-            g.DrawLine(penver, A, E);
+            g.DrawLine(dashPen, A, E);
             // Later points equal A until placed while drawing, so each stage is drawn only once
             // its point has moved from A.
             if (!A.Equals(B))
