@@ -323,9 +323,7 @@ namespace RalreVel.TickerDrawing
                  AB[1] = pointB.Y - pointA.Y;
                  BC[0] = pointC.X - pointB.X;
                  BC[1] = pointC.Y - pointB.Y;
-                 double dot = AB[0] * BC[0] + AB[1] * BC[1];
-
-                return dot;
+                return AB[0] * BC[0] + AB[1] * BC[1];
              }
 
             public static double CrossProduct(PointF pointA, PointF pointB, PointF pointC)
@@ -336,9 +334,7 @@ namespace RalreVel.TickerDrawing
                  AB[1] = pointB.Y - pointA.Y;
                  AC[0] = pointC.X - pointA.X;
                  AC[1] = pointC.Y - pointA.Y;
-                 double cross = AB[0] * AC[1] - AB[1] * AC[0];
-
-                return cross;
+                return AB[0] * AC[1] - AB[1] * AC[0];
              }
 
             /// <summary>
@@ -505,9 +501,7 @@ namespace RalreVel.TickerDrawing
             PointF q1 = new PointF(p1.X + x1, p1.Y + y1);
             PointF q2 = new PointF(p2.X + x1 , p2.Y + y1);
 
-            Line parallel = new Line(q1, q2);
-
-            return parallel;
+            return new Line(q1, q2);
         }
 
         /// <summary>

@@ -62,8 +62,7 @@ namespace RalreVel.TickerDrawing
 
             // The redraw area is padded by 15 on the top and left and by 20 in size so the pen
             // stroke around the circle is included.
-            RectangleF rect = new RectangleF(new PointF(p.X - 15, p.Y - 15), new SizeF(sz +20, sz + 20));
-            return rect;
+            return new RectangleF(new PointF(p.X - 15, p.Y - 15), new SizeF(sz +20, sz + 20));
         }
         public override void Draw(Graphics g)
         {
