@@ -4,8 +4,8 @@ using System.Drawing.Drawing2D;
 namespace RalreVel.TickerDrawing
 {
     /// <summary>
-    /// Fibonacci retracement, the "Fibonacci" kind TickerFibonacciLineObject converts to (missing from
-    /// the first commit; built like its siblings TickerFibonacciAObject and TickerPrecentObject).
+    /// Fibonacci retracement, the "Fibonacci" kind TickerFibonacciLineObject converts to; built like
+    /// its siblings TickerFibonacciAObject and TickerPrecentObject.
     /// </summary>
     public class TickerFibonacciObject : TickerFibonacciLineBase
     {
