@@ -97,9 +97,9 @@ namespace RalreVel.TickerDrawing
 
 
         }
-        public override Elmevia.ObjectInit[] RegObject()
+        public override ObjectInit[] RegObject()
         {
-            return new Elmevia.ObjectInit[]{
+            return new ObjectInit[]{
                 new ObjectInit(
                     "Balloon", 
                     typeof(BalloonObject),

@@ -81,9 +81,9 @@ namespace RalreVel.TickerDrawing
 
 
         }
-        public override Elmevia.ObjectInit[] RegObject()
+        public override ObjectInit[] RegObject()
         {
-            return new Elmevia.ObjectInit[]{
+            return new ObjectInit[]{
                 new ObjectInit(
                     "CountCandles", 
                     typeof(CountCandlesObject),

@@ -124,7 +124,7 @@ namespace RalreVel.TickerDrawing
             if (LinePen.Width > 0)
                 g.DrawLine(LinePen.GetPen(), p, p2);
         }
-        public override Elmevia.ObjectInit[] RegObject()
+        public override ObjectInit[] RegObject()
         {
             return new ObjectInit[]{new ObjectInit("Multi Arc", typeof(TickerMultiArcObject), null,"Circle","CircleM")};
         }
