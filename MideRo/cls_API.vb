@@ -59,8 +59,8 @@ Public Class cls_TcpClient
     Sub New()
         Try
             ' This loop runs for the object's whole lifetime; nothing stops it.
-            Dim t3 As New Threading.Thread(AddressOf IsIdle) 'check if client server mode is still alive
-            t3.Start()
+            Dim idleThread As New Threading.Thread(AddressOf IsIdle) 'check if client server mode is still alive
+            idleThread.Start()
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try

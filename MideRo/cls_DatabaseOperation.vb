@@ -2307,21 +2307,21 @@ Public Class cls_DatabaseOperation
                 ' and multiplies their volume by it. Records on or after the split date are left
                 ' alone. With P = 2, close 100 becomes 50 and volume 1000 becomes 2000.
                 If adjustedData Then
-                    Dim CDD, splitDateOA As Double
+                    Dim splitFactor, splitDateOA As Double
                     Dim iIndex As Integer
                     ' Splits are applied one after another. A record older than two splits with P
                     ' 2 and P 3 ends up with prices divided by 6 and volume multiplied by 6.
                     ' Amount is not adjusted.
                     For Each dr As DataRow In rowSplits
-                        CDD = CDbl(dr("temp_P"))
+                        splitFactor = CDbl(dr("temp_P"))
                         splitDateOA = CDbl(dr("temp_date"))
                         For iIndex = 0 To totalRows - 1
                             If arrDateOA(iIndex) >= splitDateOA Then Continue For
-                            arrOpen(iIndex) /= CDD
-                            arrHigh(iIndex) /= CDD
-                            arrLow(iIndex) /= CDD
-                            arrClose(iIndex) /= CDD
-                            arrVolume(iIndex) *= CDD
+                            arrOpen(iIndex) /= splitFactor
+                            arrHigh(iIndex) /= splitFactor
+                            arrLow(iIndex) /= splitFactor
+                            arrClose(iIndex) /= splitFactor
+                            arrVolume(iIndex) *= splitFactor
                         Next
                     Next
 

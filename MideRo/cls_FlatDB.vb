@@ -1508,8 +1508,8 @@ Public Class cls_FlatDB
             End If
 
             If Not IO.File.Exists(filePath) Then
-                Dim stx As New IO.FileStream(filePath, IO.FileMode.CreateNew)
-                stx.Close()
+                Dim newFile As New IO.FileStream(filePath, IO.FileMode.CreateNew)
+                newFile.Close()
             End If
 
             Dim iCount As Integer = 0

@@ -894,10 +894,10 @@ NoDate:
             Try
 
                 Dim hasChangedStatus As Boolean = False
-                Dim ListMsg As New ArrayList
-                Dim ListMsgd As New ArrayList
-                Dim ListMsgi As New ArrayList
-                Dim ListMsge As New ArrayList
+                Dim timeTags As New ArrayList
+                Dim companyIds As New ArrayList
+                Dim realTimeEntries As New ArrayList
+                Dim oneMinuteEntries As New ArrayList
                 Application.DoEvents()
 
                 Dim result As String = ""
@@ -1009,7 +1009,7 @@ NoDate:
 
                     If result <> "" Then
 
-                        ListMsg.Add(result)
+                        timeTags.Add(result)
                     Else
                         Continue For
                     End If
@@ -1022,7 +1022,7 @@ NoDate:
 
                     If result <> "" Then
 
-                        ListMsgd.Add(result)
+                        companyIds.Add(result)
                     Else
                         Continue For
                     End If
@@ -1035,7 +1035,7 @@ NoDate:
 
                     If result <> "" Then
 
-                        ListMsgi.Add(result)
+                        realTimeEntries.Add(result)
                     Else
                         Continue For
                     End If
@@ -1048,14 +1048,14 @@ NoDate:
 
                     If result <> "" Then
 
-                        ListMsge.Add(result)
+                        oneMinuteEntries.Add(result)
                     Else
                         Continue For
                     End If
                 Next
 
                 If hasChangedStatus Then
-                    cls_Globals.DB_Manager.UpdataTimeTag(CType(ListMsg.ToArray(GetType(String)), String()))
+                    cls_Globals.DB_Manager.UpdataTimeTag(CType(timeTags.ToArray(GetType(String)), String()))
                 End If
 
             Catch ex As Exception

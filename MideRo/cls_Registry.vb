@@ -649,9 +649,9 @@ Public Class cls_Registry
                 strprics = Split(str, ";", , CompareMethod.Binary)
                 Dim ln As String
                 For Each ln In strprics
-                    Dim cln() As String = Split(ln, "|", , CompareMethod.Binary)
-                    If cln.Length = 2 Then
-                        res.Add(cln(0), cln(1))
+                    Dim keyAndValue() As String = Split(ln, "|", , CompareMethod.Binary)
+                    If keyAndValue.Length = 2 Then
+                        res.Add(keyAndValue(0), keyAndValue(1))
                     End If
                 Next
             Catch ex2 As Exception
@@ -667,9 +667,9 @@ Public Class cls_Registry
                     str(count) = elm & "|" & value.Item(elm)
                     count += 1
                 Next
-                Dim sst As String = Join(str, ";")
+                Dim joinedEntries As String = Join(str, ";")
 
-                WriteLiveRegistry("HistoricalPricesHashTable", sst)
+                WriteLiveRegistry("HistoricalPricesHashTable", joinedEntries)
             Catch ex2 As Exception
             End Try
         End Set
@@ -711,9 +711,9 @@ Public Class cls_Registry
                 strprics = Split(str, ";", , CompareMethod.Binary)
                 Dim ln As String
                 For Each ln In strprics
-                    Dim cln() As String = Split(ln, "|", , CompareMethod.Binary)
-                    If cln.Length = 2 Then
-                        res.Add(cln(0), cln(1))
+                    Dim keyAndValue() As String = Split(ln, "|", , CompareMethod.Binary)
+                    If keyAndValue.Length = 2 Then
+                        res.Add(keyAndValue(0), keyAndValue(1))
                     End If
                 Next
             Catch ex2 As Exception
@@ -729,9 +729,9 @@ Public Class cls_Registry
                     str(count) = elm & "|" & value.Item(elm)
                     count += 1
                 Next
-                Dim sst As String = Join(str, ";")
+                Dim joinedEntries As String = Join(str, ";")
 
-                WriteLiveRegistry("HistoricalPricesLoaderHashTable", sst)
+                WriteLiveRegistry("HistoricalPricesLoaderHashTable", joinedEntries)
             Catch ex2 As Exception
             End Try
         End Set

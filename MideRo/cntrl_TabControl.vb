@@ -89,7 +89,7 @@ Public Class cntrl_TabControl
         Dim w As Integer = 0
         Dim x As Integer = 10
 
-        Dim h_c As Integer = 0
+        Dim maxHeight As Integer = 0
         '---------------------------------
 
         For Each hdr As Label In headers
@@ -97,27 +97,27 @@ Public Class cntrl_TabControl
             ' at 10 and 55 and leave x=120.
             hdr.Location = New Point(x, 10)
             x = hdr.Location.X + hdr.Width + 5
-            If hdr.Height > h_c Then h_c = hdr.Height
+            If hdr.Height > maxHeight Then maxHeight = hdr.Height
         Next
         w = x
 
         ' The header strip is the tallest label plus 20. A 13px label gives 33, so view_panel
         ' starts at y=43.
-        titleAreaHeight = h_c + 20
+        titleAreaHeight = maxHeight + 20
 
-        h_c = 0
+        maxHeight = 0
         ' -----------------
         For Each cont As Panel In tabsContents
             ' Every panel sits at the origin because view_panel holds only one at a time.
             cont.Location = New Point(0, 0)
             ' تثبيت ارتفاع الاحواض أكبر حوض
-            If cont.Height > h_c Then h_c = cont.Height
+            If cont.Height > maxHeight Then maxHeight = cont.Height
             ' حساب اكبر عرض
             If w < cont.Width Then w = cont.Width
         Next
         ' ---------------------------------------------------------------------
         view_panel.Location = New Point(10, titleAreaHeight + 10)
-        view_panel.Size = New Size(w, h_c + 10)
+        view_panel.Size = New Size(w, maxHeight + 10)
 
         ' تحجيم المتحكم
         Me.Size = New Size((w + 10), (view_panel.Location.Y + view_panel.Height + 10))

@@ -139,80 +139,80 @@ Partial Public Class frm_Chart
     Private Sub FillIntervals()
         Try
             IntervalToolStripMenuItem.DropDownItems.Clear()
-            Dim menttem As ToolStripMenuItem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&5 Minutes", 194)), System.Windows.Forms.ToolStripMenuItem)
+            Dim intervalItem As ToolStripMenuItem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&5 Minutes", 194)), System.Windows.Forms.ToolStripMenuItem)
 
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.FiveMinutes
-            AddHandler menttem.Click, AddressOf TSI_Interval
-            Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
+            intervalItem.Tag = ChartControl.cls_Globals.EnumIntervals.FiveMinutes
+            AddHandler intervalItem.Click, AddressOf TSI_Interval
+            Me.IntervalToolStripMenuItem.DropDownItems.Add(intervalItem)
             If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.FiveMinutes) Then
-                menttem.Checked = True
+                intervalItem.Checked = True
             End If
 
-            menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&10 Minutes", 195)), System.Windows.Forms.ToolStripMenuItem)
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.TenMinutes
-            AddHandler menttem.Click, AddressOf TSI_Interval
-            Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
+            intervalItem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&10 Minutes", 195)), System.Windows.Forms.ToolStripMenuItem)
+            intervalItem.Tag = ChartControl.cls_Globals.EnumIntervals.TenMinutes
+            AddHandler intervalItem.Click, AddressOf TSI_Interval
+            Me.IntervalToolStripMenuItem.DropDownItems.Add(intervalItem)
             If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.TenMinutes) Then
-                menttem.Checked = True
+                intervalItem.Checked = True
             End If
 
-            menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&15 Minutes", 196)), System.Windows.Forms.ToolStripMenuItem)
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.FifteenMinutes
-            AddHandler menttem.Click, AddressOf TSI_Interval
-            Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
+            intervalItem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&15 Minutes", 196)), System.Windows.Forms.ToolStripMenuItem)
+            intervalItem.Tag = ChartControl.cls_Globals.EnumIntervals.FifteenMinutes
+            AddHandler intervalItem.Click, AddressOf TSI_Interval
+            Me.IntervalToolStripMenuItem.DropDownItems.Add(intervalItem)
             If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.FifteenMinutes) Then
-                menttem.Checked = True
+                intervalItem.Checked = True
             End If
 
-            menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&20 Minutes", 197)), System.Windows.Forms.ToolStripMenuItem)
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.TwentyMinutes
-            AddHandler menttem.Click, AddressOf TSI_Interval
-            Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
+            intervalItem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&20 Minutes", 197)), System.Windows.Forms.ToolStripMenuItem)
+            intervalItem.Tag = ChartControl.cls_Globals.EnumIntervals.TwentyMinutes
+            AddHandler intervalItem.Click, AddressOf TSI_Interval
+            Me.IntervalToolStripMenuItem.DropDownItems.Add(intervalItem)
             If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.TwentyMinutes) Then
-                menttem.Checked = True
+                intervalItem.Checked = True
             End If
 
-            menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&Hourly", 198)), System.Windows.Forms.ToolStripMenuItem)
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.Hourly
-            AddHandler menttem.Click, AddressOf TSI_Interval
-            Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
+            intervalItem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&Hourly", 198)), System.Windows.Forms.ToolStripMenuItem)
+            intervalItem.Tag = ChartControl.cls_Globals.EnumIntervals.Hourly
+            AddHandler intervalItem.Click, AddressOf TSI_Interval
+            Me.IntervalToolStripMenuItem.DropDownItems.Add(intervalItem)
             If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.Hourly) Then
-                menttem.Checked = True
+                intervalItem.Checked = True
             End If
 
 
 
 
-            menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&Daily", 122)), System.Windows.Forms.ToolStripMenuItem)
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.Daily
-            AddHandler menttem.Click, AddressOf TSI_Interval
-            Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
+            intervalItem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&Daily", 122)), System.Windows.Forms.ToolStripMenuItem)
+            intervalItem.Tag = ChartControl.cls_Globals.EnumIntervals.Daily
+            AddHandler intervalItem.Click, AddressOf TSI_Interval
+            Me.IntervalToolStripMenuItem.DropDownItems.Add(intervalItem)
             If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.Daily) Then
-                menttem.Checked = True
+                intervalItem.Checked = True
             End If
 
-            menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&Weekly", 123)), System.Windows.Forms.ToolStripMenuItem)
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.Weekly
-            AddHandler menttem.Click, AddressOf TSI_Interval
-            Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
+            intervalItem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&Weekly", 123)), System.Windows.Forms.ToolStripMenuItem)
+            intervalItem.Tag = ChartControl.cls_Globals.EnumIntervals.Weekly
+            AddHandler intervalItem.Click, AddressOf TSI_Interval
+            Me.IntervalToolStripMenuItem.DropDownItems.Add(intervalItem)
             If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.Weekly) Then
-                menttem.Checked = True
+                intervalItem.Checked = True
             End If
 
-            menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("M&onthly", 124)), System.Windows.Forms.ToolStripMenuItem)
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.Monthly
-            AddHandler menttem.Click, AddressOf TSI_Interval
-            Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
+            intervalItem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("M&onthly", 124)), System.Windows.Forms.ToolStripMenuItem)
+            intervalItem.Tag = ChartControl.cls_Globals.EnumIntervals.Monthly
+            AddHandler intervalItem.Click, AddressOf TSI_Interval
+            Me.IntervalToolStripMenuItem.DropDownItems.Add(intervalItem)
             If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.Monthly) Then
-                menttem.Checked = True
+                intervalItem.Checked = True
             End If
 
-            menttem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&Quarterly", 125)), ToolStripMenuItem)
-            menttem.Tag = ChartControl.cls_Globals.EnumIntervals.Quarterly
-            AddHandler menttem.Click, AddressOf TSI_Interval
-            Me.IntervalToolStripMenuItem.DropDownItems.Add(menttem)
+            intervalItem = CType(Me.IntervalToolStripMenuItem.DropDownItems.Add(cls_TextTranslation.ArabizingFormText("&Quarterly", 125)), ToolStripMenuItem)
+            intervalItem.Tag = ChartControl.cls_Globals.EnumIntervals.Quarterly
+            AddHandler intervalItem.Click, AddressOf TSI_Interval
+            Me.IntervalToolStripMenuItem.DropDownItems.Add(intervalItem)
             If (m_CompanyInterval = ChartControl.cls_Globals.EnumIntervals.Quarterly) Then
-                menttem.Checked = True
+                intervalItem.Checked = True
             End If
 
         Catch ex As Exception

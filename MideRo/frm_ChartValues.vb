@@ -1,7 +1,7 @@
 Public Class frm_ChartValues
     Inherits System.Windows.Forms.Form
     Private m_Data As String
-    Private m_SSS()() As String
+    Private m_LabelValueRows()() As String
     Private m_CurrentG As Graphics
 
     Public m_RowHeight As Integer = 20
@@ -106,17 +106,17 @@ Public Class frm_ChartValues
                 ' gives -1, so the whole string is kept.
                 m_Data = m_Data.Substring((m_Data.IndexOf("|") + 1)) 'Skip First
 
-                Dim TT() As String = m_Data.Split(";"c)
+                Dim entries() As String = m_Data.Split(";"c)
 
-                ReDim m_SSS(TT.Length - 1)
-                For I As Integer = 0 To TT.Length - 1
+                ReDim m_LabelValueRows(entries.Length - 1)
+                For I As Integer = 0 To entries.Length - 1
                     ' Each entry must be "label=value". Only parts 0 and 1 are used, so any text
                     ' after a second "=" is not shown.
-                    m_SSS(I) = TT(I).Split("="c)
+                    m_LabelValueRows(I) = entries(I).Split("="c)
 
                     ' Labels are trimmed and upper-cased. Known labels are translated, and unknown
                     ' ones stay upper-cased.
-                    m_SSS(I)(0) = ArabizeValue(m_SSS(I)(0))
+                    m_LabelValueRows(I)(0) = ArabizeValue(m_LabelValueRows(I)(0))
                 Next
 
                 ' This Graphics is kept for measuring text only. Drawing uses the Graphics passed
@@ -130,8 +130,8 @@ Public Class frm_ChartValues
                     m_ColumnWidth(0) = Integer.MinValue
                     m_ColumnWidth(1) = Integer.MinValue
                     For J As Integer = 0 To 1
-                        For I As Integer = 0 To TT.Length - 1
-                            Dim MySize As SizeF = m_CurrentG.MeasureString(m_SSS(I)(J), Me.Font)
+                        For I As Integer = 0 To entries.Length - 1
+                            Dim MySize As SizeF = m_CurrentG.MeasureString(m_LabelValueRows(I)(J), Me.Font)
                             m_ColumnWidth(J) = Math.Max(m_ColumnWidth(J), CInt(Math.Truncate(MySize.Width)))
                         Next
                     Next
@@ -146,7 +146,7 @@ Public Class frm_ChartValues
 
                 If Me.m_AutoHeight Then
                     ' The row height comes from the first label, wrapped at 1000 pixels.
-                    Me.m_RowHeight = CInt(Math.Truncate(m_CurrentG.MeasureString(m_SSS(0)(0), Me.Font, 1000).Height))
+                    Me.m_RowHeight = CInt(Math.Truncate(m_CurrentG.MeasureString(m_LabelValueRows(0)(0), Me.Font, 1000).Height))
                 End If
 
                 Me.Invalidate()
@@ -228,7 +228,7 @@ Public Class frm_ChartValues
             TextRenderer.DrawText(g, m_CompanyName, Font1, RowRectangle2, Color.Black, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
 
             'Draw Table
-            For I As Integer = 0 To m_SSS.Length - 1 'row
+            For I As Integer = 0 To m_LabelValueRows.Length - 1 'row
                 For J As Integer = 0 To 1 'col
 
                     Dim RowRectangle As Rectangle = New Rectangle()
@@ -254,17 +254,17 @@ Public Class frm_ChartValues
                         Select Case I
                             Case 0, 9
                                 'time
-                                TextRenderer.DrawText(g, m_SSS(I)(J), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
+                                TextRenderer.DrawText(g, m_LabelValueRows(I)(J), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
                             Case 7
                                 'ints
-                                TextRenderer.DrawText(g, cls_Globals.convertIntegerData(m_SSS(I)(J)), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
+                                TextRenderer.DrawText(g, cls_Globals.convertIntegerData(m_LabelValueRows(I)(J)), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
                             Case Else
                                 'doubles
-                                TextRenderer.DrawText(g, cls_Globals.convertDoubleData(m_SSS(I)(J)), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
+                                TextRenderer.DrawText(g, cls_Globals.convertDoubleData(m_LabelValueRows(I)(J)), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
                         End Select
 
                     Else
-                        TextRenderer.DrawText(g, m_SSS(I)(J), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
+                        TextRenderer.DrawText(g, m_LabelValueRows(I)(J), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
                     End If
 
                 Next

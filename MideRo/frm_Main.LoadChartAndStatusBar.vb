@@ -399,11 +399,11 @@ Partial Public Class frm_Main
   ''' "a".
   ''' </summary>
   Private Function RemoveString(ByVal str As String, ByVal start_char As Char, ByVal end_char As Char) As String
-    Dim Putout As Boolean = False
+    Dim isInsideDelimiters As Boolean = False
     Dim res As String = ""
     For i As Integer = 0 To str.Length - 1
-      If str(i) = start_char OrElse str(i) = end_char Then Putout = Not Putout
-      If Not Putout Then res &= str(i)
+      If str(i) = start_char OrElse str(i) = end_char Then isInsideDelimiters = Not isInsideDelimiters
+      If Not isInsideDelimiters Then res &= str(i)
     Next
     Return res
   End Function

@@ -28,14 +28,14 @@ Partial Class frm_Main
             Const FormSplitChar As String = "@!!Form!!@"
 
             Dim frmObj As TD.SandDock.TabbedDocument
-            Dim KPOprop As cls_BaseProperties
+            Dim tabProperties As cls_BaseProperties
             Dim SettingStr As New StringBuilder()
-            Dim FrmObjDummy As TD.SandDock.TabbedDocument
+            Dim chartTab As TD.SandDock.TabbedDocument
 
             ' PersistState is set on every chart tab before GetLayout below, so the saved layout
             ' covers all of them. This step must stay ahead of that call.
-            For Each FrmObjDummy In ChartDockManager1.GetDockControls()
-                FrmObjDummy.PersistState = True
+            For Each chartTab In ChartDockManager1.GetDockControls()
+                chartTab.PersistState = True
             Next
             ' The split marker is removed from the layout text so it can never appear inside a
             ' section. LoadPage finds sections by their own begin and end tags, not by this
@@ -45,15 +45,15 @@ Partial Class frm_Main
             SettingStr.Append("Watchlist_layout_begins:" + Replace(dockManagerWatchList.GetLayout(), "@!!Form!!@", "") + "Watchlist_layout_end")
 
             SettingStr.Append("Indicator_layout_begins:" + Replace(dockManagerIndicator.GetLayout(), "@!!Form!!@", "") + "Indicator_layout_end")
-            KPOprop = Nothing
+            tabProperties = Nothing
             For Each frmObj In ChartDockManager1.GetDockControls()
-                KPOprop = New cls_ChartProperties()
+                tabProperties = New cls_ChartProperties()
                 ' A tab with no controls still writes an empty property block, so there is one
                 ' block for every tab.
                 If frmObj.Controls.Count > 0 Then
-                    KPOprop = (CType(frmObj.Controls(0), frm_Chart).Properties)
+                    tabProperties = (CType(frmObj.Controls(0), frm_Chart).Properties)
                 End If
-                SettingStr.Append("Form_properties_begin:@!!!@" & TickerChartConstants.FORM_NAME & "@!:!@" & TickerChartConstants.FORM_CHART & "@!!!@" & KPOprop.ToString() & "end of form")
+                SettingStr.Append("Form_properties_begin:@!!!@" & TickerChartConstants.FORM_NAME & "@!:!@" & TickerChartConstants.FORM_CHART & "@!!!@" & tabProperties.ToString() & "end of form")
             Next
             ' The registry is written only if every step above succeeded. A failure leaves the
             ' previously saved page in place.

@@ -263,18 +263,18 @@ Partial Public Class frm_Main
             If informationParts.Length <> 3 Then Exit Sub
             Dim _pushKey As String = informationParts(1) & "*" & informationParts(2)
 
-            Dim m_clc_dr As DataRow() = cls_Globals.DB_Manager.CompanyInfoByTicker(informationParts(1), informationParts(2))
-            If m_clc_dr Is Nothing Then
+            Dim companyRows As DataRow() = cls_Globals.DB_Manager.CompanyInfoByTicker(informationParts(1), informationParts(2))
+            If companyRows Is Nothing Then
                 Exit Sub
             End If
 
-            If m_clc_dr.Length < 1 Then
+            If companyRows.Length < 1 Then
                 Exit Sub
             End If
 
-            Dim m_CompanyId As String = m_clc_dr(0)("temp_company_id")
+            Dim m_CompanyId As String = companyRows(0)("temp_company_id")
             ' Only "Y", after trimming, marks an index, which the chart window takes as such.
-            Dim m_IsDelayed As Boolean = IIf(m_clc_dr(0)("temp_is_index").ToString.Trim = "Y", True, False)
+            Dim m_IsDelayed As Boolean = IIf(companyRows(0)("temp_is_index").ToString.Trim = "Y", True, False)
 
             Dim _LastUpdate As String = Nothing _
             , _AverageTradedVolume As String = Nothing _
@@ -329,13 +329,13 @@ Partial Public Class frm_Main
                 End If
 
                 Dim currentInterval As String = "ReadRealTime"
-                Dim m_inrvl = m_chartCtrl.CompanyInterval
+                Dim chartInterval = m_chartCtrl.CompanyInterval
 
                 ' Intervals from MONTHLY through YEARLY take pushes tagged "REAL-TIME"; every
                 ' other interval takes "ReadRealTime". This relies on those enum values being
                 ' contiguous.
-                If m_inrvl >= ChartControl.cls_Globals.EnumIntervals.MONTHLY AndAlso _
-                         m_inrvl <= ChartControl.cls_Globals.EnumIntervals.YEARLY Then
+                If chartInterval >= ChartControl.cls_Globals.EnumIntervals.MONTHLY AndAlso _
+                         chartInterval <= ChartControl.cls_Globals.EnumIntervals.YEARLY Then
                     currentInterval = "REAL-TIME"
                 End If
 

@@ -362,8 +362,8 @@ Partial Public Class frm_Main
             OFD1.InitialDirectory = "Desktop"
             If OFD1.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 Application.DoEvents()
-                Dim ifff As New frm_ImportFromFile(OFD1.FileName)
-                ifff.ShowDialog(Me)
+                Dim importForm As New frm_ImportFromFile(OFD1.FileName)
+                importForm.ShowDialog(Me)
                 ' Row 0 is selected only when rows exist, because Rows(0) on an empty grid would
                 ' throw.
                 If IGrid1.Rows.Count > 0 Then

@@ -313,8 +313,8 @@ Public Class frm_WatchList
         Try
 
             frm = New frm_BulkCompanyInsert()
-            Dim DL As DialogResult = frm.ShowDialog()
-            If DL = Windows.Forms.DialogResult.OK Then
+            Dim answer As DialogResult = frm.ShowDialog()
+            If answer = Windows.Forms.DialogResult.OK Then
                 symbolArr = frm.SymbolsList
                 ' Blank entries are skipped. Each symbol goes through SelectSuggestion, so an
                 ' unknown or duplicate symbol shows its own message.
@@ -386,12 +386,12 @@ Public Class frm_WatchList
     ''' </summary>
     Private Sub CommitEdit(ByVal rowIndex As Integer)
         Dim _selectedSymbol As String
-        Dim cll As iGCell
+        Dim cell As iGCell
         Try
             _selectedSymbol = IGrid1.Rows(rowIndex).Cells("COL_symbol").Value
 
-            For Each cll In IGrid1.Rows(rowIndex).Cells
-                cll.Value = ""
+            For Each cell In IGrid1.Rows(rowIndex).Cells
+                cell.Value = ""
             Next
             ' Blank or whitespace-only input leaves the row empty and free.
             If _selectedSymbol Is Nothing OrElse Trim(_selectedSymbol) = "" Then Exit Sub

@@ -321,7 +321,7 @@ Partial Public Class MideRoTests
             Assert.Equal({Date.Today.AddDays(-1).ToString("yyyy-MM-dd"), "15.0000", "17.0000", "14.0000", "16.0000", "3000"}, Enumerable.Range(0, 6).Select(Function(c) CStr(box.Rows(0).Cells(c).Value)).ToArray())
             Assert.Equal({"16.0000", "15.0000", "14.0000"}, Enumerable.Range(0, box.Rows.Count).Select(Function(r) CStr(box.Rows(r).Cells(4).Value)).ToArray())
             chart.OnMouseMoveChartValues("ALF", "Date=2026-01-02;Open=12;High=14")
-            Dim values As String()() = Field(cls_Globals.ChartValuesScreen, "m_SSS")
+            Dim values As String()() = Field(cls_Globals.ChartValuesScreen, "m_LabelValueRows")
             Assert.Equal({"DATE=2026-01-02", "OPEN=12", "HIGH=14"}, values.Select(Function(v) String.Join("=", v)).ToArray())
             Assert.Equal("ALF", Field(cls_Globals.ChartValuesScreen, "m_CompanyName"))
             Finish(main)
