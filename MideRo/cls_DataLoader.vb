@@ -520,9 +520,9 @@ Public Class cls_DataLoader
                 End If
 
                 If Not File.Exists(cls_Globals.pathNotes & "\" & notesName) Then
-                    Dim HypnoticTournamentLink = cls_Globals.pathNotesOnServer + "/" + notesName + ".zip"
+                    Dim notesUrl = cls_Globals.pathNotesOnServer + "/" + notesName + ".zip"
                     Dim path = cls_Globals.pathNotes + "\" + notesName
-                    _HttpRequest.DownloadFile(HypnoticTournamentLink, path, False)
+                    _HttpRequest.DownloadFile(notesUrl, path, False)
                     System.Windows.Forms.Application.DoEvents()
                 End If
 

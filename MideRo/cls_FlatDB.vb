@@ -793,25 +793,25 @@ Public Class cls_FlatDB
                     Dim ID As String = dr("temp_market_id").ToString.Trim
                     Dim MKName As String = dr("temp_region_name_e").ToString.Trim
                     Dim MKTradeDate As String = dr("temp_last_daily_update").ToString.Trim
-                    Dim MKMinStart As String = dr("temp_last_one_minute_update").ToString.Trim
-                    Dim MKMinEnd As String = dr("temp_last_fifteen_minutes_update").ToString.Trim
+                    Dim lastOneMinuteUpdate As String = dr("temp_last_one_minute_update").ToString.Trim
+                    Dim lastFifteenMinutesUpdate As String = dr("temp_last_fifteen_minutes_update").ToString.Trim
                     Dim abrv As String = dr("temp_markt_abrv").ToString.Trim
-                    Dim currancy As String = dr("temp_region_name_c").ToString.Trim
+                    Dim arabicName As String = dr("temp_region_name_c").ToString.Trim
                     Dim countrySymbol As String = dr("temp_item_origin_value").ToString.Trim
-                    Dim GMT As String = dr("temp_has_one_minute").ToString.Trim
-                    Dim DayLight As String = dr("temp_has_fifteen_minutes").ToString.Trim
+                    Dim hasOneMinute As String = dr("temp_has_one_minute").ToString.Trim
+                    Dim hasFifteenMinutes As String = dr("temp_has_fifteen_minutes").ToString.Trim
                     ' Rows with an empty ID are not stored.
                     If ID.Length >= 1 Then
                         sbTable.Append(ID).Append(cls_Globals.COLUMN_SEPERATOR)
                         sbTable.Append(MKName).Append(cls_Globals.COLUMN_SEPERATOR)
                         sbTable.Append(abrv).Append(cls_Globals.COLUMN_SEPERATOR)
-                        sbTable.Append(currancy).Append(cls_Globals.COLUMN_SEPERATOR)
+                        sbTable.Append(arabicName).Append(cls_Globals.COLUMN_SEPERATOR)
                         sbTable.Append(countrySymbol).Append(cls_Globals.COLUMN_SEPERATOR)
-                        sbTable.Append(GMT).Append(cls_Globals.COLUMN_SEPERATOR)
+                        sbTable.Append(hasOneMinute).Append(cls_Globals.COLUMN_SEPERATOR)
                         sbTable.Append(MKTradeDate).Append(cls_Globals.COLUMN_SEPERATOR)
-                        sbTable.Append(MKMinStart).Append(cls_Globals.COLUMN_SEPERATOR)
-                        sbTable.Append(MKMinEnd).Append(cls_Globals.COLUMN_SEPERATOR)
-                        sbTable.Append(DayLight).Append(cls_Globals.COLUMN_VERTICAL_BAR_SEPERATOR)
+                        sbTable.Append(lastOneMinuteUpdate).Append(cls_Globals.COLUMN_SEPERATOR)
+                        sbTable.Append(lastFifteenMinutesUpdate).Append(cls_Globals.COLUMN_SEPERATOR)
+                        sbTable.Append(hasFifteenMinutes).Append(cls_Globals.COLUMN_VERTICAL_BAR_SEPERATOR)
                     End If
                 Next
                 Dim strSerializeString As String = sbTable.ToString

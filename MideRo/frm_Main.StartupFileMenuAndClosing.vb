@@ -274,7 +274,7 @@ Partial Public Class frm_Main
 
             Dim m_CompanyId As String = companyRows(0)("temp_company_id")
             ' Only "Y", after trimming, marks an index, which the chart window takes as such.
-            Dim m_IsDelayed As Boolean = IIf(companyRows(0)("temp_is_index").ToString.Trim = "Y", True, False)
+            Dim isIndex As Boolean = IIf(companyRows(0)("temp_is_index").ToString.Trim = "Y", True, False)
 
             Dim _LastUpdate As String = Nothing _
             , _AverageTradedVolume As String = Nothing _
@@ -342,7 +342,7 @@ Partial Public Class frm_Main
                 ' A push whose first key part does not match the chart's interval kind is ignored
                 ' for that chart.
                 If informationParts(0) <> currentInterval Then Continue For
-                m_chartCtrl.pushRealTimeData(_dict("pushData"), currentInterval, m_IsDelayed, _LastUpdate, _Open, _High, _Low, _Close, _AverageTradedVolume, _Value)
+                m_chartCtrl.pushRealTimeData(_dict("pushData"), currentInterval, isIndex, _LastUpdate, _Open, _High, _Low, _Close, _AverageTradedVolume, _Value)
 
             Next
         Catch ex As Exception
