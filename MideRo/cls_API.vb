@@ -257,8 +257,7 @@ Public Class cls_TcpClient
 
 
             ' The doubled braces are literal braces in String.Format.
-            Dim json As String = String.Format("{{""cmd"":""{0}"", ""cmdID"":""{1}"", ""data"":""{2}""}}", cmd, cmdID, valueStr)
-            Return json
+            Return String.Format("{{""cmd"":""{0}"", ""cmdID"":""{1}"", ""data"":""{2}""}}", cmd, cmdID, valueStr)
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try

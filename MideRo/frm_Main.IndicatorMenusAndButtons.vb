@@ -275,7 +275,6 @@ Partial Public Class frm_Main
             ' A button with empty text is never counted. A named button saves usage data on every
             ' click.
             If sender.Text.ToString <> "" Then
-                Dim sss = sender.Text.ToString + "$" + sender.Tag.ToString
                 IndicatorsUsage.AddClick(sender.Text.ToString + "$" + sender.Tag.ToString, 0)
                 IndicatorsUsage.SaveData()
             End If
