@@ -47,7 +47,7 @@ Partial Public Class frm_Main
         m_ActiveChartControl = frmChart
         ' DrawingToolStrip is Shared, so the drawing tools follow this newly created chart.
         DrawingToolStrip.CurrentActiveChart = m_ActiveChartControl.TickerChartChartControl1
-        chartDocument.OpenDocument(CType(3, TD.SandDock.WindowOpenMethod))
+        chartDocument.OpenDocument(TD.SandDock.WindowOpenMethod.OnScreenActivateFocus)
       End If
 
       Select Case callerName
