@@ -1376,27 +1376,27 @@ Public Class cls_FlatDB
             If iFileLength < 1 Then Return -1
 
             Dim dReadDate As Double = Double.MinValue
-            Dim lConspacks As Long = 0
+            Dim lLowIndex As Long = 0
             ' The upper bound starts at the record count, one past the last index. The check below
             ' stops the search before reading past the end, so a date newer than every record
-            ' leaves lConspacks at the count.
-            Dim lDPosition As Long = CLng(iFileLength / 40)
-            While lConspacks <= lDPosition
-                Dim lMiddle As Long = CLng(Math.Floor((lDPosition + lConspacks) / 2))
+            ' leaves lLowIndex at the count.
+            Dim lHighIndex As Long = CLng(iFileLength / 40)
+            While lLowIndex <= lHighIndex
+                Dim lMiddle As Long = CLng(Math.Floor((lHighIndex + lLowIndex) / 2))
                 If (lMiddle * 40) >= iFileLength Then Exit While
 
                 Seek(iFileNumber, (lMiddle * 40) + 1)
                 FileGet(iFileNumber, dReadDate)
 
                 If dReadDate > dDate Then
-                    lDPosition = CLng(lMiddle - 1)
+                    lHighIndex = CLng(lMiddle - 1)
                 ElseIf dReadDate < dDate Then
-                    lConspacks = CLng(lMiddle + 1)
+                    lLowIndex = CLng(lMiddle + 1)
                 ElseIf (dReadDate = dDate) Then
                     Return (lMiddle * 40) + 1
                 End If
             End While
-            If orNearest Then Return (lConspacks * 40) + 1
+            If orNearest Then Return (lLowIndex * 40) + 1
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try
@@ -1414,25 +1414,25 @@ Public Class cls_FlatDB
             If iFileLength < 1 Then Return -1
 
             Dim dReadDate As Double = Double.MinValue
-            Dim lConspacks As Long = 0
-            Dim lDPosition As Long = CLng(iFileLength / 40)
-            While lConspacks <= lDPosition
-                Dim lMiddle As Long = CLng(Math.Floor((lDPosition + lConspacks) / 2))
+            Dim lLowIndex As Long = 0
+            Dim lHighIndex As Long = CLng(iFileLength / 40)
+            While lLowIndex <= lHighIndex
+                Dim lMiddle As Long = CLng(Math.Floor((lHighIndex + lLowIndex) / 2))
                 If (lMiddle * 40) >= iFileLength Then Exit While
 
                 dReadDate = BitConverter.ToDouble(fileBytes, CInt(lMiddle * 40))
 
                 If dReadDate > dDate Then
-                    lDPosition = CLng(lMiddle - 1)
+                    lHighIndex = CLng(lMiddle - 1)
                 ElseIf dReadDate < dDate Then
-                    lConspacks = CLng(lMiddle + 1)
+                    lLowIndex = CLng(lMiddle + 1)
                 ElseIf (dReadDate = dDate) Then
                     Return CLng(lMiddle * 40)
                 End If
             End While
             ' With orNearest this is the insertion point that keeps the dates sorted. Callers
             ' insert at it or read the record found there.
-            If orNearest Then Return (lConspacks * 40)
+            If orNearest Then Return (lLowIndex * 40)
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try
