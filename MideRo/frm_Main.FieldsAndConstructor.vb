@@ -23,7 +23,7 @@ Partial Public Class frm_Main
     ''' </summary>
     Dim m_LastLoadedChartTemplatesStack As System.Collections.Queue = New System.Collections.Queue(5)
     Dim reFillGrid As Boolean = False
-    Dim flag As Boolean = True
+    Dim showsReceiveIcon As Boolean = True
     Public WithEvents m_ActiveChartControl As frm_Chart
     Private WithEvents m_AutoUpdate As cls_DataLoader
 

@@ -272,8 +272,8 @@ Partial Public Class frm_Main
             Else
                 ' Toggled on every packet, so the icon alternates between transmit and receive and
                 ' appears to blink.
-                flag = Not flag
-                If Not flag Then
+                showsReceiveIcon = Not showsReceiveIcon
+                If Not showsReceiveIcon Then
                     ToolStripStatusLabel1.Image = My.Resources.network_transmit
                 Else
                     ToolStripStatusLabel1.Image = My.Resources.network_receive
