@@ -21,10 +21,10 @@ Partial Public Class frm_Main
             If language = "ar" Then
                 ' If the file is missing or has no associated viewer, Process.Start throws and the
                 ' error is only logged.
-                Dim chart As Process = Process.Start(pathTickerChart & "\Arabic\TickerChart.chm")
+                Process.Start(pathTickerChart & "\Arabic\TickerChart.chm")
             Else
 
-                Dim ChartAr As Process = Process.Start(pathTickerChart & "\English\Tickerchart.chm")
+                Process.Start(pathTickerChart & "\English\Tickerchart.chm")
             End If
         Catch ex As Exception
             ErrorLog(ex)
