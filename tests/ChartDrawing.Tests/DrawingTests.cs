@@ -158,7 +158,7 @@ namespace ChartDrawing.Tests
 
         [Theory]
         [MemberData(nameof(Families))]
-        public void D1_DrawingPaintsWhereItsPointsMap(Type type, string init, double[] barPrice)
+        public void DrawingPaintsWhereItsPointsMap(Type type, string init, double[] barPrice)
         {
             BaseObject o = Create(type, init, barPrice);
             var pixels = Draw(o);
@@ -167,7 +167,7 @@ namespace ChartDrawing.Tests
         }
 
         [Fact]
-        public void D1_ChannelDrawsThroughItsThirdPointFromTheFirstPaint()
+        public void ChannelDrawsThroughItsThirdPointFromTheFirstPaint()
         {
             ObjectManager manager;
             ChartWinControl chart = NewChart(out manager);
@@ -180,7 +180,7 @@ namespace ChartDrawing.Tests
         }
 
         [Fact]
-        public void D1_CandleCounterPaintsItsCountBetweenItsPoints()
+        public void CandleCounterPaintsItsCountBetweenItsPoints()
         {
             BaseObject o = Create(typeof(CountCandlesObject), "InitCount", new double[] { 10, 105, 30, 117 });
             var pixels = Draw(o, m => m.SelectedObject = o);
@@ -189,7 +189,7 @@ namespace ChartDrawing.Tests
         }
 
         [Fact]
-        public void D1_AnimationPaintsAsItRuns()
+        public void AnimationPaintsAsItRuns()
         {
             ObjectManager manager;
             ChartWinControl chart = NewChart(out manager);
@@ -210,7 +210,7 @@ namespace ChartDrawing.Tests
         }
 
         [Fact]
-        public void D2_ClickOnDrawnLineSelectsIt()
+        public void ClickOnDrawnLineSelectsIt()
         {
             ObjectManager manager;
             ChartWinControl chart = NewChart(out manager);
@@ -227,7 +227,7 @@ namespace ChartDrawing.Tests
         }
 
         [Fact]
-        public void D3_RegObjectNamesItsOwnKind()
+        public void RegObjectNamesItsOwnKind()
         {
             var wrong = new List<string>();
             foreach (Type t in typeof(TickerTextBase).Assembly.GetTypes())
@@ -244,7 +244,7 @@ namespace ChartDrawing.Tests
         }
 
         [Fact]
-        public void D4_FibonacciPlaceholderBecomesItsKindKeepingPointsAndArea()
+        public void FibonacciPlaceholderBecomesItsKindKeepingPointsAndArea()
         {
             foreach (BaseObject placeholder in new BaseObject[] { new TickerFibonacciLineObject(), new TickerFibonacciLineProjectionObject() })
                 foreach (ObjectInit entry in placeholder.RegObject())

@@ -2,7 +2,7 @@
 Partial Public Class MideRoTests
 
     <Fact>
-    Public Sub P4AnArabicTitleWithACommaIsListedAndTheCompanyOnlyOptionSurvivesARestart()
+    Public Sub AnArabicTitleWithACommaIsListedAndTheCompanyOnlyOptionSurvivesARestart()
         Using AnswerDialogs()
             Dim main As frm_Main = StartWithQuotes()
             Dim title As String = "أرباح ألفا, الربع الأول"

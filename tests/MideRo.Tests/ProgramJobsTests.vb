@@ -129,7 +129,7 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
-    Public Sub P2ChartsOpenFromTheGridInTabsTheSearchBoxAndTheSymbolDialog()
+    Public Sub ChartsOpenFromTheGridInTabsTheSearchBoxAndTheSymbolDialog()
         Using AnswerDialogs()
             Dim main As frm_Main = StartWithQuotes()
             ClickRow(main, 1)
@@ -181,7 +181,7 @@ Partial Public Class MideRoTests
     End Function
 
     <Fact>
-    Public Sub P3WatchListsAreMadeRenamedFilledEmptiedAndDeleted()
+    Public Sub WatchListsAreMadeRenamedFilledEmptiedAndDeleted()
         Using dialogs As Timer = AnswerDialogs(), message As Timer = Press("OK"), confirm As Timer = Press("Yes")
             Dim main As frm_Main = StartWithQuotes()
             Using bulk As Timer = Answer(Of frm_BulkCompanyInsert)(Sub(f)
@@ -249,7 +249,7 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
-    Public Sub P3DeletingTheListAfterTheOnlyMarketShowsThatMarket()
+    Public Sub DeletingTheListAfterTheOnlyMarketShowsThatMarket()
         Dim sharedDB As String = cls_Globals.flatDBPath
         cls_Globals.flatDBPath = Root & "/DB" & Guid.NewGuid().ToString("N") & "/"
         Try
@@ -273,7 +273,7 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
-    Public Sub P4TheAnnouncementsPanelListsTheMarketsAnnouncementsAndOneOpens()
+    Public Sub TheAnnouncementsPanelListsTheMarketsAnnouncementsAndOneOpens()
         Using AnswerDialogs()
             Dim main As frm_Main = StartWithQuotes()
             Dim row As String = "<row Id=""{0}"" Announcement_ID=""{1:yyyy-MM-dd} 10:00:00"" Market_ABBR=""{2}"" Source=""en"" Symbol=""{3}"" Src_CN=""{4}"">{5}</row>" & vbCrLf
@@ -302,7 +302,7 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
-    Public Sub P5TheDataBoxAndTheChartValuesWindowShowWhatTheyAreHanded()
+    Public Sub TheDataBoxAndTheChartValuesWindowShowWhatTheyAreHanded()
         Using AnswerDialogs()
             Dim main As frm_Main = StartWithQuotes()
             ClickRow(main, 1)
@@ -329,7 +329,7 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
-    Public Sub P6ChartTemplatesAreSavedOpenedAndListedAsRecent()
+    Public Sub ChartTemplatesAreSavedOpenedAndListedAsRecent()
         Using AnswerDialogs()
             Dim main As frm_Main = StartWithQuotes()
             ClickRow(main, 0)
@@ -364,7 +364,7 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
-    Public Sub P10MetaStockUpdateExportsTheQuotesOfTheMarketsWithAnOutputFolder()
+    Public Sub MetaStockUpdateExportsTheQuotesOfTheMarketsWithAnOutputFolder()
         Using AnswerDialogs()
             Dim main As frm_Main = StartWithQuotes()
             Dim output As String = IO.Path.Combine(Root, "MetaStock")
@@ -392,7 +392,7 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
-    Public Sub P12TheSettingsDialogReadsAndWritesItsValuesInTheRegistry()
+    Public Sub TheSettingsDialogReadsAndWritesItsValuesInTheRegistry()
         Dim registry As New cls_Registry With {.ProxyServerName = "proxy.one", .MetaStockUpdateDefaultValue = "="}
         Using dialogs As Timer = AnswerDialogs(), message As Timer = Press("OK")
             Dim main As frm_Main = StartWithQuotes()
@@ -434,7 +434,7 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
-    Public Sub P14LanguageChoiceWhatsNewAboutAndTheLanguageSwitch()
+    Public Sub LanguageChoiceWhatsNewAboutAndTheLanguageSwitch()
         ' A main window that other forms made through the default instance is closed first, so the start below is a first start.
         Using AnswerDialogs()
             Finish(StartMain())
@@ -507,7 +507,7 @@ Partial Public Class MideRoTests
     End Function
 
     <Fact>
-    Public Sub P15TheToolbarsReachTheChartWindowsCalls()
+    Public Sub TheToolbarsReachTheChartWindowsCalls()
         Using AnswerDialogs()
             Dim main As frm_Main = StartWithQuotes()
             Dim chart As frm_Chart = BuiltChart(main, 1)
@@ -553,7 +553,7 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
-    Public Sub P16TheFileMenuSavesTheChartAsAPictureAndPreviewsItsPrint()
+    Public Sub TheFileMenuSavesTheChartAsAPictureAndPreviewsItsPrint()
         Using AnswerDialogs()
             Dim main As frm_Main = StartWithQuotes()
             Dim chart As frm_Chart = BuiltChart(main, 0)
@@ -585,7 +585,7 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
-    Public Sub P17TheCustomMessageBoxShowsItsButtonsAndReturnsThePressedOne()
+    Public Sub TheCustomMessageBoxShowsItsButtonsAndReturnsThePressedOne()
         If cls_Globals.RegistryManger Is Nothing Then cls_Globals.RegistryManger = New cls_Registry
         Dim shown As New List(Of String)
         Dim press = Function(button As Func(Of frmCustomMsgBox, Button)) Answer(Of frmCustomMsgBox)(Sub(f)

@@ -72,7 +72,7 @@ Partial Public Class MideRoTests
     End Function
 
     <Fact>
-    Public Sub P7AddMarketListsTheStandInsMarketsAndImportsTheChosenOne()
+    Public Sub AddMarketListsTheStandInsMarketsAndImportsTheChosenOne()
         Dim log As New Concurrent.ConcurrentQueue(Of String)
         Using servers As Process = StartServers(log)
             Try
@@ -110,7 +110,7 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
-    Public Sub P8ImportFromFileStoresTheMarketsFileInTheDatabase()
+    Public Sub ImportFromFileStoresTheMarketsFileInTheDatabase()
         Dim log As New Concurrent.ConcurrentQueue(Of String)
         Using servers As Process = StartServers(log)
             Try
@@ -139,7 +139,7 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
-    Public Sub P9UpdateViaInternetAndAutoUpdateStoreTheStandInsQuotes()
+    Public Sub UpdateViaInternetAndAutoUpdateStoreTheStandInsQuotes()
         Dim log As New Concurrent.ConcurrentQueue(Of String)
         Using servers As Process = StartServers(log)
             Try
@@ -174,7 +174,7 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
-    Public Sub P11PinLoginAndActivationAreRefusedByTheStandIn()
+    Public Sub PinLoginAndActivationAreRefusedByTheStandIn()
         Dim log As New Concurrent.ConcurrentQueue(Of String)
         Using servers As Process = StartServers(log)
             Try
@@ -224,7 +224,7 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
-    Public Sub P13LiveClientConnectsAndItsFramesReachTheDatabaseAndTheOpenChart()
+    Public Sub LiveClientConnectsAndItsFramesReachTheDatabaseAndTheOpenChart()
         Dim log As New Concurrent.ConcurrentQueue(Of String)
         Using servers As Process = StartServers(log)
             Try
