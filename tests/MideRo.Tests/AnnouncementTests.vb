@@ -1,4 +1,4 @@
-''' <summary>The announcements panel (issue 14), on the data and helpers of ProgramJobsTests.</summary>
+''' <summary>The announcements panel, on the data and helpers of ProgramJobsTests.</summary>
 Partial Public Class MideRoTests
 
     <Fact>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Charts by interval and period (issue 13), chosen in the main window's interval and period toolbars as a user
+''' Charts by interval and period, chosen in the main window's interval and period toolbars as a user
 ''' chooses them, on a database of their own: one market with intraday data, two companies, quotes from the tests.
 ''' </summary>
 Partial Public Class MideRoTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The program's jobs on local data (issue 7), each run from the main window as a user runs it, on the flat
+''' The program's jobs on local data, each run from the main window as a user runs it, on the flat
 ''' database and registry of MideRoTests (the same temp folder and helpers).
 ''' </summary>
 Partial Public Class MideRoTests

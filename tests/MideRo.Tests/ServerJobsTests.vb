@@ -1,7 +1,7 @@
 Imports System.Net
 
 ''' <summary>
-''' The program's jobs that talk to the maker's servers (issue 8), against the server stand-in (stubs/Servers) started
+''' The program's jobs that talk to the maker's servers, against the server stand-in (stubs/Servers) started
 ''' on free loopback ports: the registry's proxy setting and live port point the program at it. Import, update and
 ''' activation are behind the stored-credentials gate; their tests begin at the code after it.
 ''' </summary>

@@ -1,4 +1,4 @@
-''' <summary>The program's own texts in the language chosen (issue 12), on the data of MideRoTests.</summary>
+''' <summary>The program's own texts in the language chosen, on the data of MideRoTests.</summary>
 Partial Public Class MideRoTests
 
     <Fact>
