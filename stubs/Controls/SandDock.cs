@@ -68,7 +68,7 @@ namespace TD.SandDock
             get => manager;
             set { manager = value; manager?.Register(this); }
         }
-        internal ContainerDockLocation Location2 => Dock == DockStyle.Right ? ContainerDockLocation.Right : Dock == DockStyle.Top ? ContainerDockLocation.Top : Dock == DockStyle.Bottom ? ContainerDockLocation.Bottom : ContainerDockLocation.Left;
+        internal ContainerDockLocation DockLocation => Dock == DockStyle.Right ? ContainerDockLocation.Right : Dock == DockStyle.Top ? ContainerDockLocation.Top : Dock == DockStyle.Bottom ? ContainerDockLocation.Bottom : ContainerDockLocation.Left;
         internal IEnumerable<DockControl> Windows => Controls.OfType<DockControl>();
 
         /// <summary>Shares the height among the open windows, in the order they were added.</summary>
@@ -155,7 +155,7 @@ namespace TD.SandDock
                 if (Parent != container) container.Controls.Add(this);
                 int at = container.Controls.GetChildIndex(other);
                 container.Controls.SetChildIndex(this, side == DockSide.Top || side == DockSide.Left ? at : at + 1);
-                MetaData.LastFixedDockSide = container.Location2;
+                MetaData.LastFixedDockSide = container.DockLocation;
             }
             Show(true);
         }
@@ -313,7 +313,7 @@ namespace TD.SandDock
         /// <summary>"guid,open,side,collapsed" per tool window, joined by ';'.</summary>
         public string GetLayout() =>
             string.Join(";", containers.SelectMany(c => c.Windows).Select(w =>
-                w.Guid + "," + (w.IsOpen ? 1 : 0) + "," + ((DockContainer)w.Parent).Location2 + "," + (w.Collapsed ? 1 : 0)));
+                w.Guid + "," + (w.IsOpen ? 1 : 0) + "," + ((DockContainer)w.Parent).DockLocation + "," + (w.Collapsed ? 1 : 0)));
 
         public void SetLayout(string layout)
         {
