@@ -11,7 +11,7 @@ namespace RalreVel.TickerDrawing
     public partial class BaseObject
     {
         /// <summary>Pixels around a line or a control point that still count as on it.</summary>
-        const float Tolerance = 5;
+        internal const float Tolerance = 5;
 
         public BaseObject()
         {
@@ -214,7 +214,7 @@ namespace RalreVel.TickerDrawing
         public override bool InObject(int X, int Y)
         {
             for (int i = 0; i < pfStart.Length; i++)
-                if (InLineSegment(X, Y, pfStart[i], pfEnd[i], 5))
+                if (InLineSegment(X, Y, pfStart[i], pfEnd[i], Tolerance))
                     return true;
             return IsClickOnHighlight(X, Y);
         }

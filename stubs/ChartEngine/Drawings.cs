@@ -70,7 +70,7 @@ namespace RalreVel.TickerDrawing
         public override bool InObject(int X, int Y)
         {
             PointF[] e = Ends();
-            return InLineSegment(X, Y, e[0], e[1], 5);
+            return InLineSegment(X, Y, e[0], e[1], Tolerance);
         }
 
         public override void Draw(Graphics g)
