@@ -182,6 +182,9 @@ Partial Public Class MideRoTests
 
     <Fact>
     Public Sub WatchListsAreMadeRenamedFilledEmptiedAndDeleted()
+        ' On a database of its own: the lists it leaves would show in the market list of the tests run after it.
+        Dim sharedDB As String = cls_Globals.flatDBPath
+        cls_Globals.flatDBPath = Root & "/DB" & Guid.NewGuid().ToString("N") & "/"
         Using dialogs As Timer = AnswerDialogs(), message As Timer = Press("OK"), confirm As Timer = Press("Yes")
             Dim main As frm_Main = StartWithQuotes()
             Using bulk As Timer = Answer(Of frm_BulkCompanyInsert)(Sub(f)
@@ -246,6 +249,8 @@ Partial Public Class MideRoTests
             Assert.DoesNotContain(banks, lists.Rows.Cast(Of Data.DataRow).Select(Function(r) "WL:" & CStr(r("temp_watchlist_id"))))
             Finish(main)
         End Using
+        cls_Globals.flatDBPath = sharedDB
+        cls_Globals.RegistryManger.SelectedWatchList = "1"
     End Sub
 
     <Fact>
