@@ -8,8 +8,7 @@ Partial Public Class MideRoTests
 
     ''' <summary>A market with one-minute and fifteen-minute data (ids 31 and 32), these quotes inserted, the main window started.</summary>
     Private Shared Function StartWithIntervals(ByVal daily As String(), ByVal fifteenMinutes As String(), ByVal oneMinute As String()) As frm_Main
-        OtherDB = cls_Globals.flatDBPath
-        cls_Globals.flatDBPath = Root & "/DB" & Guid.NewGuid().ToString("N") & "/"
+        OtherDB = UseOwnDatabase()
         cls_Globals.RegistryManger = New cls_Registry With {.SelectedWatchList = "3"}
         cls_Globals.DB_Manager = New cls_DatabaseOperation
         cls_Globals.DB_Manager.ImportMarket(MarketFolder("3", "CCC", True))

@@ -17,6 +17,12 @@ Public Class MideRoTests
         IO.File.Copy(AppDomain.CurrentDomain.BaseDirectory & "/Resources/_FlatFiles_.zip", Root & "/Resources/_FlatFiles_.zip")
     End Sub
 
+    ''' <summary>Points the program at a new, empty flat database and returns the folder it used before.</summary>
+    Private Shared Function UseOwnDatabase() As String
+        UseOwnDatabase = cls_Globals.flatDBPath
+        cls_Globals.flatDBPath = Root & "/DB" & Guid.NewGuid().ToString("N") & "/"
+    End Function
+
     ''' <summary>Answers the first-start dialogs as a user does: English in the language choice, Cancel in the PIN login.</summary>
     Private Shared Function AnswerDialogs() As Timer
         Dim timer As New Timer With {.Interval = 100}

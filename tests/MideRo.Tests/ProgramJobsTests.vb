@@ -183,8 +183,7 @@ Partial Public Class MideRoTests
     <Fact>
     Public Sub WatchListsAreMadeRenamedFilledEmptiedAndDeleted()
         ' On a database of its own: the lists it leaves would show in the market list of the tests run after it.
-        Dim sharedDB As String = cls_Globals.flatDBPath
-        cls_Globals.flatDBPath = Root & "/DB" & Guid.NewGuid().ToString("N") & "/"
+        Dim sharedDB As String = UseOwnDatabase()
         Using dialogs As Timer = AnswerDialogs(), message As Timer = Press("OK"), confirm As Timer = Press("Yes")
             Dim main As frm_Main = StartWithQuotes()
             Using bulk As Timer = Answer(Of frm_BulkCompanyInsert)(Sub(f)
@@ -255,8 +254,7 @@ Partial Public Class MideRoTests
 
     <Fact>
     Public Sub DeletingTheListAfterTheOnlyMarketShowsThatMarket()
-        Dim sharedDB As String = cls_Globals.flatDBPath
-        cls_Globals.flatDBPath = Root & "/DB" & Guid.NewGuid().ToString("N") & "/"
+        Dim sharedDB As String = UseOwnDatabase()
         Try
             Using dialogs As Timer = AnswerDialogs(), confirm As Timer = Press("Yes")
                 cls_Globals.RegistryManger = New cls_Registry

@@ -17,8 +17,7 @@ Partial Public Class MideRoTests
         AddHandler servers.OutputDataReceived, Sub(s, e) log.Enqueue(e.Data)
         servers.BeginOutputReadLine()
         WaitFor(Function() log.Count >= 3)
-        SharedDB = cls_Globals.flatDBPath
-        cls_Globals.flatDBPath = Root & "/DB" & Guid.NewGuid().ToString("N") & "/"
+        SharedDB = UseOwnDatabase()
         cls_Globals.RegistryManger = New cls_Registry With {.IUseProxyServer = "True", .ProxyServerName = "127.0.0.1", .ProxyServerPort = Port(log, 1)}
         cls_Globals.DB_Manager = New cls_DatabaseOperation
         cls_Globals.RegistryManger.DontShowWhatsNewVersionNumber = cls_Globals.DB_Manager.GetTickerChartTrendVersion()
