@@ -25,8 +25,8 @@ Public Class SymbolList
         End If
         Dim desc As New SymbolFileDescriptor(version)
 
-        ' A 1280-byte version 9 file gives 1280 / 128 - 1 = 9 records, at offsets 0 to 1024.
-        Dim count As Integer = buff.Length / desc.SYMBOL_RECORD_LENGTH - 1
+        ' A 1280-byte version 9 file gives 1280 / 128 = 10 records, at offsets 0 to 1152.
+        Dim count As Integer = buff.Length \ desc.SYMBOL_RECORD_LENGTH
         ReDim records(count - 1)
         Dim i As Int64
         For i = 0 To count - 1
