@@ -79,7 +79,7 @@ Public MustInherit Class cls_BaseProperties
                     ' Entries without exactly one separator, or with a blank value, never
                     ' overwrite a property.
                     If splitted.Length <> 2 Or splitted(1) = Nothing Or Trim(splitted(1)) = String.Empty Then Continue For
-                    Dim pinfo As System.Reflection.PropertyInfo = Me.GetType.GetProperty(splitted(0))
+                    Dim pinfo As System.Reflection.PropertyInfo = Me.GetType.GetProperty(splitted(0).Substring(splitted(0).LastIndexOf(ControlChars.Cr) + 1))
                     ' Errors are swallowed per entry, so an unknown name or an unparsable value
                     ' skips only that entry.
                     MeSetValue(pinfo, splitted(1))
