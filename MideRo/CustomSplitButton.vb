@@ -209,10 +209,14 @@ Public Class CustomSplitButton
     End Sub
 
     Private Sub itemClicked(ByVal sender As Object, ByVal e As EventArgs)
-        ' Entries of other types are skipped, so exactly one CustomToolStripItem ends up selected
-        ' after a click.
+        ' Entries of other types are never marked selected, but a clicked one still becomes the
+        ' remembered entry.
         For Each item As ToolStripItem In MyBase.DropDownItems
             If Not item.GetType.Equals(GetType(CustomToolStripItem)) Then
+                If item.Equals(sender) Then
+                    Me.Image = item.Image
+                    selected_tool_item = item
+                End If
                 Continue For
             Else
                 If item.Equals(sender) Then
