@@ -72,7 +72,9 @@ Public Class CustomToolStripItem
 
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
         ' Fill first so the base painting draws text over the current background.
-        e.Graphics.FillRectangle(New SolidBrush(Me.BackColor), New Rectangle(0, 0, Me.Width, Me.Height))
+        Using backBrush As New SolidBrush(Me.BackColor)
+            e.Graphics.FillRectangle(backBrush, New Rectangle(0, 0, Me.Width, Me.Height))
+        End Using
         MyBase.OnPaint(e)
 
     End Sub
