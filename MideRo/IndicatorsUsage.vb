@@ -49,7 +49,9 @@ Public Class IndicatorsUsage
             While Not (r.EndOfStream)
                 data = r.ReadLine.Split(":"c)
                 If data.Length > 0 Then
-                    usage.Add(data(0), Double.Parse(data(2)))
+                    ' Names may hold ':' themselves ("period:=20"), so the name is everything between
+                    ' the label and the last ':', and the score is after it.
+                    usage.Add(String.Join(":", data, 1, data.Length - 2).Trim(), Double.Parse(data(data.Length - 1)))
                 End If
             End While
         Catch ex As Exception
@@ -122,7 +124,7 @@ Public Class IndicatorsUsage
         If (usage.ContainsKey(name)) Then
             usage.Item(name) += 0.6
         End If
-        If Not (OnClickAdded Is Nothing) Then
+        If Not (OnClickAdded Is Nothing) AndAlso usage.ContainsKey(name) Then
             Call OnClickAdded.Invoke(name, usage.Item(name))
         End If
     End Sub
