@@ -14,9 +14,9 @@ Public Class JsonUtil
         Dim values2 As New Dictionary(Of String, Object)
         Try
             For Each d As KeyValuePair(Of String, Object) In values
-                ' A null value makes GetType throw. The catch logs it and returns only the
-                ' entries added before that point.
-                If d.Value.GetType().FullName.Contains("Dictionary") Then
+                ' A null value is kept as Nothing. Nested JSON objects arrive as JObject
+                ' tokens and are parsed again into dictionaries.
+                If d.Value IsNot Nothing AndAlso (TypeOf d.Value Is Newtonsoft.Json.Linq.JObject OrElse d.Value.GetType().FullName.Contains("Dictionary")) Then
                     values2.Add(d.Key, deserializeToDictionary(d.Value.ToString()))
                 Else
                     values2.Add(d.Key, d.Value)
