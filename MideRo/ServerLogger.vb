@@ -23,9 +23,13 @@ Public Class ServerLogger
 
     Public Shared ReadOnly Property Instance() As ILogger
         Get
-            ' Created on first access. The check is not wrapped in LOCK.
+            ' Created on first access. Creation is guarded by LOCK.
             If m_Instance Is Nothing Then
-                m_Instance = New ServerLogger
+                SyncLock LOCK
+                    If m_Instance Is Nothing Then
+                        m_Instance = New ServerLogger
+                    End If
+                End SyncLock
             End If
             Return m_Instance
         End Get
@@ -233,9 +237,9 @@ Public Class ServerLogger
                     Try
                         myReq.Method = "POST"
                         myReq.ContentLength = postdata.Length
-                        Dim stOut As Stream = myReq.GetRequestStream()
-                        stOut.Write(postdata, 0, postdata.Length)
-                        stOut.Close()
+                        Using stOut As Stream = myReq.GetRequestStream()
+                            stOut.Write(postdata, 0, postdata.Length)
+                        End Using
                     Catch ex2 As Exception
 
                     End Try
