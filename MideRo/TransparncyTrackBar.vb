@@ -38,7 +38,16 @@ Public Class TransparncyTrackBar
         ' The default range is 0 to 255.
         maxTransValue = 255
         transValue = 0
-        image = New Bitmap(CType(TransperncyBarPanel.BackgroundImage.Clone, Image))
+        Using src As Image = CType(TransperncyBarPanel.BackgroundImage.Clone, Image)
+            image = New Bitmap(src)
+        End Using
+    End Sub
+
+    Private Sub TransparncyTrackBar_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If image IsNot Nothing Then
+            image.Dispose()
+            image = Nothing
+        End If
     End Sub
 
     Protected Overrides Sub OnSizeChanged(ByVal e As System.EventArgs)
