@@ -168,6 +168,7 @@ Public Class cls_Download
                 SetProxySettings(Req.Proxy)
 
                 Dim Response As System.Net.WebResponse = Req.GetResponse
+                Try
 
                 Dim ContentEncoding As String = Nothing
                 Dim totalStreamLength As Long = 0
@@ -206,6 +207,9 @@ Public Class cls_Download
                 Response.Close()
 
                 Return Result
+                Finally
+                    Response.Close()
+                End Try
             Catch ex As Exception
               cls_Globals.ErrorLog(ex)
                 RaiseEvent ErrorOccured()
@@ -222,7 +226,7 @@ Public Class cls_Download
                 RaiseEvent StatusChanged(cls_TextTranslation.ArabizingFormText("Checking connection...", 38))
                 wc = New WebClient
 
-                wc.Headers.Add("Accept-Encoding: gzip, deflate")
+                wc.Headers.Add("Accept-Encoding: identity")
 
                 SetProxySettings(wc.Proxy)
                 ' An existing file at the destination is removed first, and a missing folder is
@@ -245,7 +249,7 @@ Public Class cls_Download
             Try
                 wc = New WebClient
 
-                wc.Headers.Add("Accept-Encoding: gzip, deflate")
+                wc.Headers.Add("Accept-Encoding: identity")
 
                 SetProxySettings(wc.Proxy)
                 If File.Exists(destURL) = True Then
@@ -285,8 +289,12 @@ Public Class cls_Download
 
         Private Sub wc_DownloadFileCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs) Handles wc.DownloadFileCompleted
             Try
-                ' Raised for every outcome; e.Cancelled and e.Error are not looked at, so this
-                ' also fires after a cancel or a failed transfer.
+                ' Raised for every outcome, also after a cancel; a failed transfer raises
+                ' ErrorOccured first, so listeners see the failure when Completed comes.
+                If e.Error IsNot Nothing AndAlso Not e.Cancelled Then
+                    cls_Globals.ErrorLog(e.Error)
+                    RaiseEvent ErrorOccured()
+                End If
                 RaiseEvent Completed()
             Catch ex As Exception
                 cls_Globals.ErrorLog(ex)
@@ -308,7 +316,7 @@ Public Class cls_Download
                 If fileSize < 1 Then fileSize = e.TotalBytesToReceive
                 ' "/" gives a Double that is rounded into the Integer, e.g. 625 of 1250 bytes
                 ' gives 50.
-                Dim perc As Integer = e.BytesReceived / fileSize * 100
+                Dim perc As Integer = If(fileSize > 0, e.BytesReceived / fileSize * 100, 0)
                 RaiseEvent DownloadingProgress(perc, CInt(e.BytesReceived), CInt(fileSize))
             Catch ex As Exception
                 cls_Globals.ErrorLog(ex)
