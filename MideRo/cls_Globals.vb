@@ -170,12 +170,12 @@ Public Class cls_Globals
                 If Asc(Mid(strText, i, 1)) = 217 Then
                     ' When the next code is above 223, the lead character is dropped and the next
                     ' character is handled on its own in the following pass.
-                    If Asc(Mid(strText, i + 1, 1)) <= 223 Then
+                    If i < Len(strText) AndAlso Asc(Mid(strText, i + 1, 1)) <= 223 AndAlso Asc(Mid(strText, i + 1, 1)) - 64 < arr.Length Then
                         strRes = strRes + arr(Asc(Mid(strText, i + 1, 1)) - 64)
                         i = i + 1
                     End If
                 ElseIf Asc(Mid(strText, i, 1)) = 216 Then
-                    If Asc(Mid(strText, i + 1, 1)) <= 223 Then
+                    If i < Len(strText) AndAlso Asc(Mid(strText, i + 1, 1)) <= 223 Then
                         ' Lead 216 indexes by the next code minus 128. For example, 200 selects
                         ' index 72.
                         strRes = strRes + arr(Asc(Mid(strText, i + 1, 1)) - 128)
@@ -408,6 +408,11 @@ Public Class cls_Globals
 
         Catch ex As Exception
             ErrorLog(ex)
+            Try
+                If Not s Is Nothing Then s.Close()
+                If Not fs Is Nothing Then fs.Close()
+            Catch
+            End Try
             Return False
         End Try
 
@@ -474,6 +479,11 @@ Public Class cls_Globals
 
         Catch ex As Exception
             ErrorLog(ex)
+            Try
+                If Not s Is Nothing Then s.Close()
+                If Not fs Is Nothing Then fs.Close()
+            Catch
+            End Try
             Return False
         End Try
 
