@@ -141,11 +141,15 @@ Public Class cntrl_TabControl
         If active_header IsNot Nothing Then
             ' اعادة الترويسة السابقة لوضعها الطبيعي
             ' وتغيير مكان عرض اللوحة
-            active_header.Font = New Font(active_header.Font.Name, active_header.Font.Size)
+            Dim oldFont As Font = active_header.Font
+            active_header.Font = New Font(oldFont.Name, oldFont.Size)
+            oldFont.Dispose()
         End If
 
         active_header = lbl
-        active_header.Font = New Font(active_header.Font.Name, active_header.Font.Size, FontStyle.Bold)
+        Dim prevFont As Font = active_header.Font
+        active_header.Font = New Font(prevFont.Name, prevFont.Size, FontStyle.Bold)
+        prevFont.Dispose()
 
         ' Clear only detaches the previous panel. tabsContents still holds it so it can be shown
         ' again.
@@ -164,10 +168,14 @@ Public Class cntrl_TabControl
         MyBase.OnPaint(e)
         ' Separator under the header strip. The 3px green bar just above it spans the active
         ' header.
-        e.Graphics.DrawLine(New Pen(Color.FromArgb(200, 200, 200)), New Point(0, titleAreaHeight), New Point(Me.Width, titleAreaHeight))
+        Using sepPen As New Pen(Color.FromArgb(200, 200, 200))
+            e.Graphics.DrawLine(sepPen, New Point(0, titleAreaHeight), New Point(Me.Width, titleAreaHeight))
+        End Using
 
         If active_header IsNot Nothing Then
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(92, 184, 136)), New Rectangle(active_header.Location.X, titleAreaHeight - 3, active_header.Width, 3))
+            Using barBrush As New SolidBrush(Color.FromArgb(92, 184, 136))
+                e.Graphics.FillRectangle(barBrush, New Rectangle(active_header.Location.X, titleAreaHeight - 3, active_header.Width, 3))
+            End Using
         End If
     End Sub
 
