@@ -18,7 +18,7 @@ Public Class frmCustomMsgBox
             Select Case msgStyle
 
                 Case MsgBoxStyle.Critical
-                    picMsgBoxStyle.Image = System.Drawing.SystemIcons.Warning.ToBitmap
+                    picMsgBoxStyle.Image = System.Drawing.SystemIcons.Error.ToBitmap
                 Case MsgBoxStyle.Exclamation
                     picMsgBoxStyle.Image = System.Drawing.SystemIcons.Exclamation.ToBitmap
                 Case MsgBoxStyle.Information
@@ -132,9 +132,9 @@ Public Class frmCustomMsgBox
     ''' </summary>
     Private Function GetHexColor(ByVal colorObj As Color) As String
         Try
-            Return Hex(colorObj.R) & _
-                   Hex(colorObj.G) & _
-                   Hex(colorObj.B)
+            Return colorObj.R.ToString("X2") & _
+                   colorObj.G.ToString("X2") & _
+                   colorObj.B.ToString("X2")
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try
