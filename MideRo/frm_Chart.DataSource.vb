@@ -42,6 +42,7 @@ Partial Public Class frm_Chart
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try
+        Return Double.MinValue
     End Function
     Public Sub OnMouseMoveChartValues(ByVal companyName As String, ByVal chartData As String) Implements ChartControl.IChartDataSource.OnMouseMoveChartValues
         ' Forwards hover values to the default frm_Main instance, so that form must exist while
