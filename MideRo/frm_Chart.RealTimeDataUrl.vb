@@ -108,7 +108,7 @@ Partial Public Class frm_Chart
             url = url & "&Password=" & RegistryManger.UserPassword & ""
             url = url & "&LiveVersion=" & DB_Manager.GetTickerChartLiveVersion() & ""
             url = url & "&language=" & language & ""
-            url = url & "&NameException=" & cmpNameEx & ""
+            url = url & "&NameException=" & Uri.EscapeDataString(cmpNameEx & "") & ""
             url = url & "" & intervalURLarg & ""
             url = url & "" & periodURLarg & ""
             url = url + "&_=" + Now.ToString("MMddyyyy_hhmmss_ffffff", CultureInfo.InvariantCulture) & ""
@@ -139,6 +139,7 @@ Partial Public Class frm_Chart
                 isIndex = DB_Manager.CompanyIsIndex(companyID)
 
                 url = BuildRealTimeDataURL(companyID, period, interval)
+                If url = "" Then Return {}
 
                 dld = New cls_Download
                 strData = dld.GetPageContent(url)
@@ -268,6 +269,7 @@ Partial Public Class frm_Chart
 
         Catch ex As Exception
             ErrorLog(ex)
+            Throw
         End Try
         Return {}
     End Function
