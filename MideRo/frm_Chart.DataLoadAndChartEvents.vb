@@ -123,7 +123,7 @@ Partial Public Class frm_Chart
     Private Sub picWaitingData_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles picWaitingData.Paint
         Try
             Dim xPos As Single = 5
-            Dim sf As StringFormat = New StringFormat
+            Using sf As StringFormat = New StringFormat
             ' In right-to-left layout, the 5-pixel margin is measured from the right edge.
             If picWaitingData.RightToLeft = RightToLeft.Yes Then
                 xPos = picWaitingData.Width - xPos
@@ -131,8 +131,11 @@ Partial Public Class frm_Chart
             End If
             ' The text sits one text height above Padding.Top. If the padding is smaller than the
             ' text height, y goes negative and the text is clipped.
-            Dim yPos As Single = picWaitingData.Padding.Top - e.Graphics.MeasureString(downloadingMessage, New Font("Tahoma", 10, FontStyle.Bold)).ToSize.Height
-            e.Graphics.DrawString(downloadingMessage, New Font("Tahoma", 10, FontStyle.Bold), Brushes.Blue, xPos, yPos, sf)
+            Using fnt As New Font("Tahoma", 10, FontStyle.Bold)
+                Dim yPos As Single = picWaitingData.Padding.Top - e.Graphics.MeasureString(downloadingMessage, fnt).ToSize.Height
+                e.Graphics.DrawString(downloadingMessage, fnt, Brushes.Blue, xPos, yPos, sf)
+            End Using
+            End Using
 
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
@@ -248,6 +251,7 @@ Partial Public Class frm_Chart
     End Sub
 
     Private Sub onLoadData()
+        Dim aborted As Boolean = False
         Try
             ' Arrays are emptied first. A failed, aborted or malformed load then gives the chart
             ' empty series rather than the previous data.
@@ -266,12 +270,13 @@ Partial Public Class frm_Chart
             m_Date = BunchOfData(5)
 
         Catch exThread As ThreadAbortException
+            aborted = True
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         Finally
             '***post data load evevt
             Try
-                If IsHandleCreated Then
+                If IsHandleCreated AndAlso Not aborted Then
                     Invoke(m_DelPostLoadData)
                 End If
             Catch ex As Exception
@@ -284,8 +289,8 @@ Partial Public Class frm_Chart
         ' addingNewPacketObject must be assigned before first use.
         SyncLock postLoadDataObject
             Try
-                ' Runs on the UI thread via Invoke. It is reached after success, failure, abort or
-                ' download error, so the waiting image is always hidden.
+                ' Runs on the UI thread via Invoke. It is reached after success, failure or
+                ' download error; an aborted load leaves it to the load that replaced it.
                 onHideWaitingDataImage()
                 TickerChartChartControl1.HistoricalData(cls_Globals.DB_Manager.CompanyTicker(m_CompanyID), m_CompanyInterval, m_CompanyPeriod, m_Date, m_Open, m_High, m_Low, m_Close, m_Volume, m_rowSplit)
 
@@ -412,7 +417,7 @@ Partial Public Class frm_Chart
                         End Select
                     End If
 
-                    Dim dPacket As New DataPacket(symbol, Double.Parse(tmpDateTime.ToOADate), Double.Parse(lastOpen), Double.Parse(lastHigh), Double.Parse(lastLow), Double.Parse(lastClose), Double.Parse(tmpVolume), 0)
+                    Dim dPacket As New DataPacket(symbol, Double.Parse(tmpDateTime.ToOADate), Double.Parse(lastOpen, CultureInfo.InvariantCulture), Double.Parse(lastHigh, CultureInfo.InvariantCulture), Double.Parse(lastLow, CultureInfo.InvariantCulture), Double.Parse(lastClose, CultureInfo.InvariantCulture), Double.Parse(tmpVolume, CultureInfo.InvariantCulture), 0)
                     ' Before history reaches the chart, packets are queued so they are not lost or
                     ' drawn ahead of the historical bars.
                     If directDataToChart Then
