@@ -88,6 +88,7 @@ Partial Public Class frm_Chart
             ToolStripSeparator40.Visible = True
             WeightToolStripMenuItem.Visible = True
             StyleToolStripMenuItem.Visible = True
+            DownColorToolStripMenuItem.Visible = True
 
             ' Matches the exact full type name as a string, so a subclass or a renamed or moved
             ' drawing class will not match and keeps the full menu.
