@@ -179,6 +179,12 @@ Public Class frm_ChartValues
 
         End Try
     End Sub
+    Private Sub frm_ChartValues_HandleDestroyed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.HandleDestroyed
+        If m_CurrentG IsNot Nothing Then
+            m_CurrentG.Dispose()
+            m_CurrentG = Nothing
+        End If
+    End Sub
 
     ''' <summary>
     ''' Saves the bounds that Load restores, and unchecks the main window's menu item and toolbar
@@ -204,13 +210,15 @@ Public Class frm_ChartValues
                 Return
             End If
 
-            Dim pen As New Pen(m_FrameColor)
+            Using pen As New Pen(m_FrameColor)
 
             Dim ClientRect As Rectangle = Rect
             ClientRect.Inflate(-1, -1)
 
             ' The frame is drawn inside a 1-pixel inset, and table drawing is clipped to it.
-            g.DrawRectangle(New Pen(Color.Black, 2), ClientRect)
+            Using FramePen As New Pen(Color.Black, 2)
+                g.DrawRectangle(FramePen, ClientRect)
+            End Using
             ClientRect.Height -= 1
 
             Dim RowTop As Integer
@@ -224,8 +232,9 @@ Public Class frm_ChartValues
             g.FillRectangle(Brushes.LightGray, RowRectangle2)
 
             'Draw Symbol Name
-            Dim Font1 As New Font(Me.Font.FontFamily, Me.Font.Size, System.Drawing.FontStyle.Bold)
-            TextRenderer.DrawText(g, m_CompanyName, Font1, RowRectangle2, Color.Black, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+            Using Font1 As New Font(Me.Font.FontFamily, Me.Font.Size, System.Drawing.FontStyle.Bold)
+                TextRenderer.DrawText(g, m_CompanyName, Font1, RowRectangle2, Color.Black, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+            End Using
 
             'Draw Table
             For I As Integer = 0 To m_LabelValueRows.Length - 1 'row
@@ -273,6 +282,8 @@ Public Class frm_ChartValues
 
             'Fill Lower region
             g.FillRectangle(Brushes.White, 2, RowTop + 1, Me.Width - 4, Me.Height - RowTop - 1)
+
+            End Using
 
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
