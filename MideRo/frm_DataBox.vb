@@ -141,10 +141,10 @@ Public Class frm_DataBox
                     v -= 1
                 End If
             Next i
-            ' Trims unused preallocated rows but keeps one more than rowsAdded; for example, 10
-            ' dates with 3 skipped leave 8 rows. When nothing is skipped, Count already equals
+            ' Trims unused preallocated rows down to rowsAdded; for example, 10
+            ' dates with 3 skipped leave 7 rows. When nothing is skipped, Count already equals
             ' rowsAdded and nothing is removed.
-            While rowsAdded + 1 < Me.IGrid1.Rows.Count
+            While rowsAdded < Me.IGrid1.Rows.Count
                 Me.IGrid1.Rows.RemoveAt(Me.IGrid1.Rows.Count - 1)
             End While
             Me.IGrid1.Refresh()
