@@ -4,6 +4,8 @@ Public Class frm_InitApplicationForFirstTime
 
     Private Delegate Sub CloseDelegate()
     Private Shared initForm As frm_InitApplicationForFirstTime = Nothing
+    Private Shared ReadOnly closeLock As New Object
+    Private Shared closeRequested As Boolean = False
     Public Sub New()
 
         ' This call is required by the Windows Form Designer.
@@ -96,6 +98,8 @@ Public Class frm_InitApplicationForFirstTime
             ' The fourth corner is not necessary for DrawImage.
             ReDim Preserve corners(2)
             gr_after.DrawImage(bm_before, corners)
+            gr_after.Dispose()
+            bm_before.Dispose()
 
 
             ' Display the result.
@@ -132,12 +136,26 @@ Public Class frm_InitApplicationForFirstTime
     Public Shared Sub CloseForm()
 
         Try
-            ' Closing must run on the form's own thread; any failure, such as no form yet, is
-            ' swallowed.
+            ' Closing must run on the form's own thread; if the form is not shown yet, the
+            ' request is remembered and honoured when it is shown. Other failures are swallowed.
+            SyncLock closeLock
+                If initForm Is Nothing OrElse Not initForm.IsHandleCreated Then
+                    closeRequested = True
+                    Return
+                End If
+            End SyncLock
             initForm.Invoke(New CloseDelegate(AddressOf CloseFormInternal))
         Catch ex As Exception
 
         End Try
+    End Sub
+    Protected Overrides Sub OnShown(ByVal e As EventArgs)
+        MyBase.OnShown(e)
+        SyncLock closeLock
+            If closeRequested Then
+                Me.Close()
+            End If
+        End SyncLock
     End Sub
     Private Shared Sub CloseFormInternal()
         Try
