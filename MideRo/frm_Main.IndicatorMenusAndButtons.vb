@@ -186,52 +186,52 @@ Partial Public Class frm_Main
             Select Case indicatorName
                 Case "SimpleMovingAverage".ToUpper
                     Return True
-                Case "ExponentialMovingAverage"
+                Case "ExponentialMovingAverage".ToUpper
                     Return True
-                Case "RibbonExponentialMovingAverage"
+                Case "RibbonExponentialMovingAverage".ToUpper
                     Return True
-                Case "DoubleExponentialMovingAverage"
+                Case "DoubleExponentialMovingAverage".ToUpper
                     Return True
-                Case "TripleExponentialMovingAverage"
+                Case "TripleExponentialMovingAverage".ToUpper
                     Return True
-                Case "CustomMa"
+                Case "CustomMa".ToUpper
                     Return True
-                Case "BollingerBands"
+                Case "BollingerBands".ToUpper
                     Return True
-                Case "ParabolicSar"
+                Case "ParabolicSar".ToUpper
                     Return True
-                Case "IchimokuKinkoHyo"
+                Case "IchimokuKinkoHyo".ToUpper
 
                     Return True
-                Case "TrendPoints"
+                Case "TrendPoints".ToUpper
                     Return True
-                Case "Highs"
+                Case "Highs".ToUpper
                     Return True
-                Case "Lows"
+                Case "Lows".ToUpper
                     Return True
-                Case "Support"
+                Case "Support".ToUpper
                     Return True
-                Case "FirstSupport"
+                Case "FirstSupport".ToUpper
                     Return True
-                Case "SecondSupport"
+                Case "SecondSupport".ToUpper
                     Return True
-                Case "NConsecSupports"
+                Case "NConsecSupports".ToUpper
                     Return True
-                Case "Pivot"
+                Case "Pivot".ToUpper
                     Return True
-                Case "Resistance"
+                Case "Resistance".ToUpper
                     Return True
-                Case "FirstResistance"
+                Case "FirstResistance".ToUpper
                     Return True
-                Case "SecondResistance"
+                Case "SecondResistance".ToUpper
                     Return True
-                Case "NConsecRes"
+                Case "NConsecRes".ToUpper
                     Return True
-                Case "Trend"
+                Case "Trend".ToUpper
                     Return True
-                Case "Figure"
+                Case "Figure".ToUpper
                     Return True
-                Case "BreakLine"
+                Case "BreakLine".ToUpper
                     Return True
                 Case Else
                     Return False
