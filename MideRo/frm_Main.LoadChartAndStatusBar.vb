@@ -210,8 +210,8 @@ Partial Public Class frm_Main
 
         End If
 
-        ' If "DA" is absent, IndexOf gives -1 and the whole string is kept.
-        companyData = companyData.Substring(companyData.IndexOf("DA") + 1)
+        ' If "DA" is absent, the whole string is kept.
+        companyData = companyData.Substring(Math.Max(companyData.IndexOf("DA"), 0))
 
         arrTemp = companyData.Split(";"c)
 
@@ -229,6 +229,7 @@ Partial Public Class frm_Main
 
         For j = 0 To 1
           For i = 0 To arrTemp.Length - 1
+            If array(i).Length <= j + 1 Then Continue For
             Select Case array(i)(j)
               Case ArabizeValue("DA")
                 If cls_Globals.convertDoubleData(array(i)(j + 1).ToString.Equals("0")) Then
@@ -278,7 +279,7 @@ Partial Public Class frm_Main
 
 
     Catch ex As Exception
-
+      cls_Globals.ErrorLog(ex)
     End Try
 
   End Sub
