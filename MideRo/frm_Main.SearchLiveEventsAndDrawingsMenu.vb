@@ -112,7 +112,7 @@ Partial Public Class frm_Main
             ElseIf rows.Length > 1 Then
 
                 ' Bring dialog to choose better
-                Dim sltCompDialog As New frm_SelectCompany(cID)
+                Using sltCompDialog As New frm_SelectCompany(cID)
 
 
                 If sltCompDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
@@ -120,6 +120,7 @@ Partial Public Class frm_Main
                     ' Sub-item 3 of the chosen row holds the company id, which "ticker" holds from here on.
                     ticker = lstvItem.SubItems(3).Text
                 End If
+                End Using
             End If
 
             ' The ticker must be numeric text. If the dialog is cancelled, the ticker stays empty,
