@@ -195,6 +195,7 @@ Partial Class frm_Main
                             Dim props As New cls_ChartProperties()
                             props.ReadData(m.Value)
                             CType(frm, frm_Chart).Properties = props
+                            frm.Show()
                     End Select
                 Next
                 For Each m As Match In formRgEx.Matches(myStr)
