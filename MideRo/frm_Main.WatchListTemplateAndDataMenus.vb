@@ -1,6 +1,7 @@
 #Region "Imports"
 
 Imports System.IO
+Imports System.Collections.Generic
 Imports TenTec.Windows.iGridLib
 
 #End Region
@@ -14,20 +15,25 @@ Partial Public Class frm_Main
     Private Sub TSB_RemoveCompanyFromWatchList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TSB_RemoveCompanyFromWatchList.Click
         Try
             Dim FromWatchList As String = ""
+            Dim rowsToRemove As New List(Of iGRow)
             For Each row As iGRow In IGrid1.SelectedRows
-                ' Only the last selected row's code survives the loop. CInt throws on a
+                ' The selected rows are collected first and removed below. CInt throws on a
                 ' non-numeric code, and the Catch below logs it.
                 FromWatchList = CInt(row.Cells(cls_IGridColorManager.InstrumentCode).Value)
+                rowsToRemove.Add(row)
             Next
             ' With no selected rows the code stays empty and nothing is removed.
             If FromWatchList = "" Then Return
-            DB_Manager.RemoveCompanyFromWatchList(RegistryManger.SelectedWatchList, FromWatchList)
+            For Each row As iGRow In rowsToRemove
+                FromWatchList = CInt(row.Cells(cls_IGridColorManager.InstrumentCode).Value)
+                DB_Manager.RemoveCompanyFromWatchList(RegistryManger.SelectedWatchList, FromWatchList)
 
-            Dim index As Integer = IGrid1.CurRow.Index
-            ' The grid row is removed only after the database call returns, so if that call
-            ' throws, the grid still shows the company. This removes the grid's current row, not
-            ' the selected rows.
-            IGrid1.Rows.RemoveAt(index)
+                Dim index As Integer = row.Index
+                ' The grid row is removed only after the database call returns, so if that call
+                ' throws, the grid still shows the company. Each selected row is removed after
+                ' its own database call.
+                IGrid1.Rows.RemoveAt(index)
+            Next
 
         Catch ex As Exception
             ErrorLog(ex)
@@ -152,6 +158,7 @@ Partial Public Class frm_Main
             OFD1.ValidateNames = True
             OFD1.DereferenceLinks = True
             OFD1.InitialDirectory = pathTemplates
+            If m_ActiveChartControl Is Nothing Then Exit Sub
             If OFD1.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                 m_ActiveChartControl.TickerChartChartControl1.OpenChartTemplate(OFD1.FileName)
                 m_CurrentChartTemplatePath = OFD1.FileName
@@ -359,7 +366,7 @@ Partial Public Class frm_Main
             OFD1.CheckPathExists = True
             OFD1.ValidateNames = True
             OFD1.DereferenceLinks = True
-            OFD1.InitialDirectory = "Desktop"
+            OFD1.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
             If OFD1.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 Application.DoEvents()
                 Dim importForm As New frm_ImportFromFile(OFD1.FileName)
