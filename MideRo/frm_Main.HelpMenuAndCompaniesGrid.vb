@@ -87,16 +87,16 @@ Partial Public Class frm_Main
             With m_dsColumns.Tables("Display").Rows
                 .Add("Quotes", True, Color.White.ToArgb, Color.Black.ToArgb, Color.FromArgb(245, 245, 245).ToArgb, Color.Black.ToArgb, New cls_serializableFont(New Font("Arial", 9, FontStyle.Bold)))
             End With
-            With m_dsColumns.Tables("Rising").Rows
+            With m_dsColumns.Tables("Display").Rows
                 .Add("TrendChart", True, Color.FromArgb(230, 230, 250).ToArgb, Color.Black.ToArgb, Color.FromArgb(210, 210, 250).ToArgb, Color.Black.ToArgb, New cls_serializableFont(New Font("Arial", 9, FontStyle.Bold)))
             End With
-            With m_dsColumns.Tables("News").Rows
+            With m_dsColumns.Tables("Display").Rows
                 .Add("News", True, Color.FromArgb(230, 230, 250).ToArgb, Color.Black.ToArgb, Color.FromArgb(210, 210, 250).ToArgb, Color.Black.ToArgb, New cls_serializableFont(New Font("Arial", 9, FontStyle.Bold)))
             End With
-            With m_dsColumns.Tables("Announcements").Rows
+            With m_dsColumns.Tables("Display").Rows
                 .Add("Announcements", True, Color.FromArgb(230, 230, 250).ToArgb, Color.Black.ToArgb, Color.FromArgb(210, 210, 250).ToArgb, Color.Black.ToArgb, New cls_serializableFont(New Font("Arial", 9, FontStyle.Bold)))
             End With
-            With m_dsColumns.Tables("Fundamentals").Rows
+            With m_dsColumns.Tables("Display").Rows
                 .Add("Fundamentals", True, Color.FromArgb(230, 230, 250).ToArgb, Color.Black.ToArgb, Color.FromArgb(210, 210, 250).ToArgb, Color.Black.ToArgb, New cls_serializableFont(New Font("Arial", 9, FontStyle.Bold)))
             End With
 
