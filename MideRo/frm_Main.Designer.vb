@@ -1658,7 +1658,7 @@ Partial Class frm_Main
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.IsMdiContainer = True
         Me.KeyPreview = True
-        Me.MainMenuStrip = Me.toolStripIndicators
+        Me.MainMenuStrip = Me.MenuStrip1
         Me.Name = "frm_Main"
         Me.Opacity = 0
         Me.ShowInTaskbar = True
