@@ -365,9 +365,16 @@ Public Class frm_WatchList_AdvancedSearch
     Private Sub btnRemoveOne_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRemoveOne.Click
         Try
             If Me.IGridSelectedCompanies.SelectedRows.Count > 0 Then
-                ' This removes as many consecutive rows as are selected, starting at the index of
-                ' SelectedRows(0).
-                Me.IGridSelectedCompanies.Rows.RemoveRange(Me.IGridSelectedCompanies.SelectedRows(0).Index, Me.IGridSelectedCompanies.SelectedRows.Count)
+                ' This removes each selected row, from the highest index down, so earlier
+                ' removals do not shift the rows still to be removed.
+                Dim indices As New List(Of Integer)
+                For i As Integer = 0 To Me.IGridSelectedCompanies.SelectedRows.Count - 1
+                    indices.Add(Me.IGridSelectedCompanies.SelectedRows(i).Index)
+                Next
+                indices.Sort()
+                For i As Integer = indices.Count - 1 To 0 Step -1
+                    Me.IGridSelectedCompanies.Rows.RemoveRange(indices(i), 1)
+                Next
             End If
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
