@@ -57,7 +57,7 @@ Public Class frm_settings
             rlGroupBoxProxy.Mirrored = True
 
             rlGroupBoxProxy.RightToLeft = Windows.Forms.RightToLeft.Yes
-            lblServer.RightToLeft = Windows.Forms.RightToLeft.No
+            lblServer.RightToLeft = Windows.Forms.RightToLeft.Yes
             lblport.RightToLeft = Windows.Forms.RightToLeft.Yes
             lblUsername.RightToLeft = Windows.Forms.RightToLeft.Yes
             lblPassword.RightToLeft = Windows.Forms.RightToLeft.Yes
