@@ -19,6 +19,7 @@ Public Class CTextBox
     End Sub
 
     Protected Overrides Sub OnLostFocus(ByVal e As System.EventArgs)
+        MyBase.OnLostFocus(e)
         is_select_all = True
     End Sub
     ''' <summary>
@@ -29,6 +30,7 @@ Public Class CTextBox
             MyBase.SelectAll()
             is_select_all = False
         End If
+        MyBase.OnClick(e)
     End Sub
 
     Public Sub ReceiveKeyPress(ByVal e As KeyPressEventArgs)
