@@ -70,8 +70,9 @@ Public NotInheritable Class ChartElementsSyncronizer
 			End If
 
 			If m_currentSyncronized Is Nothing = False Then
-				' The shown element also blocks requests with a larger Priority value.
-				If m_currentSyncronized.Priority < syncronizable.Priority Then
+				' The shown element also blocks requests with a larger Priority value; one that has
+				' closed itself no longer does.
+				If m_currentSyncronized.IsShown AndAlso m_currentSyncronized.Priority < syncronizable.Priority Then
 					Return
 				End If
 			End If
@@ -104,6 +105,8 @@ Public NotInheritable Class ChartElementsSyncronizer
 			End If
 
 			syncronizable.PostShow(parent)
+			' A dialog's PostShow returns once it has closed, so only an element still shown stays current.
+			m_currentSyncronized = If(syncronizable.IsShown, syncronizable, Nothing)
 		End SyncLock
 	End Sub
 	Public Sub ScheduleToHide(ByRef syncronizable As ISyncronizable)
@@ -113,7 +116,9 @@ Public NotInheritable Class ChartElementsSyncronizer
 				m_scheduledToShow = Nothing
 			Else
 				syncronizable.PostHide()
-				m_currentSyncronized = Nothing
+				If syncronizable Is m_currentSyncronized Then
+					m_currentSyncronized = Nothing
+				End If
 			End If
 		End SyncLock
 	End Sub
