@@ -76,7 +76,9 @@ Public Class ColorBox
         Set(ByVal value As System.Drawing.Color)
             col = value
             ' The brush and pen are rebuilt so that later draws use the new color.
+            bru.Dispose()
             bru = New SolidBrush(value)
+            p.Dispose()
             p = New Pen(Drawing.Color.FromArgb(255 - col.R, 255 - col.G, 255 - col.B), 1.5)
 
         End Set
