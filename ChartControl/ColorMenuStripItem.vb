@@ -53,7 +53,8 @@ Partial Public Class ColorMenuStripItem
         Set(ByVal value As Drawing.Color)
             col = value
             ' Color.Equals also compares how a color was created, not only its ARGB value. If no
-            ' swatch matches, SelectedBox keeps its previous value.
+            ' swatch matches, SelectedBox is cleared.
+            SelectedBox = Nothing
             For Each menuItem As ColorBox In colorsBoxs
                 If menuItem.Color.Equals(value) Then
                     SelectedBox = menuItem
@@ -231,8 +232,8 @@ Partial Public Class ColorMenuStripItem
                 End If
             End If
         Next
-        ' A release outside every swatch clears the selection.
-        SelectedBox = match
+        ' A release outside every swatch and the custom button clears the selection.
+        If Not customRect.Contains(e.Location) Then SelectedBox = match
 
         If customRect.Contains(e.Location) Then customMouseState = 1 Else customMouseState = 0
 
@@ -289,15 +290,23 @@ Partial Public Class ColorMenuStripItem
         If booting Then Exit Sub
 
         Dim size As SizeF = e.Graphics.MeasureString(ShowCustomText, Font)
-        e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(249, 249, 249)), customRect)
+        Using backBrush As New SolidBrush(Color.FromArgb(249, 249, 249))
+            e.Graphics.FillRectangle(backBrush, customRect)
+        End Using
         Select Case customMouseState
             Case 1
-                e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(240, 247, 249)), customRect)
+                Using overBrush As New SolidBrush(Color.FromArgb(240, 247, 249))
+                    e.Graphics.FillRectangle(overBrush, customRect)
+                End Using
             Case 2
-                e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(233, 233, 240)), customRect)
+                Using downBrush As New SolidBrush(Color.FromArgb(233, 233, 240))
+                    e.Graphics.FillRectangle(downBrush, customRect)
+                End Using
         End Select
 
-        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(201, 203, 205), 1), customRect)
+        Using borderPen As New Pen(Color.FromArgb(201, 203, 205), 1)
+            e.Graphics.DrawRectangle(borderPen, customRect)
+        End Using
         e.Graphics.DrawString(ShowCustomText, Font, Brushes.Black, New Point(customRect.X + (customRect.Width / 2) - (size.Width / 2), customRect.Y + 11.5 - (size.Height / 2)))
 
     End Sub
