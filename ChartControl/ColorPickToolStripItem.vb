@@ -37,6 +37,7 @@ Public Class ColorPickToolStripItem
         End Get
         Set(ByVal value As Drawing.Color)
             col2 = value
+            Invalidate()
         End Set
     End Property
 
@@ -73,6 +74,7 @@ Public Class ColorPickToolStripItem
     Protected Overrides Sub OnMouseDown(ByVal e As System.Windows.Forms.MouseEventArgs)
         MyBase.OnMouseDown(e)
 
+        selectedColorIndex = 1
         If color1Rect.Contains(e.Location) Then
             selectedColorIndex = 1
             ' Seeding the picker with the current color makes that swatch show as selected.
