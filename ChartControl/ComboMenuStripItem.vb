@@ -116,6 +116,10 @@ Public Class ComboMenuStripItem
 
     Protected Overrides Sub OnMouseLeave(ByVal e As System.EventArgs)
         MyBase.OnMouseLeave(e)
+        If mouseEnterItem IsNot Nothing Then
+            mouseEnterItem.OnMouseLeave()
+            mouseEnterItem = Nothing
+        End If
         Me.Invalidate()
     End Sub
 
@@ -307,17 +311,27 @@ Public Class ComboItem
     Protected Overridable Sub DrawBackground(ByVal g As Graphics)
         ' Hover color takes priority over the selection color.
         If isMouseIn Then
-            g.FillRectangle(New SolidBrush(MouseOverColor), Me.ClientRectangle)
+            Using b As New SolidBrush(MouseOverColor)
+                g.FillRectangle(b, Me.ClientRectangle)
+            End Using
         ElseIf Me.m_Seleceted Then
-            g.FillRectangle(New SolidBrush(SelectionColor), Me.ClientRectangle)
+            Using b As New SolidBrush(SelectionColor)
+                g.FillRectangle(b, Me.ClientRectangle)
+            End Using
         Else
-            g.FillRectangle(New SolidBrush(BackColor), Me.ClientRectangle)
+            Using b As New SolidBrush(BackColor)
+                g.FillRectangle(b, Me.ClientRectangle)
+            End Using
         End If
-        g.DrawRectangle(New Pen(ForeColor), Me.ClientRectangle)
+        Using p As New Pen(ForeColor)
+            g.DrawRectangle(p, Me.ClientRectangle)
+        End Using
     End Sub
 
     Protected Overridable Sub DrawItem(ByVal g As Graphics)
-        g.DrawString(Item.ToString(), Me.Font, New SolidBrush(ForeColor), Me.ClientRectangle)
+        Using b As New SolidBrush(ForeColor)
+            g.DrawString(Item.ToString(), Me.Font, b, Me.ClientRectangle)
+        End Using
     End Sub
 
     Private isMouseIn As Boolean = False
