@@ -319,7 +319,9 @@ Public Class CustomToolStripItem
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         ' Fill the whole item with BackColor before the base paint, so the hover and selection
         ' colours cover it.
-        e.Graphics.FillRectangle(New SolidBrush(Me.BackColor), New Rectangle(0, 0, Me.Width, Me.Height))
+        Using backBrush As New SolidBrush(Me.BackColor)
+            e.Graphics.FillRectangle(backBrush, New Rectangle(0, 0, Me.Width, Me.Height))
+        End Using
         MyBase.OnPaint(e)
     End Sub
 
@@ -389,7 +391,7 @@ Public Class TrackBarToolStripItem
             ' within 15 px vertically.
             down_location = e.Location
         Else
-            For i = 0 To locations.Length - 1
+            For i = 0 To If(locations Is Nothing, -1, locations.Length - 1)
                 If Math.Abs(e.Y - locations(i)) >= 0 AndAlso Math.Abs(e.Y - locations(i)) <= 15 Then
                     curvalue = i + 1
                     RaiseEvent ValueChanged(Me, New EventArgs)
