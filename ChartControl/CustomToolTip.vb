@@ -124,10 +124,11 @@ Public Class CustomToolTip
                 Next
             Next
             m_RowWidth = 40
-            Dim g As Graphics = Me.CreateGraphics
-            For i As Integer = 0 To lbls.Count - 1
-                m_RowWidth = Math.Max(m_RowWidth, g.MeasureString(lbls(i) + vals(i), m_Font).Width)
-            Next
+            Using g As Graphics = Me.CreateGraphics
+                For i As Integer = 0 To lbls.Count - 1
+                    m_RowWidth = Math.Max(m_RowWidth, g.MeasureString(lbls(i) + vals(i), m_Font).Width)
+                Next
+            End Using
             ' The width is at least 40 plus 30, and the height is rows × 20 + 5.
             m_RowWidth += 30
             Me.Size = New Size(m_RowWidth, lbls.Count * m_RowHeight + 5)
@@ -161,15 +162,17 @@ Public Class CustomToolTip
             LBLWidth += 5
 
             Dim sf As StringFormat
-            If isRightToLeft Then
-                sf = New StringFormat(StringFormatFlags.DirectionRightToLeft)
-                sf.LineAlignment = StringAlignment.Far
-                g.DrawLine(New Pen(Brushes.LightBlue), m_RowWidth - LBLWidth, 0, m_RowWidth - LBLWidth, Me.ClientRectangle.Height)
-            Else
-                sf = New StringFormat()
-                sf.LineAlignment = StringAlignment.Center
-                g.DrawLine(New Pen(Brushes.LightBlue), LBLWidth, 0, LBLWidth, Me.ClientRectangle.Height)
-            End If
+            Using linePen As New Pen(Brushes.LightBlue)
+                If isRightToLeft Then
+                    sf = New StringFormat(StringFormatFlags.DirectionRightToLeft)
+                    sf.LineAlignment = StringAlignment.Center
+                    g.DrawLine(linePen, m_RowWidth - LBLWidth, 0, m_RowWidth - LBLWidth, Me.ClientRectangle.Height)
+                Else
+                    sf = New StringFormat()
+                    sf.LineAlignment = StringAlignment.Center
+                    g.DrawLine(linePen, LBLWidth, 0, LBLWidth, Me.ClientRectangle.Height)
+                End If
+            End Using
             Dim xOffset As Single = 4
             Dim yOffset As Single = 2
             For i As Integer = 0 To lbls.Count - 1
@@ -177,6 +180,7 @@ Public Class CustomToolTip
                 g.DrawString(vals(i), m_Font, m_Brush, FlipRightToLeft(New RectangleF(New PointF(xOffset + LBLWidth, yOffset + m_RowHeight * i), New SizeF(m_RowWidth, m_RowHeight))), sf)
 
             Next
+            sf.Dispose()
         Catch e As Exception
 
         End Try
