@@ -191,6 +191,7 @@ Public Class DrawingsQuickAccessToolBar
                 End If
             Next
         Catch ex As Exception
+            ErrorLog(ex)
         End Try
     End Sub
  
