@@ -221,7 +221,7 @@ Partial Public Class frm_Properties_Chart
                     ComboBox_Chart_PriceStyle_Type.SelectedIndex = 0
                 Case StockRenderType.CandleStick
                     ComboBox_Chart_PriceStyle_Type.SelectedIndex = 1
-                    ComboBoxColorPicker_Chart_PriceStyle_Upoutline.Enabled = False
+                    ComboBoxColorPicker_Chart_PriceStyle_Upoutline.Enabled = True
                     ComboBoxColorPicker_Chart_PriceStyle_Downoutline.Enabled = True
                     ComboBoxColorPicker_Chart_PriceStyle_Downoutline.Color = m_ChartProperties.Chart_PriceStyle_Downoutline
                 Case StockRenderType.CloseLine
