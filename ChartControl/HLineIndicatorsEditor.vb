@@ -180,6 +180,7 @@ Public Class HLineIndicatorsEditor
     End Sub
     Private Sub RemoveLineRequisted(ByVal sender As Object, ByVal e As System.EventArgs)
         Me.pnlContainerPanel.Controls.Remove(sender)
+        CType(sender, Control).Dispose()
         Me.UpdateControlsLocations()
     End Sub
     Private Function util_ArraySortComparer(ByVal value1 As cls_IndicatorsHorizantelLines, ByVal value2 As cls_IndicatorsHorizantelLines) As Integer
