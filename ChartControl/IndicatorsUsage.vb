@@ -69,6 +69,7 @@ Public Class IndicatorsUsage
     ''' </summary>
     Private Shared add_to_tmp As Boolean = True
     Private Shared missed_count As Integer = 0
+    Private Shared dropped As New Dictionary(Of String, Double)
     Public Shared Sub Add(ByVal name As String, Optional ByVal defualt_value As Double = 0)
         If Not tmp.ContainsKey(name) Then
             tmp.Add(name, defualt_value)
@@ -76,6 +77,8 @@ Public Class IndicatorsUsage
         If Not usage.ContainsKey(name) Then
             If add_to_tmp Then
                 missed_count += 1
+            ElseIf dropped.ContainsKey(name) Then
+                usage.Add(name, dropped(name))
             Else
                 usage.Add(name, defualt_value)
             End If
@@ -92,6 +95,9 @@ Public Class IndicatorsUsage
                 Else
                     tmp2.Add(key, tmp.Item(key))
                 End If
+            Next
+            For Each key As String In usage.Keys
+                If Not tmp2.ContainsKey(key) Then dropped(key) = usage.Item(key)
             Next
             usage.Clear()
             For Each key As String In tmp2.Keys
@@ -110,7 +116,7 @@ Public Class IndicatorsUsage
     Public Shared Sub AddClick(ByVal name As String, Optional ByVal defaultValue As Double = 0.0)
         ' A full click scores 0.6 and a small click 0.3; names not in usage are not scored.
         If usage.ContainsKey(name) Then usage(name) += 0.6
-        If OnClickAdded IsNot Nothing Then
+        If OnClickAdded IsNot Nothing AndAlso usage.ContainsKey(name) Then
             OnClickAdded(name, usage(name))
         End If
     End Sub
