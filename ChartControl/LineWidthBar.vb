@@ -3,7 +3,7 @@
 ''' </summary>
 Public Class LineWidthBar
     Private xs() As Integer = New Integer() {0, 27, 60, 89}
-    Private ls As Integer
+    Private ls As Integer = 1
     ''' <summary>
     ''' Setting this clamps and moves the handle but never raises LineSizeChanged.
     ''' </summary>
