@@ -411,6 +411,7 @@ Public Class MultiSplitDrawingPropertiesEditoR
                 ' The control is removed here because FillSplitsPanel's reuse path never drops
                 ' stale controls.
                 pnlSplits.Controls.Remove(sender)
+                DirectCast(sender, Control).Dispose()
             Catch ex As Exception
                 cls_Globals.ErrorLog(ex)
             End Try
@@ -476,6 +477,7 @@ Public Class MultiSplitDrawingPropertiesEditoR
         Dim ar = CType(floatProp.GetValue(myDrawing, Nothing), Single())
         ' The percentage is stored as a fraction rounded to 4 decimals, so 61.8 becomes 0.618.
         ar(sender.TabIndex) = Math.Round(sender.SplitValue / 100, 4)
+        sender.OriginalSplitValue = ar(sender.TabIndex)
         ChartWinControl6.NeedRedraw()
     End Sub
 
@@ -497,9 +499,14 @@ Public Class MultiSplitDrawingPropertiesEditoR
 
         If Not Me.pnlBottomHeader Is Nothing AndAlso Not Me.pnlTopHeader Is Nothing Then
 
-            Dim griBrush As New LinearGradientBrush(New Point(0, 0), New Point(pnlTopHeader.Width, pnlTopHeader.Height), griColor1, griColor2)
-            Me.pnlTopHeader.CreateGraphics.FillRectangle(griBrush, New Rectangle(0, 0, Me.pnlTopHeader.Width, Me.pnlTopHeader.Height))
-            Me.pnlBottomHeader.CreateGraphics.FillRectangle(griBrush, New Rectangle(0, 0, Me.pnlTopHeader.Width, Me.pnlTopHeader.Height))
+            Using griBrush As New LinearGradientBrush(New Point(0, 0), New Point(pnlTopHeader.Width, pnlTopHeader.Height), griColor1, griColor2)
+                Using gTop As Graphics = Me.pnlTopHeader.CreateGraphics
+                    gTop.FillRectangle(griBrush, New Rectangle(0, 0, Me.pnlTopHeader.Width, Me.pnlTopHeader.Height))
+                End Using
+                Using gBottom As Graphics = Me.pnlBottomHeader.CreateGraphics
+                    gBottom.FillRectangle(griBrush, New Rectangle(0, 0, Me.pnlTopHeader.Width, Me.pnlTopHeader.Height))
+                End Using
+            End Using
         End If
 
     End Sub
@@ -508,8 +515,9 @@ Public Class MultiSplitDrawingPropertiesEditoR
     Private Sub DoMePainted(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
 
         ' The gradient covers only the clip rectangle, not the whole header panel.
-        Dim griBrush As New LinearGradientBrush(New Point(0, 0), New Point(e.ClipRectangle.Width, e.ClipRectangle.Height), griColor1, griColor2)
-        e.Graphics.FillRectangle(griBrush, New Rectangle(0, 0, e.ClipRectangle.Width, e.ClipRectangle.Height))
+        Using griBrush As New LinearGradientBrush(New Point(0, 0), New Point(e.ClipRectangle.Width, e.ClipRectangle.Height), griColor1, griColor2)
+            e.Graphics.FillRectangle(griBrush, New Rectangle(0, 0, e.ClipRectangle.Width, e.ClipRectangle.Height))
+        End Using
 
     End Sub
 
