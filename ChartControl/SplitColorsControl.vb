@@ -344,6 +344,7 @@ Public Class SplitColorsControl
     Private Sub ColorPanel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColorPanel.Click
         If GetColorDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ColorPanel.BackColor = GetColorDialog.Color
+            LineColor = GetColorDialog.Color
             RaiseEvent ColorChanged(Me, New EventArgs)
         End If
     End Sub
@@ -386,15 +387,21 @@ Public Class SplitColorsControl
             RaiseEvent LineSizeChanged(Me, New EventArgs)
         End If
     End Sub
+    Private Function LineStyleHandleX(ByVal index As Integer) As Integer
+        Dim stops() As Integer = New Integer() {1, 30, LineStylePanel.Width - LineStyleHandlePanel.Width - 1}
+        Return stops(index)
+    End Function
     Private Sub LineStyleHandlePanel_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LineStyleHandlePanel.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
             If e.X > LineSizeHandlePanel.Width + 10 And lis < 3 Then
                 lis += 1
                 RefreshLineStylePanel()
+                LineStyleHandlePanel.Location = New Point(LineStyleHandleX(lis - 1), LineStyleHandlePanel.Location.Y)
                 RaiseEvent LineStyleChanged(Me, New EventArgs)
             ElseIf e.X < -10 And lis > 1 Then
                 lis -= 1
                 RefreshLineStylePanel()
+                LineStyleHandlePanel.Location = New Point(LineStyleHandleX(lis - 1), LineStyleHandlePanel.Location.Y)
                 RaiseEvent LineStyleChanged(Me, New EventArgs)
             End If
         End If
