@@ -161,12 +161,16 @@ Public NotInheritable Class TechnicalDrawingDefaultsManager
 
             Dim arr As XmlArray = def
             Dim result_array As New XmlArray
+            Dim elem_type As Type = type.GetElementType
 
             For Each subObj As Object In arr
-                result_array.Add(CreateObject(type, subObj))
+                result_array.Add(CreateObject(elem_type, subObj))
             Next
 
-            result_array.ToArray()
+            Dim objs As Object() = result_array.ToArray()
+            Dim t_result_array As Array = Array.CreateInstance(elem_type, objs.Length)
+            Array.Copy(objs, t_result_array, objs.Length)
+            Return t_result_array
 
         Else
             Return def
@@ -432,6 +436,8 @@ Public NotInheritable Class TechnicalDrawingDefaultsManager
 
             Catch ex As Exception
 
+            Finally
+                If fs IsNot Nothing Then fs.Close()
             End Try
 
         End SyncLock
