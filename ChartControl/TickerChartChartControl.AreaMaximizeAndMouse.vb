@@ -223,7 +223,8 @@ Partial Public Class TickerChartChartControl
             Dim totalheights As Integer = selectedtotopHeight + selectedtoBottomHeight
             ' The growth is taken from the areas above and below in proportion to their space.
             ' Example: 200 px above, 100 px below and 180 px needed takes 120 px from the top side
-            ' and 60 px from the bottom side.
+            ' and 60 px from the bottom side. Each area gives in proportion to its own height,
+            ' so none is shrunk past zero.
             Dim totopHeightinc As Integer = (selectedtotopHeight / totalheights) * selectedAreaHeightDiff
             Dim tobottomHeightinc As Integer = (selectedtoBottomHeight / totalheights) * selectedAreaHeightDiff
             Dim anc() As Integer
@@ -246,7 +247,7 @@ Partial Public Class TickerChartChartControl
                 If topareaInc = 0 Then
                     anc(I) = 0
                 Else
-                    anc(I) = (currentHeight - topareaInc) / fraq
+                    anc(I) = currentHeight / selectedtotopHeight * totopHeightinc / fraq
                 End If
             Next
             For I As Integer = m_MinMaxdAreaIndex + 1 To ChartWinControl1.Chart.Areas.Count - 1
@@ -254,7 +255,7 @@ Partial Public Class TickerChartChartControl
                 If bottomareaInc = 0 Then
                     anc(I) = 0
                 Else
-                    anc(I) = (currentHeight - bottomareaInc) / fraq
+                    anc(I) = currentHeight / selectedtoBottomHeight * tobottomHeightinc / fraq
                 End If
             Next
             lastCalcualtedAreaHeights.Clear()
