@@ -59,10 +59,10 @@ Partial Public Class TickerChartChartControl
 
     Private Sub UpdateChartData()
         Try
-            lblCompanySymbol.Text = DataSourceManager.CompanyName(m_CompanySymbol)
             ChartWinControl1.Symbol = m_CompanySymbol
+            lblCompanySymbol.Text = DataSourceManager.CompanyName(m_CompanySymbol)
         Catch ex As Exception
-
+            cls_Globals.ErrorLog(ex)
         End Try
     End Sub
 
@@ -118,7 +118,7 @@ Partial Public Class TickerChartChartControl
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try
-        Return Now
+        Return Now.ToString("HH:mm:00")
     End Function
 
 
@@ -256,6 +256,8 @@ Partial Public Class TickerChartChartControl
             If (Me.ClientSize.Width > 250 AndAlso Me.ClientSize.Height > 250) Then
                 e.Graphics.DrawString(MsgtoBeDisplayed, myFont, MainBrush, ChartWinControl1.Chart.Rect.Width - 185, 12)
             End If
+            MainBrush.Dispose()
+            myFont.Dispose()
 
             ' With fewer than two areas there is nothing to maximize, so any stored maximized
             ' index is cleared.
@@ -419,7 +421,7 @@ Partial Public Class TickerChartChartControl
                     buyAndSellToolTipData.Add(cls_TextTranslation.ArabizingFormText("ToolTip", 14), _
                                               cls_Globals.convertIntegerData(Math.Round(ChartWinControl1.Chart.DataProvider("VOLUME")(chartCursorPosition), 0)))
                 Else
-                    buyAndSellToolTipData.Add(cls_TextTranslation.ArabizingFormText("ToolTip", 9), Date.FromOADate(ChartWinControl1.Chart.DataProvider("DATE")(ChartWinControl1.Chart.CursorPos)).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
+                    buyAndSellToolTipData.Add(cls_TextTranslation.ArabizingFormText("ToolTip", 9), Date.FromOADate(ChartWinControl1.Chart.DataProvider("DATE")(chartCursorPosition)).ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
                     buyAndSellToolTipData.Add(cls_TextTranslation.ArabizingFormText("ToolTip", 10), _
                                               cls_Globals.convertDoubleData(ChartWinControl1.Chart.DataProvider("CLOSE")(chartCursorPosition)))
                     buyAndSellToolTipData.Add(cls_TextTranslation.ArabizingFormText("ToolTip", 11), _
