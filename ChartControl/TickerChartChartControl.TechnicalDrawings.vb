@@ -76,8 +76,10 @@ Partial Public Class TickerChartChartControl
     Public Function TechnicalDrawingsCount() As Integer
         Try
             ' The current chart is saved first, so the count includes drawings not yet stored. On
-            ' an error the function returns 0.
+            ' an error the function returns 0. Hidden drawings are saved too and stay hidden.
+            For Each Obj As BaseObject In hiddenDrawings : Object_Manager.AddObject(Obj) : Next
             UpdateTechnicalDrawings(Me.m_CompanySymbol)
+            For Each Obj As BaseObject In hiddenDrawings : Object_Manager.Objects.Remove(Obj) : Next
             Return Me.m_TechnicalDrawingManager.GetTechnicalDrawingsCount
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
@@ -99,7 +101,9 @@ Partial Public Class TickerChartChartControl
 
     Public Sub ExportTechnicalDrawings()
         Try
+            For Each Obj As BaseObject In hiddenDrawings : Object_Manager.AddObject(Obj) : Next
             Me.UpdateTechnicalDrawings(Me.m_CompanySymbol)
+            For Each Obj As BaseObject In hiddenDrawings : Object_Manager.Objects.Remove(Obj) : Next
             ' With nothing stored, the method returns without showing a dialog.
             If Me.m_TechnicalDrawingManager.GetTechnicalDrawingsCount < 1 Then Return
             Dim ofd As New SaveFileDialog
