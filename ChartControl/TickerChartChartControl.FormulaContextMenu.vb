@@ -73,12 +73,13 @@ Partial Public Class TickerChartChartControl
         Try
             Dim lObj As TickerDrawing.BaseObject
             lObj = Object_Manager.GetObjectAt(contextMenuPosition.X, contextMenuPosition.Y)
-            Dim lForm As New frm_TechnicalDrawingProperties(lObj, Me.ChartWinControl1)
-            lForm.DefaultTab = frm_TechnicalDrawingProperties.TabType.ControlPoints
-            ' Only the whole chart is redrawn, and only when the dialog returns OK.
-            If lForm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                Me.ChartWinControl1.NeedRedraw()
-            End If
+            Using lForm As New frm_TechnicalDrawingProperties(lObj, Me.ChartWinControl1)
+                lForm.DefaultTab = frm_TechnicalDrawingProperties.TabType.ControlPoints
+                ' Only the whole chart is redrawn, and only when the dialog returns OK.
+                If lForm.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                    Me.ChartWinControl1.NeedRedraw()
+                End If
+            End Using
         Catch ex As Exception
             ErrorLog(ex)
         End Try
