@@ -93,10 +93,10 @@ outer:
       ' when removedAreaID is passed.
       selectedIndecatorName = ChartWinControl1.Chart.Areas(areaPos).SelectedData.ParentFormula.FormulaName
       If removedFormulaIndex = -1 Then
-        ' The last formula with a matching name wins. With no match, position 0 is removed.
+        ' The formula that owns the selected data is removed. With no match, position 0 is removed.
         For i = 0 To ChartWinControl1.Chart.Areas(areaPos).Formulas.Count - 1
           Dim CurrentFormula As FormulaBase = ChartWinControl1.Chart.Areas(areaPos).Formulas(i)
-          If CurrentFormula.FormulaName = selectedIndecatorName Then
+          If CurrentFormula Is ChartWinControl1.Chart.Areas(areaPos).SelectedData.ParentFormula Then
             formulaPos = i
           End If
         Next
