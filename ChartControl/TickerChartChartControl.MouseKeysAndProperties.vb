@@ -5,6 +5,8 @@ Imports System.IO
 Partial Public Class TickerChartChartControl
     Inherits System.Windows.Forms.UserControl
 
+    Private m_FormulaDragCursor As Cursor
+
     Private Sub ChartWinControl1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ChartWinControl1.MouseDown
         Try
             Dim hitInfo As FormulaHitInfo = Chart.Chart.GetHitInfo(e.X, e.Y)
@@ -34,8 +36,12 @@ Partial Public Class TickerChartChartControl
                     Exit Sub
                 End If
                 isDragging = True
-                Dim ms As New System.IO.MemoryStream(My.Resources.cur00002)
-                Me.Cursor = New Cursor(ms)
+                If m_FormulaDragCursor Is Nothing Then
+                    Using ms As New System.IO.MemoryStream(My.Resources.cur00002)
+                        m_FormulaDragCursor = New Cursor(ms)
+                    End Using
+                End If
+                Me.Cursor = m_FormulaDragCursor
 
             End If
         Catch ex As Exception
