@@ -57,7 +57,16 @@ Public Class TransparncyTrackBar
         'Sets max and min values.
         maxTransValue = 255
         transValue = 0
-        image = New Bitmap(CType(TransperncyBarPanel.BackgroundImage.Clone, Image))
+        Using clone As Image = CType(TransperncyBarPanel.BackgroundImage.Clone, Image)
+            image = New Bitmap(clone)
+        End Using
+    End Sub
+
+    Private Sub TransparncyTrackBar_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If image IsNot Nothing Then
+            image.Dispose()
+            image = Nothing
+        End If
     End Sub
 
     ''' <summary>
@@ -66,8 +75,9 @@ Public Class TransparncyTrackBar
     ''' <param name="e"></param>
     ''' <remarks></remarks>
     Protected Overrides Sub OnSizeChanged(ByVal e As System.EventArgs)
-        ' The bar follows the control's width. The handle is not repositioned here.
+        ' The bar follows the control's width. The handle is repositioned to match the value.
         TransperncyBarPanel.Width = Width
+        RefreashTransBar()
         MyBase.OnSizeChanged(e)
     End Sub
 
