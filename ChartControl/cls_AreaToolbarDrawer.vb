@@ -55,7 +55,9 @@ Public Class cls_AreaToolbarDrawer
 
         Dim negcol As Color = Negative(area.Back.BackGround.Color)
 
-        g.FillRectangle(New SolidBrush(Color.FromArgb(100, negcol.R, negcol.B, negcol.G)), New Rectangle(Location, New Size(maxwidth, maxHeight)))
+        Using backBrush As New SolidBrush(Color.FromArgb(100, negcol.R, negcol.G, negcol.B))
+            g.FillRectangle(backBrush, New Rectangle(Location, New Size(maxwidth, maxHeight)))
+        End Using
         If isOverSettings Then
             g.DrawImage(SettingOn, New Point(loc.X, loc.Y))
         Else
@@ -127,6 +129,10 @@ Public Class cls_AreaToolbarDrawer
 
         ' The flags are cleared before testing, so at most one button is highlighted after each
         ' move.
+        Dim hadSettings As Boolean = isOverSettings
+        Dim hadClose As Boolean = isOverClose
+        Dim hadMax As Boolean = isOverMax
+        Dim hadMin As Boolean = isOverMin
         SetAllToFalse()
 
         Dim y As Integer = Location.Y
@@ -134,8 +140,8 @@ Public Class cls_AreaToolbarDrawer
 
         Dim btnRect As New Rectangle(x, y, SettingsIdel.Width, SettingsIdel.Height)
         If btnRect.Contains(loc) Then
-            If Not isOverSettings Then
-                isOverSettings = True
+            isOverSettings = True
+            If Not hadSettings Then
                 Return rect
             End If
         Else
@@ -145,8 +151,8 @@ Public Class cls_AreaToolbarDrawer
             If Not IsCloseDisabled Then
                 btnRect = New Rectangle(x, y, CloseIdel.Width, CloseIdel.Height)
                 If btnRect.Contains(loc) Then
-                    If Not isOverClose Then
-                        isOverClose = True
+                    isOverClose = True
+                    If Not hadClose Then
                         Return rect
                     End If
                 End If
@@ -158,22 +164,25 @@ Public Class cls_AreaToolbarDrawer
             If IsMaximized Then
                 btnRect = New Rectangle(x, y, MinimizeIdle.Width, MinimizeIdle.Height)
                 If btnRect.Contains(loc) Then
-                    If Not isOverMin Then
-                        isOverMin = True
+                    isOverMin = True
+                    If Not hadMin Then
                         Return rect
                     End If
                 End If
             Else
                 btnRect = New Rectangle(x, y, MaximizeIdel.Width, MaximizeIdel.Height)
                 If btnRect.Contains(loc) Then
-                    If Not isOverMax Then
-                        isOverMax = True
+                    isOverMax = True
+                    If Not hadMax Then
                         Return rect
                     End If
                 End If
             End If
         End If
 
+        If hadSettings <> isOverSettings OrElse hadClose <> isOverClose OrElse hadMax <> isOverMax OrElse hadMin <> isOverMin Then
+            Return rect
+        End If
         Return Rectangle.Empty
     End Function
 
