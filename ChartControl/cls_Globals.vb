@@ -99,7 +99,7 @@ Public Class cls_Globals
                 ' "1234567.891234" gives "1,234,567.89123" in a culture using comma and dot. CDbl
                 ' parsing and the separators both follow the current culture.
                 Dim sn = CDbl(value).ToString("##,###,###,###,###,###,##0.#####")
-                If sn.Contains(".") Then
+                If sn.Contains(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator) Then
                     sn = sn.TrimEnd("0")
                 End If
                 Return sn
