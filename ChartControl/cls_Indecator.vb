@@ -94,7 +94,9 @@ Public Class cls_Indecator
             Return dtIndicator
         End Get
         Set(ByVal Value As DataTable)
+            dsIndicators.Tables.Remove(dtIndicator)
             dtIndicator = Value
+            dsIndicators.Tables.Add(dtIndicator)
         End Set
     End Property
     ''' <summary>
@@ -110,7 +112,7 @@ Public Class cls_Indecator
             Dim dr() As DataRow
             ' The marker is matched on the double's text form, so the branch runs only when
             ' ToString yields exactly "-999999".
-            If hLineValue.ToString = "-999999" Then
+            If hLineValue.ToString(System.Globalization.CultureInfo.InvariantCulture) = "-999999" Then
                 Dim i As Integer = 0
                 ' Rows flagged IsDeleted at the requested index push the line to a later index,
                 ' and the recursive call checks again there. For example, if a deleted row sits at
@@ -127,7 +129,7 @@ Public Class cls_Indecator
                 ' the final lookup, no row exists at the chosen index, so indicator lines always
                 ' get a new row.
                 dr = dtIndicator.Select("AreaID=" & areaID & " AND FormulaID = " & formulaID & "  AND SeriesIndex = " & seriesIndex)
-                If dr.Length > 0 AndAlso hLineValue.ToString = "-999999" Then
+                If dr.Length > 0 AndAlso hLineValue.ToString(System.Globalization.CultureInfo.InvariantCulture) = "-999999" Then
                     seriesIndex += 1
                     SetIndicatorProperties(areaID, formulaID, seriesIndex, isLineSameColor, lineUpColor, lineDownColor, lineWidth, lineDashStyle, lineRenderType, lineDot, hLineValue, hLineFill, hLineRgn, hLineColor, hLineWidth, hLineDashStyle)
                     Exit Sub
