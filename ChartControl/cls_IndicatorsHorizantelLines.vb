@@ -106,11 +106,11 @@ Public Class cls_IndicatorsHorizantelLines
     End Function
 
     ''' <summary>
-    ''' The members of obj are looked up late-bound at run time, so an object lacking Color, Region,
-    ''' Value or Filled raises an error. Equality needs all four values to match.
+    ''' The members of obj are looked up late-bound at run time; Nothing or an object of another
+    ''' type returns False. Equality needs all four values to match.
     ''' </summary>
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
-        If obj Is Nothing Then Return False
+        If obj Is Nothing OrElse Not (TypeOf obj Is cls_IndicatorsHorizantelLines) Then Return False
         Dim colorAndRegionMatch As Integer
 
         If obj.Color.Equals(Me.Color) AndAlso Me.Region.Equals(obj.Region) Then
