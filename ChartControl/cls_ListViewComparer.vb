@@ -48,9 +48,24 @@ Public Class cls_ListViewComparer
                 End If
             Else
                 ' Compare the two items as numbers.
+                Dim numeric_x As Boolean = IsNumeric(string_x)
+                Dim numeric_y As Boolean = IsNumeric(string_y)
+                If Not (numeric_x AndAlso numeric_y) Then
+                    ' Empty or non-numeric cells sort before numbers, and among themselves as text.
+                    Dim result As Integer
+                    If numeric_x <> numeric_y Then
+                        result = If(numeric_x, 1, -1)
+                    Else
+                        result = Math.Sign(String.Compare(string_x, string_y))
+                    End If
+                    If m_SortOrder = SortOrder.Ascending Then
+                        Return result
+                    Else
+                        Return -result
+                    End If
+                End If
                 If m_SortOrder = SortOrder.Ascending Then
-                    ' CDbl on empty or non-numeric text throws, and the catch returns 0, so such
-                    ' rows compare equal to everything. Parsing follows the current culture.
+                    ' Parsing follows the current culture.
                     If CDbl(string_x) > CDbl(string_y) Then
                         Return 1
                     ElseIf CDbl(string_x) = CDbl(string_y) Then
