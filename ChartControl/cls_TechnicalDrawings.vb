@@ -230,7 +230,7 @@ Public Class cls_TechnicalDrawings
 
     Private Function RandomFileName() As String
         Try
-            Dim rnd As New Random()
+            Dim rnd As New Random(Guid.NewGuid().GetHashCode())
             ' Random.Next gives a non-negative Int32, which yields a name such as
             ' "Drawings_184203.tcd".
             Return "Drawings_" & rnd.Next & ".tcd"
