@@ -120,6 +120,9 @@ Public Class cls_Template
             Dim newLineDownColor As String = ""
 
             For Each lIndicatorRow As DataRow In dsTemplates.Tables("Indicator").Rows
+                newDefaultIndicator = True
+                newLineUpColor = ""
+                newLineDownColor = ""
                 ' A null or "-1" LineColor means the row carries separate up and down colours.
                 ' OrElse matters here: the string comparison would fail on DBNull. "-1" is also
                 ' the ARGB text of opaque white, so a single white colour reads as this marker.
