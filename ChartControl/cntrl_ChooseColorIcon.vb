@@ -118,7 +118,7 @@ Public Class cntrl_ChooseColorIcon
             ' While hovered with no MouseOverImage, only the bar and border are drawn.
             If MouseOverImage IsNot Nothing Then
                 Dim imgloc As New Point(CInt(Width / 2 - MouseOverImage.Width / 2), CInt((Height - bh) / 2 - MouseOverImage.Height / 2))
-                e.Graphics.DrawImage(MouseOverImage, New Rectangle(imgloc, New Size(Image.Width, CInt(Height - bh - 4))))
+                e.Graphics.DrawImage(MouseOverImage, New Rectangle(imgloc, New Size(MouseOverImage.Width, CInt(Height - bh - 4))))
             End If
         Else
             If Image IsNot Nothing Then
@@ -129,7 +129,9 @@ Public Class cntrl_ChooseColorIcon
 
         ' The bar is drawn after the image, so it covers any image overhang, and the border is
         ' drawn last.
-        e.Graphics.FillRectangle(New SolidBrush(Color), New Rectangle(0, CInt(Height - bh), Width, Height))
+        Using barBrush As New SolidBrush(Color)
+            e.Graphics.FillRectangle(barBrush, New Rectangle(0, CInt(Height - bh), Width, Height))
+        End Using
         e.Graphics.DrawRectangle(Pens.Gray, New Rectangle(0, 0, Width - 1, Height - 1))
     End Sub
 
