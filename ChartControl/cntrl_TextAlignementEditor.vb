@@ -74,7 +74,18 @@ Public Class cntrl_TextAlignementEditor
     Public Sub SetHorizentalComboText(ByVal txt1 As String, ByVal txt2 As String, ByVal txt3 As String)
         cmboHorizantalAlignement.Items.Clear()
         cmboHorizantalAlignement.Items.AddRange(New Object() {txt1, txt2, txt3})
-
+        If hPropertyHolder Is Nothing = False Then
+            isbootting = True
+            Select Case CType(hPropertyHolder.GetValue(propertyOwner, Nothing), StringAlignment)
+                Case StringAlignment.Center
+                    cmboHorizantalAlignement.SelectedIndex = 0
+                Case StringAlignment.Far
+                    cmboHorizantalAlignement.SelectedIndex = 1
+                Case StringAlignment.Near
+                    cmboHorizantalAlignement.SelectedIndex = 2
+            End Select
+            isbootting = False
+        End If
     End Sub
 
     Protected Overrides Sub OnSizeChanged(ByVal e As System.EventArgs)
