@@ -65,6 +65,7 @@ Public Class cntrl_TextboxItem
             Return m_strDefaultext
         End Get
         Set(ByVal Value As String)
+            If TextBoxText = m_strDefaultext Then TextBoxText = ""
             m_strDefaultext = Value
             Invalidate()
             ' Runs the leave logic so an empty box shows the new hint at once; this also raises
