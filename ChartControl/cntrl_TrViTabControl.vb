@@ -173,7 +173,9 @@ Public Class cntrl_TrViTabControl
             ' Drops the bold style so the active label is measured at regular weight like the
             ' others.
             If Not active_header Is Nothing Then
-                active_header.Font = New Font(active_header.Font.Name, active_header.Font.Size)
+                Dim measureFont As Font = active_header.Font
+                active_header.Font = New Font(measureFont.Name, measureFont.Size)
+                measureFont.Dispose()
             End If
             For Each lbl As Label In headers
                 lbl.Location = New Point(XL, 10)
@@ -205,7 +207,9 @@ Public Class cntrl_TrViTabControl
                     lbl.RightToLeft = Windows.Forms.RightToLeft.Yes
                 Next
             End If
-            SetActive(active_header)
+            Dim current As Label = active_header
+            active_header = Nothing
+            SetActive(current)
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try
@@ -218,7 +222,7 @@ Public Class cntrl_TrViTabControl
         Try
             Dim res As New Label
             res.Text = txt.Trim
-            res.Font = New Font("Tohama", 8)
+            res.Font = New Font("Tahoma", 8)
             res.Cursor = Cursors.Hand
             res.AutoSize = True
             AddHandler res.MouseDown, AddressOf TitleMouseDown
@@ -239,12 +243,16 @@ Public Class cntrl_TrViTabControl
         Try
             If active_header Is lbl Then Exit Sub
             If Not active_header Is Nothing Then
-                active_header.Font = New Font(active_header.Font.Name, active_header.Font.Size)
+                Dim oldFont As Font = active_header.Font
+                active_header.Font = New Font(oldFont.Name, oldFont.Size)
+                oldFont.Dispose()
                 Dim tmp_tab As Object = active_header.Tag
                 tmp_tab.Visible = False
             End If
             active_header = lbl
-            active_header.Font = New Font(active_header.Font.Name, active_header.Font.Size, FontStyle.Bold)
+            Dim regularFont As Font = active_header.Font
+            active_header.Font = New Font(regularFont.Name, regularFont.Size, FontStyle.Bold)
+            regularFont.Dispose()
             Dim shownTab As Object = active_header.Tag
             shownTab.Visible = True
             Refresh()
@@ -263,11 +271,17 @@ Public Class cntrl_TrViTabControl
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         Try
             e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(240, 240, 240)), New Rectangle(0, 0, Me.Width, titleAreaHeight))
+            Using bgBrush As New SolidBrush(Color.FromArgb(240, 240, 240))
+                e.Graphics.FillRectangle(bgBrush, New Rectangle(0, 0, Me.Width, titleAreaHeight))
+            End Using
             MyBase.OnPaint(e)
-            e.Graphics.DrawLine(New Pen(Color.FromArgb(200, 200, 200)), New Point(0, titleAreaHeight), New Point(Me.Width, titleAreaHeight))
+            Using linePen As New Pen(Color.FromArgb(200, 200, 200))
+                e.Graphics.DrawLine(linePen, New Point(0, titleAreaHeight), New Point(Me.Width, titleAreaHeight))
+            End Using
             If Not active_header Is Nothing Then
-                e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(92, 184, 136)), New Rectangle(active_header.Location.X, titleAreaHeight - 3, active_header.Width, 3))
+                Using markerBrush As New SolidBrush(Color.FromArgb(92, 184, 136))
+                    e.Graphics.FillRectangle(markerBrush, New Rectangle(active_header.Location.X, titleAreaHeight - 3, active_header.Width, 3))
+                End Using
             End If
 
         Catch ex As Exception
@@ -335,6 +349,7 @@ Public Class cntrl_TrViTabControl
     Private closeImage As Image
     Private close_image_focused As Boolean = False
     Private Sub TitlePainted(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles titlePanel.Paint
+        If closeImage Is Nothing Then Exit Sub
         e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
         If Mirrored Then
             e.Graphics.DrawImage(closeImage, New Point(8, 2))
