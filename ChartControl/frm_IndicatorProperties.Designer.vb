@@ -20,6 +20,7 @@ Partial Class frm_IndicatorProperties
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frm_IndicatorProperties))
         Dim ExchangeIntraday1 As RalreVel.ExchangeIntraday = New RalreVel.ExchangeIntraday
         Me.btnCancel = New System.Windows.Forms.Button
@@ -33,9 +34,9 @@ Partial Class frm_IndicatorProperties
         Me.Label4 = New System.Windows.Forms.Label
         Me.chkFillRgn = New System.Windows.Forms.CheckBox
         Me.cmboRenderType = New ChartControl.cntrl_ComboIcon
-        Me.ImageList_Render = New System.Windows.Forms.ImageList
+        Me.ImageList_Render = New System.Windows.Forms.ImageList(Me.components)
         Me.cmboLineDashStyle = New ChartControl.cntrl_ComboIcon
-        Me.ImageList_style = New System.Windows.Forms.ImageList
+        Me.ImageList_style = New System.Windows.Forms.ImageList(Me.components)
         Me.Label3 = New System.Windows.Forms.Label
         Me.gbColor = New System.Windows.Forms.GroupBox
         Me.cmboColorFormulaDownColor = New ChartControl.cntrl_ChooseColor
@@ -46,7 +47,7 @@ Partial Class frm_IndicatorProperties
         Me.TabPage3 = New System.Windows.Forms.TabPage
         Me.editorHLines = New ChartControl.HLineIndicatorsEditor
         Me.ChartWinControlTemp = New RalreVel.TickerForm.ChartWinControl
-        Me.ImageList_weight = New System.Windows.Forms.ImageList
+        Me.ImageList_weight = New System.Windows.Forms.ImageList(Me.components)
         Me.TabControl1.SuspendLayout()
         Me.TabPage2.SuspendLayout()
         Me.Cntl_GroupBoxEx1.SuspendLayout()
