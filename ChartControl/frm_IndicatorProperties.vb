@@ -5,6 +5,7 @@ Public Class frm_IndicatorProperties
 
     '---- VARIABLES ----
     Private Declare Function CreateRoundRectRgn Lib "Gdi32.dll" (ByVal nLeftRect As Integer, ByVal nTopRect As Integer, ByVal nRightRect As Integer, ByVal nBottomRect As Integer, ByVal nWidthEllipse As Integer, ByVal nHeightEllipse As Integer) As IntPtr
+    Private Declare Function DeleteObject Lib "Gdi32.dll" (ByVal hObject As IntPtr) As Boolean
 
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
         Get
@@ -204,7 +205,9 @@ Public Class frm_IndicatorProperties
             tv.MoveForm = Me
             ' The rounded region uses a 20 by 20 corner ellipse and the size at load time. A later
             ' resize does not update it.
-            Me.Region = Region.FromHrgn(CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 20, 20))
+            Dim hRgn As IntPtr = CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 20, 20)
+            Me.Region = Region.FromHrgn(hRgn)
+            DeleteObject(hRgn)
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try
@@ -822,11 +825,10 @@ Public Class frm_IndicatorProperties
             paramValue = DirectCast(sender, Control).Text
             paramValue = Trim(paramValue)
 
-            Dim numParamValue As Integer = 0
+            Dim numParamValue As Double = 0
             Try
-                ' Double.Parse feeds an Integer, so VB rounds half to even: "2.5" gives 2 and
-                ' "3.5" gives 4. A value too large for Integer, such as "1e20", throws here too,
-                ' so it gets the same message and falls back to the default.
+                ' Text that is not a number throws here, so it gets the message and falls back
+                ' to the default.
                 numParamValue = Double.Parse(paramValue)
             Catch m As Exception
 
@@ -1205,6 +1207,8 @@ Public Class frm_IndicatorProperties
         MyBase.OnPaint(e)
         Dim lineLocY As Integer = TabControl1.Location.Y + TabControl1.Height
         ' Draws a separator just under the tabs, at y = 2 + 288 = 290, across the full width.
-        e.Graphics.DrawLine(New Pen(Color.FromArgb(200, 200, 200), 1), New Point(0, lineLocY), New Point(Me.Width, lineLocY))
+        Using linePen As New Pen(Color.FromArgb(200, 200, 200), 1)
+            e.Graphics.DrawLine(linePen, New Point(0, lineLocY), New Point(Me.Width, lineLocY))
+        End Using
     End Sub
 End Class
