@@ -518,6 +518,18 @@ Public Class frm_QuickDrawingsPropertiesEditor
     End Sub
 #End Region
 
+    Private Sub frm_QuickDrawingsPropertiesEditor_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        Try
+            If cls_Globals.MainFormReference IsNot Nothing Then
+                RemoveHandler cls_Globals.MainFormReference.LostFocus, AddressOf MainFormLostFoucs
+                RemoveHandler cls_Globals.MainFormReference.Deactivate, AddressOf MainFormLostFoucs
+                RemoveHandler cls_Globals.MainFormReference.HandleDestroyed, AddressOf MainFormLostFoucs
+            End If
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
     Private Sub MainFormLostFoucs(ByVal sender As Object, ByVal e As System.EventArgs)
         If Not m_isShown Then Exit Sub
         Me.Close()
