@@ -177,7 +177,7 @@ Partial Public Class frm_TechnicalDrawingProperties
 
     Private Sub btnTextFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTextFont.Click
         Try
-            Dim selectFont As New FontDialog()
+            Using selectFont As New FontDialog()
             If Me.localSelectedObject.GetType.ToString = "RalreVel.TickerDrawing.LabelObject" Then
                 ' The dialog opens on the drawing's current font. Cancel leaves the drawing
                 ' unchanged.
@@ -196,6 +196,7 @@ Partial Public Class frm_TechnicalDrawingProperties
                 End If
                 Me.ChartWinControl6.NeedRedraw()
             End If
+            End Using
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try
@@ -213,7 +214,7 @@ Partial Public Class frm_TechnicalDrawingProperties
 
     Private Sub btnImageFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImageFile.Click
         Try
-            Dim selectImage As New OpenFileDialog()
+            Using selectImage As New OpenFileDialog()
             selectImage.Filter = "PNG (*.png)|*.png|Bitmap (*.bmp)|*.bmp|Jpeg (*.jpg)|*.jpg|GIF (*.gif)|*.gif|WMF (*.wmf)|*.wmf|TIFF (*.tif)|*.tif"
             ' FilterIndex is 1-based, so PNG is the default filter.
             selectImage.FilterIndex = 1
@@ -230,6 +231,7 @@ Partial Public Class frm_TechnicalDrawingProperties
                 Me.localSelectedObject.ImageType = RalreVel.TickerDrawing.ImageType.InScale
                 ChartWinControl6.NeedRedraw()
             End If
+            End Using
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
         End Try
