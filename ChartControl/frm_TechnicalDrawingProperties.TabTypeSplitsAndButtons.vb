@@ -301,8 +301,9 @@ Partial Public Class frm_TechnicalDrawingProperties
 	Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
 		MyBase.OnPaint(e)
 		Dim g As Graphics = e.Graphics
-		Dim p As New Pen(Color.FromArgb(200, 200, 200), 1)
-		g.DrawLine(p, New Point(0, Me.Panel1.Location.Y + Me.Panel1.Height + 1), New Point(Me.Width, Me.Panel1.Location.Y + Me.Panel1.Height + 1))
+		Using p As New Pen(Color.FromArgb(200, 200, 200), 1)
+			g.DrawLine(p, New Point(0, Me.Panel1.Location.Y + Me.Panel1.Height + 1), New Point(Me.Width, Me.Panel1.Location.Y + Me.Panel1.Height + 1))
+		End Using
 	End Sub
 
 #End Region
