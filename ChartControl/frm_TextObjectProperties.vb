@@ -41,19 +41,19 @@ Public Class frm_TextObjectProperties
         ColorDialog1.CustomColors = _
             New Integer() _
             {
-                Color.FromArgb(0, 245, 40, 40).ToArgb, _
-                Color.FromArgb(0, 149, 204, 40).ToArgb, _
-                Color.FromArgb(0, 40, 204, 40).ToArgb, _
-                Color.FromArgb(0, 40, 204, 149).ToArgb, _
-                Color.FromArgb(0, 40, 40, 204).ToArgb, _
-                Color.FromArgb(0, 204, 40, 40).ToArgb, _
-                Color.FromArgb(0, 149, 40, 204).ToArgb, _
-                Color.FromArgb(0, 204, 40, 149).ToArgb, _
-                Color.FromArgb(0, 64, 131, 142).ToArgb, _
-                Color.FromArgb(0, 125, 27, 139).ToArgb, _
-                Color.FromArgb(0, 40, 149, 204).ToArgb, _
-                Color.FromArgb(0, 204, 149, 40).ToArgb, _
-                Color.FromArgb(0, 142, 131, 64).ToArgb _
+                ColorTranslator.ToWin32(Color.FromArgb(0, 245, 40, 40)), _
+                ColorTranslator.ToWin32(Color.FromArgb(0, 149, 204, 40)), _
+                ColorTranslator.ToWin32(Color.FromArgb(0, 40, 204, 40)), _
+                ColorTranslator.ToWin32(Color.FromArgb(0, 40, 204, 149)), _
+                ColorTranslator.ToWin32(Color.FromArgb(0, 40, 40, 204)), _
+                ColorTranslator.ToWin32(Color.FromArgb(0, 204, 40, 40)), _
+                ColorTranslator.ToWin32(Color.FromArgb(0, 149, 40, 204)), _
+                ColorTranslator.ToWin32(Color.FromArgb(0, 204, 40, 149)), _
+                ColorTranslator.ToWin32(Color.FromArgb(0, 64, 131, 142)), _
+                ColorTranslator.ToWin32(Color.FromArgb(0, 125, 27, 139)), _
+                ColorTranslator.ToWin32(Color.FromArgb(0, 40, 149, 204)), _
+                ColorTranslator.ToWin32(Color.FromArgb(0, 204, 149, 40)), _
+                ColorTranslator.ToWin32(Color.FromArgb(0, 142, 131, 64)) _
             }
 
         m_ChartControl = ctrl
@@ -216,6 +216,7 @@ Public Class frm_TextObjectProperties
 
         obj2.ObjectFont.TextFont = obj1.ObjectFont.TextFont
         obj2.Brush = obj1.Brush.Clone
+        If Not obj1.GetType().GetProperty("DrawTextVerticaly") Is Nothing Then obj2.DrawTextVerticaly = obj1.DrawTextVerticaly
     End Sub
 
     Private Sub UserTextTextBox_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -383,6 +384,7 @@ Public Class frm_TextObjectProperties
         ByVal nTopRect As Integer, ByVal nRightRect As Integer, _
         ByVal nBottomRect As Integer, ByVal nWidthEllipse As Integer, _
         ByVal nHeightEllipse As Integer) As IntPtr
+    Private Declare Function DeleteObject Lib "Gdi32.dll" (ByVal hObject As IntPtr) As Boolean
 #End Region
 
 #Region "Form Region handle"
@@ -391,7 +393,9 @@ Public Class frm_TextObjectProperties
 
         ' The region is built from the size at show time, with 5 px rounded corners.
         Try
-            Me.Region = Region.FromHrgn(CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 5, 5))
+            Dim hRgn As IntPtr = CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 5, 5)
+            Me.Region = Region.FromHrgn(hRgn)
+            DeleteObject(hRgn)
         Catch ex As Exception
             ' As in the other rounded dialogs: without Gdi32.dll (Mono) the form keeps square corners.
             cls_Globals.ErrorLog(ex)
@@ -407,14 +411,16 @@ Public Class frm_TextObjectProperties
 
     Private Sub Cntrl_PanleEx1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pnlMainContainer.Paint
         ' The panel starts at x = -4, so Width + 10 carries the lines past its right edge.
-        e.Graphics.DrawLine(New Pen(Color.FromArgb(200, 200, 200), 1), New Point(0, 1), New Point(Me.Width + 10, 1))
+        Using linePen As New Pen(Color.FromArgb(200, 200, 200), 1), footerBrush As New SolidBrush(Panel1.BackColor)
+            e.Graphics.DrawLine(linePen, New Point(0, 1), New Point(Me.Width + 10, 1))
 
-        ' The footer band starts 8 px above the buttons. With OK at y 374 it runs from 366 to the
-        ' panel bottom at 411, a height of 45.
-        Dim offSet As Integer = btnOk.Location.Y - 8
+            ' The footer band starts 8 px above the buttons. With OK at y 374 it runs from 366 to the
+            ' panel bottom at 411, a height of 45.
+            Dim offSet As Integer = btnOk.Location.Y - 8
 
-        e.Graphics.FillRectangle(New SolidBrush(Panel1.BackColor), New Rectangle(0, offSet, Me.Width + 10, pnlMainContainer.Height - offSet))
-        e.Graphics.DrawLine(New Pen(Color.FromArgb(200, 200, 200), 1), New Point(0, offSet), New Point(Me.Width + 10, offSet))
+            e.Graphics.FillRectangle(footerBrush, New Rectangle(0, offSet, Me.Width + 10, pnlMainContainer.Height - offSet))
+            e.Graphics.DrawLine(linePen, New Point(0, offSet), New Point(Me.Width + 10, offSet))
+        End Using
     End Sub
 #End Region
 
