@@ -99,6 +99,13 @@ Partial Public Class MideRoTests
                         GetType(frm_AddMarket).GetMethod("HideWaitingImage", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(add, Nothing)
                     End Using
                     Assert.Equal("There is no available markets!", Assert.Single(said))
+
+                    ' A market zip the server doesn't have: the update says it failed and opens no import.
+                    Using missing As New frm_AddMarketUpdator("http://www.charting.example/markets/NONE.c1zip")
+                        missing.Show(add)
+                        WaitFor(Function() missing.btnOK.Enabled)
+                        Assert.Equal("An error has occured during update market data.", missing.lblStatus.Text)
+                    End Using
                     add.Close()
                     CloseMain(main)
                 End Using
@@ -216,6 +223,8 @@ Partial Public Class MideRoTests
                 Assert.Contains("?UserName=USER&PinCode=1234&", Assert.Single(Requests(log, "ActivateTickerChart", 1)))
                 Assert.Contains("&ActivationCode=12345&", Assert.Single(Requests(log, "Process-Activation-Code.aspx", 1)))
                 Assert.Equal({"", ""}, {cls_Globals.RegistryManger.UserName, cls_Globals.RegistryManger.UserPassword})
+                ' A refusal text with a code past the decoder's table, or a lead code at its end, keeps the rest of its text.
+                Assert.Equal("PIN " & ChrW(170), cls_Globals.DecodeUTF8("PIN " & ChrW(217) & ChrW(170) & ChrW(216)))
             Finally
                 StopServers(servers)
             End Try
@@ -242,6 +251,12 @@ Partial Public Class MideRoTests
                     ' The day's quote, moved a little from the last close of the stand-in's data, in the database and the chart window.
                     Assert.Equal(Date.Today.ToString("yyyy-MM-dd"), field("lastDateTime"))
                     Assert.InRange(CDbl(field("lastClose")), 42.0, 42.5)
+                    ' A locale with a decimal comma reads the feed's prices as written, with a point.
+                    Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                    Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                    chart.pushRealTimeData("DAY.ACME.XMKT", "ReadRealTime", False, Nothing, Nothing, Nothing, Nothing, "42.75", Nothing, Nothing)
+                    Threading.Thread.CurrentThread.CurrentCulture = culture
+                    Assert.Equal(42.75, CDbl(MideRoTests.Field(chart.TickerChartChartControl1, "m_dClose")))
                     For Each quote In {New With {.ID = 101, .Close = 42.24}, New With {.ID = 102, .Close = 19.8}}
                         Dim day()() As Double = Quotes(quote.ID, ChartControl.cls_Globals.EnumIntervals.Daily)
                         Assert.Equal(Date.Today.ToOADate(), day(5).Single())
