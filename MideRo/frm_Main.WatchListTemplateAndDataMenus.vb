@@ -304,6 +304,7 @@ Partial Public Class frm_Main
 
     Private Sub TSMI_ChartTemplateLastLoaded_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TSMI_ChartTemplateLastLoaded1.Click, TSMI_ChartTemplateLastLoaded2.Click, TSMI_ChartTemplateLastLoaded3.Click, TSMI_ChartTemplateLastLoaded4.Click, TSMI_ChartTemplateLastLoaded5.Click
         Try
+            If m_ActiveChartControl Is Nothing Then Exit Sub
             ' Cleared slots carry a Nothing tag, so clicking one does nothing.
             If Not CType(sender, ToolStripMenuItem).Tag Is Nothing Then
                 cls_Globals.ServerLogger.SendLog(LogMessage.chartcenter_open_recent_template)
