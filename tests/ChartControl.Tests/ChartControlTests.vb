@@ -217,6 +217,14 @@ Public Class ChartControlTests
         Mouse(control.Chart, "MouseMove", New Point(x, CInt(chart.Areas(2).AxisY.CalcY(rsi(i)))), MouseButtons.None)
         Assert.Equal(Day0.AddDays(i).ToString("yyyy-MM-dd"), tip(0))
         Assert.Contains(cls_Globals.convertDoubleData(Math.Round(rsi(i), 3)), tip)
+        ' Where the dot groups thousands (German), a whole thousand keeps its zeros.
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Equal("1.000", cls_Globals.convertDoubleData("1000"))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
         Assert.Equal("", LoggedSince(before))
     End Sub
 
@@ -339,6 +347,13 @@ Public Class ChartControlTests
         chart.MainArea.SelectedFormula = ma.ParentFormula
         control.FormulaDelete()
         Assert.Equal({"MAIN", "BB", "IchimokuKinkoHyo"}, chart.MainArea.Formulas.Select(Function(f) f.Name))
+        ' Of two like moving averages, the selected (first) one is deleted.
+        control.AddIndicatorOnMainArea("SimpleMovingAverage(Period:=20)")
+        control.AddIndicatorOnMainArea("SimpleMovingAverage(Period:=20)")
+        Dim second As FormulaBase = chart.MainArea.Formulas(4)
+        chart.MainArea.SelectedData = chart.MainArea.Packages(3)(0)
+        control.FormulaDelete()
+        Assert.Same(second, chart.MainArea.Formulas(3))
         ' The RSI edited in its dialog to 10 bars, then its area removed.
         chart.SelectedArea = chart.Areas(2)
         chart.Areas(2).SelectedData = chart.Areas(2).Packages(0)(0)
@@ -520,6 +535,9 @@ Public Class ChartControlTests
         control.ShowHideDrawings()
         Assert.Equal(3, drawings.Count)
         control.ShowHideDrawings()
+        Assert.Empty(drawings)
+        ' Counted (as the context menu does) while hidden: still stored, still hidden.
+        Assert.Equal(1, control.TechnicalDrawingsCount())
         Assert.Empty(drawings)
         control.ShowHideDrawings()
         ' The eraser takes the line clicked on.
