@@ -512,6 +512,29 @@ Public Class ChartControlTests
                                                     Press(f, "btnOk")
                                                 End Sub)
         Assert.Equal("Note", text.Text)
+        ' The line's dialog once more: opening it must not cancel the text's closed dialog, nor be kept from showing.
+        control.SelectedDrawing = line
+        WithDialog(Of frm_TechnicalDrawingProperties)(AddressOf control.ShowTechnicalDrawingsPropertiesWindow, Sub(f) Press(f, "btnOk"))
+        Assert.Equal("Note", text.Text)
+        Assert.Equal("", LoggedSince(before))
+    End Sub
+
+    <Fact>
+    Public Sub SplitLevelsEditorRemovesALevelAfterItsValueIsEdited()
+        Dim before As Long = LogLength()
+        Dim fib As New TickerFibonacciLineObject With {.Split = {0.382F, 0.5F, 0.618F}, .Pens = {New PenMapper(Color.Red, 1), New PenMapper(Color.Green, 1), New PenMapper(Color.Blue, 1)}}
+        Dim editor As New MultiSplitDrawingPropertiesEditoR(New ChartWinControl, fib, New ImageList)
+        Dim host As New Form With {.StartPosition = FormStartPosition.Manual, .Location = Away}
+        host.Controls.Add(editor)
+        host.Show()
+        ' The first level typed as 40 %, then removed.
+        Dim level As SplitColorsControl = CType(Member(editor, "pnlSplits"), Control).Controls(0)
+        level.SplitTextBox.Text = "40"
+        Invoke(level, "SplitValueTextBox_Leave", Nothing, EventArgs.Empty)
+        Assert.Equal({0.4F, 0.5F, 0.618F}, fib.Split)
+        CType(Member(level, "RemoveSplitButton"), Button).PerformClick()
+        Assert.Equal({0.5F, 0.618F}, fib.Split)
+        host.Close()
         Assert.Equal("", LoggedSince(before))
     End Sub
 
