@@ -74,7 +74,7 @@ Partial Public Class ColorMenuStripItem
         colorDialog.AnyColor = True
         colorDialog.FullOpen = True
         colorDialog.SolidColorOnly = False
-        colorDialog.CustomColors = {Color.FromArgb(0, 245, 40, 40).ToArgb, Color.FromArgb(0, 149, 204, 40).ToArgb, Color.FromArgb(0, 40, 204, 40).ToArgb, Color.FromArgb(0, 40, 204, 149).ToArgb, Color.FromArgb(0, 40, 40, 204).ToArgb, Color.FromArgb(0, 204, 40, 40).ToArgb, Color.FromArgb(0, 149, 40, 204).ToArgb, Color.FromArgb(0, 204, 40, 149).ToArgb, Color.FromArgb(0, 64, 131, 142).ToArgb, Color.FromArgb(0, 125, 27, 139).ToArgb, Color.FromArgb(0, 40, 149, 204).ToArgb, Color.FromArgb(0, 204, 149, 40).ToArgb, Color.FromArgb(0, 142, 131, 64).ToArgb}
+        colorDialog.CustomColors = {ColorTranslator.ToWin32(Color.FromArgb(0, 245, 40, 40)), ColorTranslator.ToWin32(Color.FromArgb(0, 149, 204, 40)), ColorTranslator.ToWin32(Color.FromArgb(0, 40, 204, 40)), ColorTranslator.ToWin32(Color.FromArgb(0, 40, 204, 149)), ColorTranslator.ToWin32(Color.FromArgb(0, 40, 40, 204)), ColorTranslator.ToWin32(Color.FromArgb(0, 204, 40, 40)), ColorTranslator.ToWin32(Color.FromArgb(0, 149, 40, 204)), ColorTranslator.ToWin32(Color.FromArgb(0, 204, 40, 149)), ColorTranslator.ToWin32(Color.FromArgb(0, 64, 131, 142)), ColorTranslator.ToWin32(Color.FromArgb(0, 125, 27, 139)), ColorTranslator.ToWin32(Color.FromArgb(0, 40, 149, 204)), ColorTranslator.ToWin32(Color.FromArgb(0, 204, 149, 40)), ColorTranslator.ToWin32(Color.FromArgb(0, 142, 131, 64))}
 
         AutoSize = False
         Text = "'''''''''''''''''''''''''"

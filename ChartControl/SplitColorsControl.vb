@@ -158,19 +158,19 @@ Public Class SplitColorsControl
         GetColorDialog.AnyColor = True
         GetColorDialog.FullOpen = True
         GetColorDialog.SolidColorOnly = False
-        GetColorDialog.CustomColors = New Integer() {Color.FromArgb(0, 245, 40, 40).ToArgb, _
-                                                     Color.FromArgb(0, 149, 204, 40).ToArgb, _
-                                                     Color.FromArgb(0, 40, 204, 40).ToArgb, _
-                                                     Color.FromArgb(0, 40, 204, 149).ToArgb, _
-                                                     Color.FromArgb(0, 40, 40, 204).ToArgb, _
-                                                     Color.FromArgb(0, 204, 40, 40).ToArgb, _
-                                                     Color.FromArgb(0, 149, 40, 204).ToArgb, _
-                                                     Color.FromArgb(0, 204, 40, 149).ToArgb, _
-                                                     Color.FromArgb(0, 64, 131, 142).ToArgb, _
-                                                     Color.FromArgb(0, 125, 27, 139).ToArgb, _
-                                                     Color.FromArgb(0, 40, 149, 204).ToArgb, _
-                                                     Color.FromArgb(0, 204, 149, 40).ToArgb, _
-                                                     Color.FromArgb(0, 142, 131, 64).ToArgb _
+        GetColorDialog.CustomColors = New Integer() {ColorTranslator.ToWin32(Color.FromArgb(0, 245, 40, 40)), _
+                                                     ColorTranslator.ToWin32(Color.FromArgb(0, 149, 204, 40)), _
+                                                     ColorTranslator.ToWin32(Color.FromArgb(0, 40, 204, 40)), _
+                                                     ColorTranslator.ToWin32(Color.FromArgb(0, 40, 204, 149)), _
+                                                     ColorTranslator.ToWin32(Color.FromArgb(0, 40, 40, 204)), _
+                                                     ColorTranslator.ToWin32(Color.FromArgb(0, 204, 40, 40)), _
+                                                     ColorTranslator.ToWin32(Color.FromArgb(0, 149, 40, 204)), _
+                                                     ColorTranslator.ToWin32(Color.FromArgb(0, 204, 40, 149)), _
+                                                     ColorTranslator.ToWin32(Color.FromArgb(0, 64, 131, 142)), _
+                                                     ColorTranslator.ToWin32(Color.FromArgb(0, 125, 27, 139)), _
+                                                     ColorTranslator.ToWin32(Color.FromArgb(0, 40, 149, 204)), _
+                                                     ColorTranslator.ToWin32(Color.FromArgb(0, 204, 149, 40)), _
+                                                     ColorTranslator.ToWin32(Color.FromArgb(0, 142, 131, 64)) _
                                                      }
 
         EnableCheckBox.AutoSize = False
@@ -254,7 +254,7 @@ Public Class SplitColorsControl
         RemoveSplitButton.Visible = False
         ' Picks one of the 13 custom colours (upper bound is exclusive). They were built with
         ' alpha 0, so alpha is forced to 255 below.
-        Dim c As Color = Color.FromArgb(GetColorDialog.CustomColors(rand.Next(0, 13)))
+        Dim c As Color = ColorTranslator.FromWin32(GetColorDialog.CustomColors(rand.Next(0, 13)))
         LineColor = Color.FromArgb(255, c.R, c.G, c.B)
     End Sub
     Public Sub SetAsSplitColorControl()

@@ -30,19 +30,19 @@ Public Class cntrl_ChooseColor
         ' Add any initialization after the InitializeComponent() call.
 
         With ColorDialog1
-            .CustomColors = New Integer() {Color.FromArgb(0, 245, 40, 40).ToArgb, _
-                                           Color.FromArgb(0, 149, 204, 40).ToArgb, _
-                                           Color.FromArgb(0, 40, 204, 40).ToArgb, _
-                                           Color.FromArgb(0, 40, 204, 149).ToArgb, _
-                                           Color.FromArgb(0, 40, 40, 204).ToArgb, _
-                                           Color.FromArgb(0, 204, 40, 40).ToArgb, _
-                                           Color.FromArgb(0, 149, 40, 204).ToArgb, _
-                                           Color.FromArgb(0, 204, 40, 149).ToArgb, _
-                                           Color.FromArgb(0, 64, 131, 142).ToArgb, _
-                                           Color.FromArgb(0, 125, 27, 139).ToArgb, _
-                                           Color.FromArgb(0, 40, 149, 204).ToArgb, _
-                                           Color.FromArgb(0, 204, 149, 40).ToArgb, _
-                                           Color.FromArgb(0, 142, 131, 64).ToArgb}
+            .CustomColors = New Integer() {ColorTranslator.ToWin32(Color.FromArgb(0, 245, 40, 40)), _
+                                           ColorTranslator.ToWin32(Color.FromArgb(0, 149, 204, 40)), _
+                                           ColorTranslator.ToWin32(Color.FromArgb(0, 40, 204, 40)), _
+                                           ColorTranslator.ToWin32(Color.FromArgb(0, 40, 204, 149)), _
+                                           ColorTranslator.ToWin32(Color.FromArgb(0, 40, 40, 204)), _
+                                           ColorTranslator.ToWin32(Color.FromArgb(0, 204, 40, 40)), _
+                                           ColorTranslator.ToWin32(Color.FromArgb(0, 149, 40, 204)), _
+                                           ColorTranslator.ToWin32(Color.FromArgb(0, 204, 40, 149)), _
+                                           ColorTranslator.ToWin32(Color.FromArgb(0, 64, 131, 142)), _
+                                           ColorTranslator.ToWin32(Color.FromArgb(0, 125, 27, 139)), _
+                                           ColorTranslator.ToWin32(Color.FromArgb(0, 40, 149, 204)), _
+                                           ColorTranslator.ToWin32(Color.FromArgb(0, 204, 149, 40)), _
+                                           ColorTranslator.ToWin32(Color.FromArgb(0, 142, 131, 64))}
         End With
 
 
