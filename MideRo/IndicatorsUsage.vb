@@ -18,6 +18,7 @@ Public Class IndicatorsUsage
     ''' </summary>
     Private Shared add_to_tmp As Boolean = True
     Private Shared missed_count As Integer = 0
+    Private Shared dropped As New Dictionary(Of String, Double)
     Public Shared ReadOnly Property SavePath() As String
         Get
             ' This relative path resolves against the current directory. Reading the property
@@ -77,8 +78,8 @@ Public Class IndicatorsUsage
         End Try
     End Sub
     ''' <summary>
-    ''' Duplicate names are ignored. After the rebuild, new names go straight into usage with the
-    ''' default value.
+    ''' Duplicate names are ignored. After the rebuild, new names go straight into usage with their
+    ''' loaded score, or the default value when the file had none.
     ''' </summary>
     Public Shared Sub Add(ByVal name As String, Optional ByVal defualt_value As Double = 0.0)
 
@@ -89,13 +90,16 @@ Public Class IndicatorsUsage
         If Not (usage.ContainsKey(name)) Then
             If add_to_tmp Then
                 missed_count += 1
+            ElseIf dropped.ContainsKey(name) Then
+                Call usage.Add(name, dropped(name))
             Else
                 Call usage.Add(name, defualt_value)
             End If
         End If
 
         ' Runs at most once. It rebuilds usage to hold exactly the names seen by Add so far,
-        ' keeping loaded scores and dropping loaded names that Add never saw.
+        ' keeping loaded scores; loaded names not added yet are kept aside and get their
+        ' scores back when they are added later.
         If (missed_count > 0 AndAlso add_to_tmp) Then
 
             add_to_tmp = False
@@ -107,6 +111,9 @@ Public Class IndicatorsUsage
                 Else
                     temp.Add(key, tmp.Item(key))
                 End If
+            Next
+            For Each key As String In usage.Keys
+                If Not temp.ContainsKey(key) Then dropped(key) = usage.Item(key)
             Next
 
             usage.Clear()
