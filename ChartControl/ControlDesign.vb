@@ -163,8 +163,8 @@ Public Class CustomSplitButton
     End Sub
 
     ''' <summary>
-    ''' Keeps at most one CustomToolStripItem selected. Items of other types are skipped, so
-    ''' clicking them leaves the face image and the remembered item unchanged.
+    ''' Keeps at most one CustomToolStripItem selected. Items of other types are never marked
+    ''' selected, but a clicked one still becomes the face image and the remembered item.
     ''' </summary>
     Private Sub itemClicked(ByVal sender As Object, ByVal e As EventArgs)
         ' The base collection is where Add puts the items.
@@ -177,6 +177,9 @@ Public Class CustomSplitButton
                 Else
                     CType(tsi, CustomToolStripItem).Selected = False
                 End If
+            ElseIf tsi.Equals(sender) Then
+                Me.Image = tsi.Image
+                selected_tool_item = tsi
             End If
         Next
     End Sub
