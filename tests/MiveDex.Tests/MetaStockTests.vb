@@ -128,11 +128,11 @@ Public Class MetaStockTests
 
     <Fact>
     Public Sub ReadsASymbolList()
-        ' Version 9 records are 128 bytes: name at 12, symbol at 58, exchange at 73. The reader
-        ' takes one record less than the file holds, so a blank record ends the file.
+        ' Version 9 records are 128 bytes: name at 12, symbol at 58, exchange at 73. Every
+        ' record is read, the last one too.
         Dim fields = {"Alpha Inc", "AL|PH", "NYSE", "Beta Inc", "BETA", "NASDAQ", "Gamma Inc", "GAM", "NYSE"}
         Dim offsets = {12, 58, 73}
-        Dim data(128 * 4 - 1) As Byte
+        Dim data(128 * 3 - 1) As Byte
         For i As Integer = 0 To fields.Length - 1
             Text.Encoding.ASCII.GetBytes(fields(i)).CopyTo(data, 128 * (i \ 3) + offsets(i Mod 3))
         Next
