@@ -253,6 +253,25 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
+    Public Sub TheAdvancedSearchRemovesTheSelectedCompaniesOnly()
+        If cls_Globals.RegistryManger Is Nothing Then cls_Globals.RegistryManger = New cls_Registry
+        If cls_Globals.DB_Manager Is Nothing Then cls_Globals.DB_Manager = New cls_DatabaseOperation
+        Using search As New frm_WatchList_AdvancedSearch With {.SelectedCompanies = {}}
+            search.Show()
+            Dim rows As TenTec.Windows.iGridLib.iGRowCollection = search.IGridSelectedCompanies.Rows
+            For Each id As String In {"11", "12", "21"}
+                rows.Add().Key = id
+            Next
+            search.IGridSelectedCompanies.ClearSelection()
+            rows(0).Selected = True
+            rows(2).Selected = True
+            search.btnRemoveOne.PerformClick()
+            search.btnOK.PerformClick()
+            Assert.Equal({"12"}, search.SelectedCompanies)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DeletingTheListAfterTheOnlyMarketShowsThatMarket()
         Dim sharedDB As String = UseOwnDatabase()
         Try
@@ -323,6 +342,12 @@ Partial Public Class MideRoTests
             Assert.Equal({"Ticker", "Open", "High"}, Enumerable.Range(0, 3).Select(Function(c) box.Cols(c).Text).ToArray())
             Assert.Equal({Date.Today.AddDays(-1).ToString("yyyy-MM-dd"), "15.0000", "17.0000", "14.0000", "16.0000", "3000"}, Enumerable.Range(0, 6).Select(Function(c) CStr(box.Rows(0).Cells(c).Value)).ToArray())
             Assert.Equal({"16.0000", "15.0000", "14.0000"}, Enumerable.Range(0, box.Rows.Count).Select(Function(r) CStr(box.Rows(r).Cells(4).Value)).ToArray())
+            ' A bar without a high is left out, and no empty row is kept for it.
+            Dim high() As Double = DirectCast(Field(chart, "m_High"), Double()).Clone()
+            high(0) = Double.NaN
+            bars.LoadBinary({DirectCast(Field(chart, "m_Open"), Double()), high})
+            cls_Globals.DataBoxScreen.RefreshDataEditorData("Beta", bars)
+            Assert.Equal({"16.0000", "15.0000"}, Enumerable.Range(0, box.Rows.Count).Select(Function(r) CStr(box.Rows(r).Cells(4).Value)).ToArray())
             chart.OnMouseMoveChartValues("ALF", "Date=2026-01-02;Open=12;High=14")
             Dim values As String()() = Field(cls_Globals.ChartValuesScreen, "m_LabelValueRows")
             Assert.Equal({"DATE=2026-01-02", "OPEN=12", "HIGH=14"}, values.Select(Function(v) String.Join("=", v)).ToArray())
