@@ -245,12 +245,12 @@ Public Class cls_Globals
     Friend Shared Function deserializeToDictionary(ByVal jo As String) As Dictionary(Of String, Object)
         Dim values2 = JsonConvert.DeserializeObject(Of Dictionary(Of String, Object))(jo)
         Dim values As New Dictionary(Of String, Object)
-        ' If the input is "null" or a value is null, the exception is logged and the entries added
-        ' so far are returned.
+        ' If the input is "null", the exception is logged and nothing is returned; a null value is
+        ' kept as Nothing.
         Try
 
             For Each d As KeyValuePair(Of String, Object) In values2
-                If d.Value.GetType().FullName.Contains("JObject") Then
+                If d.Value IsNot Nothing AndAlso d.Value.GetType().FullName.Contains("JObject") Then
                     values.Add(d.Key, deserializeToDictionary(d.Value.ToString()))
                 Else
                     values.Add(d.Key, d.Value)
