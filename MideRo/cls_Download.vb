@@ -170,43 +170,42 @@ Public Class cls_Download
                 Dim Response As System.Net.WebResponse = Req.GetResponse
                 Try
 
-                Dim ContentEncoding As String = Nothing
-                Dim totalStreamLength As Long = 0
+                    Dim ContentEncoding As String = Nothing
+                    Dim totalStreamLength As Long = 0
 
-                For Each key As String In Response.Headers.Keys
-                    If key.ToLower = "content-encoding" Then ContentEncoding = Response.Headers(key)
-                    ' The key is lowercased before comparing, so this matches only if the
-                    ' TickerChartContentLengthKeyString value is itself lowercase.
-                    If key.ToLower = cls_Globals.TickerChartContentLengthKeyString Then
-                        Dim sAry() = Split(Response.Headers(key), ";")
-                        If UBound(sAry) >= 1 AndAlso (IsNumeric(sAry(0)) And IsNumeric(sAry(1))) Then
-                            ' The header holds two numbers split by ";" that are added together,
-                            ' e.g. "1000;250" gives 1250.
-                            totalStreamLength = CLng(sAry(0)) + CLng(sAry(1))
+                    For Each key As String In Response.Headers.Keys
+                        If key.ToLower = "content-encoding" Then ContentEncoding = Response.Headers(key)
+                        ' The key is lowercased before comparing, so this matches only if the
+                        ' TickerChartContentLengthKeyString value is itself lowercase.
+                        If key.ToLower = cls_Globals.TickerChartContentLengthKeyString Then
+                            Dim sAry() = Split(Response.Headers(key), ";")
+                            If UBound(sAry) >= 1 AndAlso (IsNumeric(sAry(0)) And IsNumeric(sAry(1))) Then
+                                ' The header holds two numbers split by ";" that are added together,
+                                ' e.g. "1000;250" gives 1250.
+                                totalStreamLength = CLng(sAry(0)) + CLng(sAry(1))
+                            End If
+                            ' The header is present but its parts are not numeric, so a fixed 10000000
+                            ' is used.
+                            If totalStreamLength = 0 Then totalStreamLength = 10000000
                         End If
-                        ' The header is present but its parts are not numeric, so a fixed 10000000
-                        ' is used.
-                        If totalStreamLength = 0 Then totalStreamLength = 10000000
+                    Next
+
+                    Dim StreamResponse As System.IO.Stream = Response.GetResponseStream
+
+                    If Not IsNothing(ContentEncoding) Then
+                        If ContentEncoding.ToLower = "gzip" Then
+                            StreamResponse = New GZipStream(StreamResponse, System.IO.Compression.CompressionMode.Decompress)
+                        ElseIf ContentEncoding.ToLower = "deflate" Then
+                            StreamResponse = New DeflateStream(StreamResponse, System.IO.Compression.CompressionMode.Decompress)
+                        End If
                     End If
-                Next
 
-                Dim StreamResponse As System.IO.Stream = Response.GetResponseStream
+                    ' Always decoded as UTF-8, whatever charset the server names.
+                    Dim Reader As New System.IO.StreamReader(StreamResponse, System.Text.Encoding.UTF8)
+                    Dim Result As String = Reader.ReadToEnd
+                    Reader.Close()
 
-                If Not IsNothing(ContentEncoding) Then
-                    If ContentEncoding.ToLower = "gzip" Then
-                        StreamResponse = New GZipStream(StreamResponse, System.IO.Compression.CompressionMode.Decompress)
-                    ElseIf ContentEncoding.ToLower = "deflate" Then
-                        StreamResponse = New DeflateStream(StreamResponse, System.IO.Compression.CompressionMode.Decompress)
-                    End If
-                End If
-
-                ' Always decoded as UTF-8, whatever charset the server names.
-                Dim Reader As New System.IO.StreamReader(StreamResponse, System.Text.Encoding.UTF8)
-                Dim Result As String = Reader.ReadToEnd
-                Reader.Close()
-                Response.Close()
-
-                Return Result
+                    Return Result
                 Finally
                     Response.Close()
                 End Try
