@@ -178,24 +178,24 @@ Partial Public Class frm_TechnicalDrawingProperties
     Private Sub btnTextFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTextFont.Click
         Try
             Using selectFont As New FontDialog()
-            If Me.localSelectedObject.GetType.ToString = "RalreVel.TickerDrawing.LabelObject" Then
-                ' The dialog opens on the drawing's current font. Cancel leaves the drawing
-                ' unchanged.
-                selectFont.Font = Me.localSelectedObject.LabelFont.TextFont
-            Else
-                selectFont.Font = Me.localSelectedObject.ObjectFont.TextFont
-            End If
-
-            If selectFont.ShowDialog() = Windows.Forms.DialogResult.[OK] Then
-                ' The type is checked again because the font goes back to the same member it was
-                ' read from.
                 If Me.localSelectedObject.GetType.ToString = "RalreVel.TickerDrawing.LabelObject" Then
-                    Me.localSelectedObject.LabelFont.TextFont = selectFont.Font
+                    ' The dialog opens on the drawing's current font. Cancel leaves the drawing
+                    ' unchanged.
+                    selectFont.Font = Me.localSelectedObject.LabelFont.TextFont
                 Else
-                    Me.localSelectedObject.ObjectFont.TextFont = selectFont.Font
+                    selectFont.Font = Me.localSelectedObject.ObjectFont.TextFont
                 End If
-                Me.ChartWinControl6.NeedRedraw()
-            End If
+
+                If selectFont.ShowDialog() = Windows.Forms.DialogResult.[OK] Then
+                    ' The type is checked again because the font goes back to the same member it was
+                    ' read from.
+                    If Me.localSelectedObject.GetType.ToString = "RalreVel.TickerDrawing.LabelObject" Then
+                        Me.localSelectedObject.LabelFont.TextFont = selectFont.Font
+                    Else
+                        Me.localSelectedObject.ObjectFont.TextFont = selectFont.Font
+                    End If
+                    Me.ChartWinControl6.NeedRedraw()
+                End If
             End Using
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
@@ -215,22 +215,22 @@ Partial Public Class frm_TechnicalDrawingProperties
     Private Sub btnImageFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImageFile.Click
         Try
             Using selectImage As New OpenFileDialog()
-            selectImage.Filter = "PNG (*.png)|*.png|Bitmap (*.bmp)|*.bmp|Jpeg (*.jpg)|*.jpg|GIF (*.gif)|*.gif|WMF (*.wmf)|*.wmf|TIFF (*.tif)|*.tif"
-            ' FilterIndex is 1-based, so PNG is the default filter.
-            selectImage.FilterIndex = 1
-            selectImage.Title = "Pick an image to open..."
-            ' With these checks, OK only returns an existing file path.
-            selectImage.CheckFileExists = True
-            selectImage.CheckPathExists = True
-            selectImage.ValidateNames = True
-            selectImage.DereferenceLinks = True
-            selectImage.InitialDirectory = "C:\"
-            If selectImage.ShowDialog(Me) = Windows.Forms.DialogResult.[OK] Then
-                Me.localSelectedObject.ImageFile = selectImage.FileName
-                ' Each new file sets the image to InScale mode, replacing any earlier setting.
-                Me.localSelectedObject.ImageType = RalreVel.TickerDrawing.ImageType.InScale
-                ChartWinControl6.NeedRedraw()
-            End If
+                selectImage.Filter = "PNG (*.png)|*.png|Bitmap (*.bmp)|*.bmp|Jpeg (*.jpg)|*.jpg|GIF (*.gif)|*.gif|WMF (*.wmf)|*.wmf|TIFF (*.tif)|*.tif"
+                ' FilterIndex is 1-based, so PNG is the default filter.
+                selectImage.FilterIndex = 1
+                selectImage.Title = "Pick an image to open..."
+                ' With these checks, OK only returns an existing file path.
+                selectImage.CheckFileExists = True
+                selectImage.CheckPathExists = True
+                selectImage.ValidateNames = True
+                selectImage.DereferenceLinks = True
+                selectImage.InitialDirectory = "C:\"
+                If selectImage.ShowDialog(Me) = Windows.Forms.DialogResult.[OK] Then
+                    Me.localSelectedObject.ImageFile = selectImage.FileName
+                    ' Each new file sets the image to InScale mode, replacing any earlier setting.
+                    Me.localSelectedObject.ImageType = RalreVel.TickerDrawing.ImageType.InScale
+                    ChartWinControl6.NeedRedraw()
+                End If
             End Using
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)

@@ -124,17 +124,17 @@ Partial Public Class frm_Chart
         Try
             Dim xPos As Single = 5
             Using sf As StringFormat = New StringFormat
-            ' In right-to-left layout, the 5-pixel margin is measured from the right edge.
-            If picWaitingData.RightToLeft = RightToLeft.Yes Then
-                xPos = picWaitingData.Width - xPos
-                sf.FormatFlags = StringFormatFlags.DirectionRightToLeft
-            End If
-            ' The text sits one text height above Padding.Top. If the padding is smaller than the
-            ' text height, y goes negative and the text is clipped.
-            Using fnt As New Font("Tahoma", 10, FontStyle.Bold)
-                Dim yPos As Single = picWaitingData.Padding.Top - e.Graphics.MeasureString(downloadingMessage, fnt).ToSize.Height
-                e.Graphics.DrawString(downloadingMessage, fnt, Brushes.Blue, xPos, yPos, sf)
-            End Using
+                ' In right-to-left layout, the 5-pixel margin is measured from the right edge.
+                If picWaitingData.RightToLeft = RightToLeft.Yes Then
+                    xPos = picWaitingData.Width - xPos
+                    sf.FormatFlags = StringFormatFlags.DirectionRightToLeft
+                End If
+                ' The text sits one text height above Padding.Top. If the padding is smaller than the
+                ' text height, y goes negative and the text is clipped.
+                Using fnt As New Font("Tahoma", 10, FontStyle.Bold)
+                    Dim yPos As Single = picWaitingData.Padding.Top - e.Graphics.MeasureString(downloadingMessage, fnt).ToSize.Height
+                    e.Graphics.DrawString(downloadingMessage, fnt, Brushes.Blue, xPos, yPos, sf)
+                End Using
             End Using
 
         Catch ex As Exception

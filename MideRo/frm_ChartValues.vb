@@ -212,76 +212,76 @@ Public Class frm_ChartValues
 
             Using pen As New Pen(m_FrameColor)
 
-            Dim ClientRect As Rectangle = Rect
-            ClientRect.Inflate(-1, -1)
+                Dim ClientRect As Rectangle = Rect
+                ClientRect.Inflate(-1, -1)
 
-            ' The frame is drawn inside a 1-pixel inset, and table drawing is clipped to it.
-            Using FramePen As New Pen(Color.Black, 2)
-                g.DrawRectangle(FramePen, ClientRect)
-            End Using
-            ClientRect.Height -= 1
+                ' The frame is drawn inside a 1-pixel inset, and table drawing is clipped to it.
+                Using FramePen As New Pen(Color.Black, 2)
+                    g.DrawRectangle(FramePen, ClientRect)
+                End Using
+                ClientRect.Height -= 1
 
-            Dim RowTop As Integer
+                Dim RowTop As Integer
 
-            g.SetClip(ClientRect)
+                g.SetClip(ClientRect)
 
-            Dim RowRectangle2 As Rectangle = New Rectangle(Rect.X, Rect.Y, ClientRect.Width, m_RowHeight) 'Title
-            RowTop = RowRectangle2.Bottom
+                Dim RowRectangle2 As Rectangle = New Rectangle(Rect.X, Rect.Y, ClientRect.Width, m_RowHeight) 'Title
+                RowTop = RowRectangle2.Bottom
 
-            g.DrawRectangle(pen, RowRectangle2)
-            g.FillRectangle(Brushes.LightGray, RowRectangle2)
+                g.DrawRectangle(pen, RowRectangle2)
+                g.FillRectangle(Brushes.LightGray, RowRectangle2)
 
-            'Draw Symbol Name
-            Using Font1 As New Font(Me.Font.FontFamily, Me.Font.Size, System.Drawing.FontStyle.Bold)
-                TextRenderer.DrawText(g, m_CompanyName, Font1, RowRectangle2, Color.Black, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
-            End Using
+                'Draw Symbol Name
+                Using Font1 As New Font(Me.Font.FontFamily, Me.Font.Size, System.Drawing.FontStyle.Bold)
+                    TextRenderer.DrawText(g, m_CompanyName, Font1, RowRectangle2, Color.Black, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+                End Using
 
-            'Draw Table
-            For I As Integer = 0 To m_LabelValueRows.Length - 1 'row
-                For J As Integer = 0 To 1 'col
+                'Draw Table
+                For I As Integer = 0 To m_LabelValueRows.Length - 1 'row
+                    For J As Integer = 0 To 1 'col
 
-                    Dim RowRectangle As Rectangle = New Rectangle()
-                    ' With the defaults, column 0 starts at X = 2 and column 1 at 2 + 80 + 2 + 1 =
-                    ' 85. The "+ J" adds one pixel for column 1.
-                    RowRectangle.X = (m_ColumnSpace + Rect.X) + (If(J = 1, m_ColumnWidth(0) + m_ColumnSpace, 0)) + (J)
-                    ' With the defaults, row 0 starts at Y = 22 and row 1 at Y = 44.
-                    RowRectangle.Y = Rect.Y + (m_RowHeight + m_RowSpace) * (I + 1) '+1 to remove title
-                    ' Column 0 is 82 wide with the defaults. Column 1 takes the rest of the client
-                    ' width minus three spacings.
-                    RowRectangle.Width = If(J = 0, m_ColumnWidth(J) + m_ColumnSpace, ClientRect.Width - m_ColumnWidth(0) - (m_ColumnSpace * 3))
-                    RowRectangle.Height = m_RowHeight + m_RowSpace - 1
-                    RowTop = RowRectangle.Bottom
-                    g.DrawRectangle(pen, RowRectangle)
+                        Dim RowRectangle As Rectangle = New Rectangle()
+                        ' With the defaults, column 0 starts at X = 2 and column 1 at 2 + 80 + 2 + 1 =
+                        ' 85. The "+ J" adds one pixel for column 1.
+                        RowRectangle.X = (m_ColumnSpace + Rect.X) + (If(J = 1, m_ColumnWidth(0) + m_ColumnSpace, 0)) + (J)
+                        ' With the defaults, row 0 starts at Y = 22 and row 1 at Y = 44.
+                        RowRectangle.Y = Rect.Y + (m_RowHeight + m_RowSpace) * (I + 1) '+1 to remove title
+                        ' Column 0 is 82 wide with the defaults. Column 1 takes the rest of the client
+                        ' width minus three spacings.
+                        RowRectangle.Width = If(J = 0, m_ColumnWidth(J) + m_ColumnSpace, ClientRect.Width - m_ColumnWidth(0) - (m_ColumnSpace * 3))
+                        RowRectangle.Height = m_RowHeight + m_RowSpace - 1
+                        RowTop = RowRectangle.Bottom
+                        g.DrawRectangle(pen, RowRectangle)
 
-                    ' Row backgrounds cycle through m_RowBrushs by row index.
-                    g.FillRectangle(m_RowBrushs(I Mod m_RowBrushs.Length), RowRectangle)
+                        ' Row backgrounds cycle through m_RowBrushs by row index.
+                        g.FillRectangle(m_RowBrushs(I Mod m_RowBrushs.Length), RowRectangle)
 
-                    If J = 1 Then
-                        ' The format is picked by row position, not by label. Rows 0 and 9 are
-                        ' drawn as text, row 7 as an integer, and the rest as doubles, so the
-                        ' order of entries in the data must match.
-                        Select Case I
-                            Case 0, 9
-                                'time
-                                TextRenderer.DrawText(g, m_LabelValueRows(I)(J), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
-                            Case 7
-                                'ints
-                                TextRenderer.DrawText(g, cls_Globals.convertIntegerData(m_LabelValueRows(I)(J)), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
-                            Case Else
-                                'doubles
-                                TextRenderer.DrawText(g, cls_Globals.convertDoubleData(m_LabelValueRows(I)(J)), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
-                        End Select
+                        If J = 1 Then
+                            ' The format is picked by row position, not by label. Rows 0 and 9 are
+                            ' drawn as text, row 7 as an integer, and the rest as doubles, so the
+                            ' order of entries in the data must match.
+                            Select Case I
+                                Case 0, 9
+                                    'time
+                                    TextRenderer.DrawText(g, m_LabelValueRows(I)(J), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
+                                Case 7
+                                    'ints
+                                    TextRenderer.DrawText(g, cls_Globals.convertIntegerData(m_LabelValueRows(I)(J)), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
+                                Case Else
+                                    'doubles
+                                    TextRenderer.DrawText(g, cls_Globals.convertDoubleData(m_LabelValueRows(I)(J)), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
+                            End Select
 
-                    Else
-                        TextRenderer.DrawText(g, m_LabelValueRows(I)(J), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
-                    End If
+                        Else
+                            TextRenderer.DrawText(g, m_LabelValueRows(I)(J), Me.Font, RowRectangle, Color.Black, TextFormatFlags.RightToLeft Or TextFormatFlags.VerticalCenter)
+                        End If
+
+                    Next
 
                 Next
 
-            Next
-
-            'Fill Lower region
-            g.FillRectangle(Brushes.White, 2, RowTop + 1, Me.Width - 4, Me.Height - RowTop - 1)
+                'Fill Lower region
+                g.FillRectangle(Brushes.White, 2, RowTop + 1, Me.Width - 4, Me.Height - RowTop - 1)
 
             End Using
 

@@ -115,11 +115,11 @@ Partial Public Class frm_Main
                 Using sltCompDialog As New frm_SelectCompany(cID)
 
 
-                If sltCompDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                    Dim lstvItem As ListViewItem = sltCompDialog.SelectedLstvItem
-                    ' Sub-item 3 of the chosen row holds the company id, which "ticker" holds from here on.
-                    ticker = lstvItem.SubItems(3).Text
-                End If
+                    If sltCompDialog.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
+                        Dim lstvItem As ListViewItem = sltCompDialog.SelectedLstvItem
+                        ' Sub-item 3 of the chosen row holds the company id, which "ticker" holds from here on.
+                        ticker = lstvItem.SubItems(3).Text
+                    End If
                 End Using
             End If
 
