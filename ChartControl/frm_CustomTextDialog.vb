@@ -42,7 +42,7 @@ Public Class frm_CustomTextDialog
         TextBox1.Focus()
     End Sub
 
-    Private Sub TextBox1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
+    Private Sub TextBox1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox1.KeyDown
         ' Enter confirms exactly like OK and closes the form.
         If e.KeyCode = Keys.Enter Then
             Button1_Click(Nothing, Nothing)
