@@ -72,7 +72,8 @@ namespace RalreVel.TickerDrawing
             System.Drawing.Pen p = LinePen.GetPen();
             p.Width = 2;
 
-            path.AddPolygon(points);
+            if (points.Length > 2)
+                path.AddPolygon(points);
             bool hit = path.IsVisible(new Point(X, Y));
             path.Dispose();
             return hit || IsClickOnHighlight(X, Y);

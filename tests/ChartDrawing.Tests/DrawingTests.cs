@@ -227,6 +227,23 @@ namespace ChartDrawing.Tests
         }
 
         [Fact]
+        public void ArrowHitTestBeforePaintOrOnAnUndrawnKindMatchesItsPointOnly()
+        {
+            foreach (string init in new[] { "InitArrowUp", "InitThumUp" })
+            {
+                ObjectManager manager;
+                ChartWinControl chart = NewChart(out manager);
+                BaseObject o = Create(typeof(ArrowsObject), init, new double[] { 20, 110 });
+                manager.Objects.Add(o);
+                if (init == "InitThumUp")
+                    Render(chart);
+                PointF p = o.ToPointF(o.ControlPoints[0]);
+                Assert.True(o.InObject((int)p.X, (int)p.Y));
+                Assert.False(o.InObject((int)p.X + 50, (int)p.Y));
+            }
+        }
+
+        [Fact]
         public void RegObjectNamesItsOwnKind()
         {
             var wrong = new List<string>();
