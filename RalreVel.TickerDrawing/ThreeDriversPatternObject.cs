@@ -99,7 +99,7 @@ namespace RalreVel.TickerDrawing
             {
                 g.DrawLine(pen, p5, p6);
                 g.DrawLine(dashpen, p4, p6);
-                DrawPercentage(g, ControlPoints[4], ControlPoints[5], ControlPoints[6], p4, p6, LinePen.Color);
+                DrawPercentage(g, ControlPoints[3], ControlPoints[4], ControlPoints[5], p4, p6, LinePen.Color);
             }
             if (!(p1.Equals(p7)))
                 g.DrawLine(pen, p6, p7);

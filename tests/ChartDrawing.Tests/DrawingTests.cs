@@ -244,6 +244,28 @@ namespace ChartDrawing.Tests
         }
 
         [Fact]
+        public void ThreeDriversSecondRatioIsOfTheDashedSecondDrive()
+        {
+            // Moving only the seventh point far right leaves the ratio on the dashed line 4-6 unchanged.
+            double[] near = Zigzag(7), far = (double[])near.Clone();
+            far[12] = 55;
+            far[13] = 140;
+            var pixels = new List<Bitmap>();
+            PointF mid = PointF.Empty;
+            foreach (double[] points in new[] { near, far })
+            {
+                ObjectManager manager;
+                ChartWinControl chart = NewChart(out manager);
+                BaseObject o = Create(typeof(ThreeDriversPatternObject), "InitPattern", points);
+                manager.Objects.Add(o);
+                pixels.Add(Render(chart));
+                PointF p4 = o.ToPointF(o.ControlPoints[3]), p6 = o.ToPointF(o.ControlPoints[5]);
+                mid = new PointF((p4.X + p6.X) / 2, (p4.Y + p6.Y) / 2);
+            }
+            Assert.False(ChangedNear(pixels[0], pixels[1], mid, 15));
+        }
+
+        [Fact]
         public void RegObjectNamesItsOwnKind()
         {
             var wrong = new List<string>();
