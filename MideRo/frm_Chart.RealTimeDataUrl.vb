@@ -194,7 +194,7 @@ Partial Public Class frm_Chart
                 If Not useValueOfSharesInCalculatingVolume Then
                     newrow("Volume") = Double.Parse(m.Groups(6).Value, CultureInfo.InvariantCulture)
                 Else
-                    newrow("Volume") = Double.Parse(m.Groups(7).Value, CultureInfo.InvariantCulture)
+                    newrow("Volume") = Double.Parse(m.Groups(6).Value, CultureInfo.InvariantCulture)
                 End If
 
                 newrow("TimeStamp") = CorrectDateCycle(Convert.ToDateTime(m.Groups(1).Value, CultureInfo.InvariantCulture).ToOADate(), CInt(interval))
