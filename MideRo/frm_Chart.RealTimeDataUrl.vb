@@ -210,7 +210,7 @@ Partial Public Class frm_Chart
             mc = Regex.Matches(data, "<SplitsDividents>(.*?)</SplitsDividents>", RegexOptions.Singleline)
             If mc.Count <> 0 Then
                 m = mc(0)
-                mc = Regex.Matches(m.Value, "<SplitsDivident[^<>]*>(.*?)</SplitsDivident>", RegexOptions.None)
+                mc = Regex.Matches(m.Value, "<SplitsDivident\s[^<>]*?""(?<2>[^""]*)""[^<>]*>(?<1>.*?)</SplitsDivident>", RegexOptions.None)
                 Dim dtAdjuments As New DataTable
                 dtAdjuments.Columns.Add("AdjustmentDate", Type.GetType("System.Double"))
                 dtAdjuments.Columns.Add("Value", Type.GetType("System.Double"))

@@ -25,4 +25,12 @@ Partial Public Class MideRoTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub TheHistoricalPricePageIsAdjustedForASplit()
+        Dim bars As Double()() = ParsedPage(False, "<SplitsDividents><SplitsDivident Value=""2"">2024-03-04</SplitsDivident></SplitsDividents>")
+        Assert.Equal({2000.0, 3000.0}, bars(1))
+        Assert.Equal({10.0, 11.0}, bars(2))
+        Assert.Equal({11.0, 11.5}, bars(5))
+    End Sub
+
 End Class
