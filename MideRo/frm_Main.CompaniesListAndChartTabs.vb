@@ -242,10 +242,6 @@ Partial Public Class frm_Main
             Dim NewChart As frm_Chart = New frm_Chart()
 
             Dim doc As TabbedDocument = New TabbedDocument(ChartDockManager1, NewChart, "Chart")
-            ' The new chart becomes the active chart before LoadChart, so the load goes into this
-            ' tab and not the previous one.
-            m_ActiveChartControl = NewChart
-            DrawingToolStrip.CurrentActiveChart = m_ActiveChartControl.TickerChartChartControl1
             ' With no tab open, the document opens on its own; otherwise it joins the active tab's
             ' group.
             If ChartDockManager1.ActiveTabbedDocument Is Nothing Then
@@ -253,6 +249,11 @@ Partial Public Class frm_Main
             Else
                 doc.OpenWith(ChartDockManager1.ActiveTabbedDocument)
             End If
+            ' The new chart becomes the active chart before LoadChart, so the load goes into this
+            ' tab and not the previous one. It is set only after the tab is opened, so the tab
+            ' change handler still saves the outgoing chart.
+            m_ActiveChartControl = NewChart
+            DrawingToolStrip.CurrentActiveChart = m_ActiveChartControl.TickerChartChartControl1
             LoadChart("IGrid1_SelectionChanged", True, -1, -1)
             ' Activated only after LoadChart, so the tab already has its data when it becomes
             ' active.

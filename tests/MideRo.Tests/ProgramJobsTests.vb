@@ -172,6 +172,11 @@ Partial Public Class MideRoTests
             End Using
             Assert.Equal(21, chart.CompanyID)
             Assert.Equal({23.0, 24, 25}, Closes(chart))
+            ' Opening a company in a new tab saves the drawings of the chart it leaves.
+            Dim drawn As ChartControl.TickerChartChartControl = BuiltChart(main, 0).TickerChartChartControl1
+            drawn.ObjectManager.AddObject(New RalreVel.TickerDrawing.LineObject With {.ControlPoints = {New RalreVel.ObjectPoint(Date.Today.AddDays(-3).ToOADate(), 12), New RalreVel.ObjectPoint(Date.Today.AddDays(-1).ToOADate(), 14)}})
+            ClickRow(main, 1, True)
+            Assert.True(IO.File.Exists(drawn.ChartTechnicalDrawingManager.FilePath))
             Finish(main)
         End Using
     End Sub
