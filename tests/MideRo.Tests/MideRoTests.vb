@@ -87,6 +87,10 @@ Public Class MideRoTests
             Assert.Equal({"11", "12"}, Enumerable.Range(0, main.IGrid1.Rows.Count).Select(Function(i) CStr(main.IGrid1.Rows(i).Cells("ID").Value)).ToArray())
             Assert.Equal({"ALF", "Alpha"}, {main.IGrid1.Rows(0).Cells("Symbol").Value, main.IGrid1.Rows(0).Cells("Quotes").Value})
             Assert.False(main.dockIndicators.IsOpen)
+            ' The companies grid's column defaults, one row a column, accepted as the baseline.
+            Dim columns As Data.DataSet = Field(main, "m_dsColumns")
+            Assert.Equal({"Quotes", "TrendChart", "News", "Announcements", "Fundamentals"}, columns.Tables("Display").Rows.Cast(Of Data.DataRow).Select(Function(r) CStr(r("colName"))))
+            Assert.False(columns.HasChanges())
 
             main.dockIndicators.Open()
             main.Size = New Drawing.Size(1000, 700)
