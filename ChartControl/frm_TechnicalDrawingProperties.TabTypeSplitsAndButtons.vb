@@ -202,7 +202,9 @@ Partial Public Class frm_TechnicalDrawingProperties
 	''' <summary>
 	''' This rebuilds the pipe-separated fraction string from the percentages shown, the inverse of
 	''' btnRestoreDefaults: 61.8 becomes 0.618. It uses Single precision and skips non-numeric
-	''' items.
+	''' items. Once the form is loaded the levels go straight into the drawing, as the other settings
+	''' do; an empty list keeps the drawing's levels, as the Splits case of
+	''' GetFormControlsDefalutProperties does.
 	''' </summary>
 	Private Sub checkDefaults()
 		Try
@@ -218,6 +220,10 @@ Partial Public Class frm_TechnicalDrawingProperties
 
 
 			default_millover_splits_string = Join(arr.ToArray, "|")
+			If Not Me.isBooting AndAlso arr.Count > 0 Then
+				localSelectedObject.Split = arr.ToArray(GetType(Single))
+				ChartWinControl6.NeedRefresh()
+			End If
 		Catch ex As Exception
 			ErrorLog(ex)
 		End Try

@@ -535,6 +535,16 @@ Public Class ChartControlTests
         CType(Member(level, "RemoveSplitButton"), Button).PerformClick()
         Assert.Equal({0.5F, 0.618F}, fib.Split)
         host.Close()
+        ' A drawing with levels but no pens gets the dialog's list instead: its tab opened, 75 % removed, then OK.
+        Dim quadrant As New Tirone_QuadrantObject With {.Split = {0.25F, 0.5F, 0.75F}}
+        Dim dialog As New frm_TechnicalDrawingProperties(quadrant, New ChartWinControl) With {.StartPosition = FormStartPosition.Manual, .Location = Away}
+        dialog.Show()
+        Dim page As Control = CType(Member(dialog, "grpSplits"), Control).Parent
+        Invoke(CType(Member(page.Parent.Parent, "headers"), List(Of Label)).Single(Function(l) l.Tag Is page), "OnClick", EventArgs.Empty)
+        CType(Member(dialog, "lstSplits"), ListView).Items("75").Selected = True
+        Press(dialog, "btnRemoveSplit")
+        Press(dialog, "btnOk")
+        Assert.Equal({0.25F, 0.5F}, quadrant.Split)
         Assert.Equal("", LoggedSince(before))
     End Sub
 
