@@ -617,6 +617,9 @@ Public Class Metafile
             End Try
         Else
             Dim xmndx As New XMasterFileDescriptor()
+            ' As for MASTER, a symbol not found in XMASTER is not saved, rather than writing into
+            ' its header record.
+            If recordIndex < 0 Then Throw New Exception("Unable to save " + Me.Symbol)
             timeMasterAddress = ((recordIndex + 1) * xmndx.MASTER_RECORD_LENGTH) + xmndx.FIRST_DATE_0 + 1
             timeEMasterAddress = ((recordIndex + 1) * xmndx.MASTER_RECORD_LENGTH) + xmndx.LAST_DATE_0 + 1
             Dim fstDate As Integer = -1

@@ -127,6 +127,19 @@ Public Class MetaStockTests
     End Sub
 
     <Fact>
+    Public Sub XMasterSaveOfASymbolNotFoundLeavesTheHeader()
+        Dim portfolio As New Portfolio(folder)
+        For i As Integer = 1 To 256
+            portfolio.NewSecurity("S" & i, "", "daily")
+        Next
+        Dim xmaster As String = Path.Combine(folder, "XMASTER")
+        Dim header As Byte() = File.ReadAllBytes(xmaster).Skip(104).Take(8).ToArray()
+        ' XMASTER keeps 14 characters of a symbol, so a longer one is not found again.
+        Assert.Throws(Of Exception)(Function() portfolio.NewSecurity("LONGSYMBOL12345", "", "daily"))
+        Assert.Equal(header, File.ReadAllBytes(xmaster).Skip(104).Take(8).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub ReadsASymbolList()
         ' Version 9 records are 128 bytes: name at 12, symbol at 58, exchange at 73. Every
         ' record is read, the last one too.
