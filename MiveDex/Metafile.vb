@@ -33,7 +33,7 @@ Public Class Metafile
     ''' </summary>
     ''' <remarks></remarks>
     Public LDate As Integer
-    Private FileNum As Integer
+    Friend FileNum As Integer
     ''' <summary>
     ''' 1 min, 15 min, 30 min, D = Daily
     ''' </summary>

@@ -87,9 +87,12 @@ Public Class Portfolio
    ''' <returns>New Metafile object handle</returns>
    ''' <remarks></remarks>
     Public Function NewSecurity(ByVal Symbol As String, ByVal Desc As String, ByVal interval As String) As Metafile
-        ' This assumes files are numbered 1 to Count with no gaps. With 255 loaded, the next file
-        ' is 256 and goes to XMASTER.
-        Dim fileNum As Integer = Stocks.Count + 1
+        ' The lowest file number no loaded security uses, so a gap left by a deleted security is
+        ' taken again. With 1 to 255 in use, the next file is 256 and goes to XMASTER.
+        Dim fileNum As Integer = 1
+        While Stocks.Cast(Of Metafile).Any(Function(stock) stock.FileNum = fileNum)
+            fileNum += 1
+        End While
         If fileNum <= 255 Then
             ' Simple Master files (supports up to 255 files)
             Dim buff(53 - 1) As Byte

@@ -140,6 +140,26 @@ Public Class MetaStockTests
     End Sub
 
     <Fact>
+    Public Sub NewSecurityTakesAFileNumberNotInUse()
+        Dim portfolio As New Portfolio(folder)
+        For Each symbol As String In {"AAA", "BBB", "CCC"}
+            DailySecurity(portfolio, symbol)
+        Next
+        ' BBB is deleted: its MASTER (53-byte) and EMASTER (192-byte) records and F2.DAT go.
+        For Each master As String In {"MASTER", "EMASTER"}
+            Dim length As Integer = If(master = "MASTER", 53, 192)
+            Dim data As List(Of Byte) = File.ReadAllBytes(Path.Combine(folder, master)).ToList()
+            data.RemoveRange(length * 2, length)
+            File.WriteAllBytes(Path.Combine(folder, master), data.ToArray())
+        Next
+        File.Delete(Path.Combine(folder, "F2.DAT"))
+
+        Call New Portfolio(folder).NewSecurity("DDD", "Delta", "daily")
+        Dim reopened As New Portfolio(folder)
+        Assert.Equal({3, 0}, {reopened("CCC").FileRecordsCount, reopened("DDD").FileRecordsCount})
+    End Sub
+
+    <Fact>
     Public Sub ReadsASymbolList()
         ' Version 9 records are 128 bytes: name at 12, symbol at 58, exchange at 73. Every
         ' record is read, the last one too.
