@@ -265,9 +265,12 @@ Public Class Metafile
             WriteTo(ByteArray, IO.Path.GetDirectoryName(path), "MASTER", 0, True)
             ByteArray = EMasterByteArray(emfr)
             WriteTo(ByteArray, IO.Path.GetDirectoryName(path), "EMASTER", 0, True)
-            WriteTo(bytes, IO.Path.GetDirectoryName(path), "MASTER", 1, False)
+            ' The file count is the number of records, which is below the file number when a
+            ' deleted security left a gap.
+            Dim fileCount() As Byte = {CByte(ReadFile(path & "MASTER").Length \ New MasterFileDescriptor().MASTER_RECORD_LENGTH - 1)}
+            WriteTo(fileCount, IO.Path.GetDirectoryName(path), "MASTER", 1, False)
             WriteTo(bytes, IO.Path.GetDirectoryName(path), "MASTER", 3, False)
-            WriteTo(bytes, IO.Path.GetDirectoryName(path), "EMASTER", 1, False)
+            WriteTo(fileCount, IO.Path.GetDirectoryName(path), "EMASTER", 1, False)
             WriteTo(bytes, IO.Path.GetDirectoryName(path), "EMASTER", 3, False)
             CreateFile(path, mfr.getFileName)
             Select Case interval

@@ -157,6 +157,8 @@ Public Class MetaStockTests
         Call New Portfolio(folder).NewSecurity("DDD", "Delta", "daily")
         Dim reopened As New Portfolio(folder)
         Assert.Equal({3, 0}, {reopened("CCC").FileRecordsCount, reopened("DDD").FileRecordsCount})
+        ' MASTER's header counts its three records.
+        Assert.Equal(CByte(3), File.ReadAllBytes(Path.Combine(folder, "MASTER"))(0))
     End Sub
 
     <Fact>
