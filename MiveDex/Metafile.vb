@@ -648,11 +648,12 @@ Public Class Metafile
             WriteTo(newSymFirst, IO.Path.GetDirectoryName(FileIn), "XMASTER", timeMasterAddress, False)
             WriteTo(newSymLast, IO.Path.GetDirectoryName(FileIn), "XMASTER", timeEMasterAddress, False)
 
-            ' Three bytes are written but only the first two carry recordIndex + 1, low byte
-            ' first. The third is always zero.
+            ' Three bytes are written but only the first two carry the number of XMASTER
+            ' records, low byte first. The third is always zero.
             Dim rcrnum(2) As Byte
-            rcrnum(0) = (recordIndex + 1) And &HFF
-            rcrnum(1) = (recordIndex + 1) >> 8 And &HFF
+            Dim fileCount As Integer = ReadFile(IO.Path.GetDirectoryName(FileIn) & "\" & "XMASTER").Length \ xmndx.MASTER_RECORD_LENGTH - 1
+            rcrnum(0) = fileCount And &HFF
+            rcrnum(1) = fileCount >> 8 And &HFF
             WriteTo(rcrnum, IO.Path.GetDirectoryName(FileIn), "XMASTER", 11, False)
             WriteTo(rcrnum, IO.Path.GetDirectoryName(FileIn), "XMASTER", 15, False)
             blockXMaster.ReleaseMutex()

@@ -140,6 +140,19 @@ Public Class MetaStockTests
     End Sub
 
     <Fact>
+    Public Sub XMasterSaveKeepsTheFileCount()
+        Dim portfolio As New Portfolio(folder)
+        For i As Integer = 1 To 257
+            portfolio.NewSecurity("S" & i, "", "daily")
+        Next
+        Dim first As Metafile = portfolio("S256")
+        first.AddDailyQuote(20240102, 49, 51, 48, 50, 1000)
+        first.Save(True)
+        ' XMASTER's header counts its two records (S256 and S257).
+        Assert.Equal({2, 0}, File.ReadAllBytes(Path.Combine(folder, "XMASTER")).Skip(10).Take(2).Select(Function(b) CInt(b)))
+    End Sub
+
+    <Fact>
     Public Sub NewSecurityTakesAFileNumberNotInUse()
         Dim portfolio As New Portfolio(folder)
         For Each symbol As String In {"AAA", "BBB", "CCC"}
