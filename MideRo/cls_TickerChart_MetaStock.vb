@@ -675,10 +675,10 @@ Public Class cls_TickerChart_MetaStock
     ''' <param name="Interval">Interval of History Data</param>
     ''' <returns>Metafile of the security</returns>
     Private Function GetSecurity(ByVal basePath As String, ByVal ticker As String, ByVal marketAbrv As String, ByVal interval As String) As MiveDex.Metafile
-        ' Metafiles are cached per data-type folder and ticker, and portfolios per market folder,
-        ' so each file is opened once per instance. Returns Nothing on error.
+        ' Metafiles are cached per data-type folder, market and ticker, and portfolios per market
+        ' folder, so each file is opened once per instance. Returns Nothing on error.
         Try
-            Dim porfolioPath As String = basePath + ticker
+            Dim porfolioPath As String = basePath + marketAbrv + "\" + ticker
 
             'Check if security exists in the dictionary, if so we already loaded it once
             If m_HashSecurity.ContainsKey(porfolioPath) Then

@@ -420,6 +420,15 @@ Partial Public Class MideRoTests
             alpha = New MiveDex.Portfolio(output & "/1440/AAA market").Security("ALF")
             Assert.Equal({day(-3), day(0), 4}, {alpha.FirstRecordDate, alpha.LastRecordDate, alpha.FileRecordsCount})
             updater.Close()
+            ' Market BBB's ALF (company 22) gets its own file, and AAA's ALF keeps its quotes.
+            IO.Directory.CreateDirectory(output & "/1440/BBB market")
+            updater = frm_DataUpdater.Instance(main, "Update Metastock Data")
+            WaitUntil(Function() Not CBool(Field(updater, "m_Running")))
+            Dim alfa As MiveDex.Metafile = New MiveDex.Portfolio(output & "/1440/BBB market").Security("ALF")
+            Assert.Equal({day(-3), day(-1), 3}, {alfa.FirstRecordDate, alfa.LastRecordDate, alfa.FileRecordsCount})
+            alpha = New MiveDex.Portfolio(output & "/1440/AAA market").Security("ALF")
+            Assert.Equal({day(-3), day(0), 4}, {alpha.FirstRecordDate, alpha.LastRecordDate, alpha.FileRecordsCount})
+            updater.Close()
             Finish(main)
         End Using
     End Sub
