@@ -758,10 +758,11 @@ Public Class Metafile
             position = LOF(flNum)
             FileClose(flNum)
             Dim stream As New FileStream(File, FileMode.Open)
-            ' Removes exactly one record length from the end. A file holding only the header
-            ' becomes empty. Any exception, including one from a negative length, is
-            ' swallowed, leaving the file unchanged.
-            stream.SetLength(position - RecLen) 'cut off last record and avoid ruining the file with "ellipsis" caracters
+            ' Removes exactly one record length from the end, but never the header record: a
+            ' file holding only the header keeps it, and an empty file gets a blank one, so
+            ' Save(True) appends after it. Any other exception is swallowed, leaving the file
+            ' unchanged.
+            stream.SetLength(Math.Max(position - RecLen, RecLen)) 'cut off last record and avoid ruining the file with "ellipsis" caracters
             stream.Close()
         Catch ex As Exception
         End Try

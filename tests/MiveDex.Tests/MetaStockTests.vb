@@ -82,6 +82,10 @@ Public Class MetaStockTests
         Assert.Equal(Mbf25, DailyField("F1.DAT", 3, 16))
         Dim reopened As Metafile = New Portfolio(folder).Security("DAY")
         Assert.Equal({1240102, 1240105}, {reopened.FDate, reopened.LDate})
+        ' A security holding only its header record keeps it: the quote becomes its one record.
+        Dim fresh As Metafile = New Portfolio(folder).NewSecurity("NEW", "New", "daily")
+        fresh.UpdateLastDailyQuote(20240102, 49, 51, 48, 50, 1000)
+        Assert.Equal({20240102, 20240102, 1}, {fresh.FirstRecordDate, fresh.LastRecordDate, fresh.FileRecordsCount})
     End Sub
 
     <Fact>
