@@ -760,11 +760,13 @@ Public Class Metafile
             Dim stream As New FileStream(File, FileMode.Open)
             ' Removes exactly one record length from the end, but never the header record: a
             ' file holding only the header keeps it, and an empty file gets a blank one, so
-            ' Save(True) appends after it. Any other exception is swallowed, leaving the file
-            ' unchanged.
+            ' Save(True) appends after it. An error, such as the file being in use, is thrown on,
+            ' so an update of the last quote stops before it queues a quote that a save would
+            ' append after the record still there.
             stream.SetLength(Math.Max(position - RecLen, RecLen)) 'cut off last record and avoid ruining the file with "ellipsis" caracters
             stream.Close()
         Catch ex As Exception
+            Throw New Exception("Unable to delete the last record of " + Me.Symbol, ex)
         End Try
     End Sub
 

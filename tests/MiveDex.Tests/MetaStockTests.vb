@@ -86,6 +86,14 @@ Public Class MetaStockTests
         Dim fresh As Metafile = New Portfolio(folder).NewSecurity("NEW", "New", "daily")
         fresh.UpdateLastDailyQuote(20240102, 49, 51, 48, 50, 1000)
         Assert.Equal({20240102, 20240102, 1}, {fresh.FirstRecordDate, fresh.LastRecordDate, fresh.FileRecordsCount})
+        ' An update failing while another program has the file open leaves no quote behind for
+        ' the next save to append again.
+        Using reader As New FileStream(Path.Combine(folder, "F1.DAT"), FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+            Assert.ThrowsAny(Of Exception)(Sub() daily.UpdateLastDailyQuote(20240105, 49, 51, 48, 50, 1000))
+        End Using
+        daily.AddDailyQuote(20240108, 49, 51, 48, 50, 1000)
+        daily.Save(True)
+        Assert.Equal({20240108, 5}, {daily.LastRecordDate, daily.FileRecordsCount})
     End Sub
 
     <Fact>
