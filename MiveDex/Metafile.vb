@@ -743,6 +743,8 @@ Public Class Metafile
             End If
 
         Catch ex As Exception
+            ' An error, such as the file being in use, reaches the caller: nothing was deleted.
+            Throw New Exception("Unable to delete records of " + Me.Symbol, ex)
         End Try
     End Sub
 

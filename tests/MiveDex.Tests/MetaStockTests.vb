@@ -112,6 +112,10 @@ Public Class MetaStockTests
     <Fact>
     Public Sub DeletesRecordsFromTheEndFromADateOrAll()
         Dim daily As Metafile = DailySecurity(New Portfolio(folder), "DEL")
+        ' While another program has the file open, the delete fails and says so.
+        Using reader As New FileStream(Path.Combine(folder, "F1.DAT"), FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+            Assert.ThrowsAny(Of Exception)(Sub() daily.DeleteSecRecord(20240103))
+        End Using
         daily.DeleteLastSecRecord()
         Assert.Equal({20240103, 2}, {daily.LastRecordDate, daily.FileRecordsCount})
         daily.DeleteSecRecord(20240103)
