@@ -582,12 +582,16 @@ Public Class Metafile
                 ' serialize the header and data writes with other writers of this database.
                 Dim blockMaster1 As New Mutex(False, "Masters")
                 blockMaster1.WaitOne()
-                WriteTo(newFileFirst, IO.Path.GetDirectoryName(FileIn), "MASTER", dateMasterAddress, False)
-                WriteTo(newEFileFirst, IO.Path.GetDirectoryName(FileIn), "EMASTER", dateEMasterAddress, False)
+                Try
+                    WriteTo(newFileFirst, IO.Path.GetDirectoryName(FileIn), "MASTER", dateMasterAddress, False)
+                    WriteTo(newEFileFirst, IO.Path.GetDirectoryName(FileIn), "EMASTER", dateEMasterAddress, False)
 
-                WriteTo(newFileLast, IO.Path.GetDirectoryName(FileIn), "MASTER", timeMasterAddress, False)
-                WriteTo(newEFileLast, IO.Path.GetDirectoryName(FileIn), "EMASTER", timeEMasterAddress, False)
-                blockMaster1.ReleaseMutex()
+                    WriteTo(newFileLast, IO.Path.GetDirectoryName(FileIn), "MASTER", timeMasterAddress, False)
+                    WriteTo(newEFileLast, IO.Path.GetDirectoryName(FileIn), "EMASTER", timeEMasterAddress, False)
+                Finally
+                    blockMaster1.ReleaseMutex()
+                    blockMaster1.Dispose()
+                End Try
                 ' Need to be protected when File is shared.END
                 ' Need to be protected when File is shared.START
                 If Not Me.QuoteData Is Nothing Then
@@ -605,14 +609,18 @@ Public Class Metafile
                     End If
                     Dim blockData1 As New Mutex(False, "Data File " & Me.Symbol)
                     blockData1.WaitOne()
-                    WriteTo(newFileRecordCount, IO.Path.GetDirectoryName(FileIn), IO.Path.GetFileName(FileIn), 3, False)
-                    If Me.QuoteData.Count > 0 Then
-                        ' Quote bytes go after the header record, at 1-based position RecLen +
-                        ' 1. When isAppend is set, they are appended after the existing
-                        ' records instead of overwriting them.
-                        WriteTo(quoteBytes, IO.Path.GetDirectoryName(FileIn), IO.Path.GetFileName(FileIn), Me.RecLen + 1, isAppend)
-                    End If
-                    blockData1.ReleaseMutex()
+                    Try
+                        WriteTo(newFileRecordCount, IO.Path.GetDirectoryName(FileIn), IO.Path.GetFileName(FileIn), 3, False)
+                        If Me.QuoteData.Count > 0 Then
+                            ' Quote bytes go after the header record, at 1-based position RecLen +
+                            ' 1. When isAppend is set, they are appended after the existing
+                            ' records instead of overwriting them.
+                            WriteTo(quoteBytes, IO.Path.GetDirectoryName(FileIn), IO.Path.GetFileName(FileIn), Me.RecLen + 1, isAppend)
+                        End If
+                    Finally
+                        blockData1.ReleaseMutex()
+                        blockData1.Dispose()
+                    End Try
                     'Need to be protected when File is shared.END
                 End If
             Catch ex As Exception

@@ -69,6 +69,20 @@ Public Class MetaStockTests
         Assert.Equal(Mbf50, DailyField("F1.DAT", 0, 16))
         Dim intraday As Metafile = reopened("MIN")
         Assert.Equal({20240102, 20240103, 100000, 3}, {intraday.FirstRecordDate, intraday.LastRecordDate, intraday.LastRecordTime, intraday.FileRecordsCount})
+        ' A save failing while another program holds MASTER open leaves the master files free.
+        Using reader As New FileStream(Path.Combine(folder, "MASTER"), FileMode.Open, FileAccess.Read, FileShare.Read)
+            Assert.ThrowsAny(Of Exception)(Sub() daily.Save(True))
+        End Using
+        Dim free As Boolean
+        Dim other As New Threading.Thread(Sub()
+                                              Using masters As New Threading.Mutex(False, "Masters")
+                                                  free = masters.WaitOne(0)
+                                                  If free Then masters.ReleaseMutex()
+                                              End Using
+                                          End Sub)
+        other.Start()
+        other.Join()
+        Assert.True(free)
     End Sub
 
     <Fact>
