@@ -653,18 +653,22 @@ Public Class Metafile
 
             Dim blockXMaster As New Mutex(False, "XMaster")
             blockXMaster.WaitOne()
-            WriteTo(newSymFirst, IO.Path.GetDirectoryName(FileIn), "XMASTER", timeMasterAddress, False)
-            WriteTo(newSymLast, IO.Path.GetDirectoryName(FileIn), "XMASTER", timeEMasterAddress, False)
+            Try
+                WriteTo(newSymFirst, IO.Path.GetDirectoryName(FileIn), "XMASTER", timeMasterAddress, False)
+                WriteTo(newSymLast, IO.Path.GetDirectoryName(FileIn), "XMASTER", timeEMasterAddress, False)
 
-            ' Three bytes are written but only the first two carry the number of XMASTER
-            ' records, low byte first. The third is always zero.
-            Dim rcrnum(2) As Byte
-            Dim fileCount As Integer = ReadFile(IO.Path.GetDirectoryName(FileIn) & "\" & "XMASTER").Length \ xmndx.MASTER_RECORD_LENGTH - 1
-            rcrnum(0) = fileCount And &HFF
-            rcrnum(1) = fileCount >> 8 And &HFF
-            WriteTo(rcrnum, IO.Path.GetDirectoryName(FileIn), "XMASTER", 11, False)
-            WriteTo(rcrnum, IO.Path.GetDirectoryName(FileIn), "XMASTER", 15, False)
-            blockXMaster.ReleaseMutex()
+                ' Three bytes are written but only the first two carry the number of XMASTER
+                ' records, low byte first. The third is always zero.
+                Dim rcrnum(2) As Byte
+                Dim fileCount As Integer = ReadFile(IO.Path.GetDirectoryName(FileIn) & "\" & "XMASTER").Length \ xmndx.MASTER_RECORD_LENGTH - 1
+                rcrnum(0) = fileCount And &HFF
+                rcrnum(1) = fileCount >> 8 And &HFF
+                WriteTo(rcrnum, IO.Path.GetDirectoryName(FileIn), "XMASTER", 11, False)
+                WriteTo(rcrnum, IO.Path.GetDirectoryName(FileIn), "XMASTER", 15, False)
+            Finally
+                blockXMaster.ReleaseMutex()
+                blockXMaster.Dispose()
+            End Try
 
 
             If Not Me.QuoteData Is Nothing Then
@@ -679,9 +683,13 @@ Public Class Metafile
                 End If
                 Dim blockData1 As New Mutex(False, "Data File " & Me.Symbol)
                 blockData1.WaitOne()
-                WriteTo(newFileRecordCount, IO.Path.GetDirectoryName(FileIn), IO.Path.GetFileName(FileIn), 3, False)
-                WriteTo(quoteBytes, IO.Path.GetDirectoryName(FileIn), IO.Path.GetFileName(FileIn), Me.RecLen + 1, isAppend)
-                blockData1.ReleaseMutex()
+                Try
+                    WriteTo(newFileRecordCount, IO.Path.GetDirectoryName(FileIn), IO.Path.GetFileName(FileIn), 3, False)
+                    WriteTo(quoteBytes, IO.Path.GetDirectoryName(FileIn), IO.Path.GetFileName(FileIn), Me.RecLen + 1, isAppend)
+                Finally
+                    blockData1.ReleaseMutex()
+                    blockData1.Dispose()
+                End Try
             End If
         End If
 

@@ -39,6 +39,22 @@ Public Class MetaStockTests
         Return File.ReadAllBytes(Path.Combine(folder, fileName)).Skip(28 * (record + 1) + field).Take(4).ToArray()
     End Function
 
+    ''' <summary>
+    ''' Whether another thread can take the named mutex at once.
+    ''' </summary>
+    Private Shared Function MutexIsFree(ByVal name As String) As Boolean
+        Dim free As Boolean
+        Dim other As New Threading.Thread(Sub()
+                                              Using held As New Threading.Mutex(False, name)
+                                                  free = held.WaitOne(0)
+                                                  If free Then held.ReleaseMutex()
+                                              End Using
+                                          End Sub)
+        other.Start()
+        other.Join()
+        Return free
+    End Function
+
     <Fact>
     Public Sub OpensFolderAndListsItsSecurities()
         Dim created As New Portfolio(folder)
@@ -73,16 +89,7 @@ Public Class MetaStockTests
         Using reader As New FileStream(Path.Combine(folder, "MASTER"), FileMode.Open, FileAccess.Read, FileShare.Read)
             Assert.ThrowsAny(Of Exception)(Sub() daily.Save(True))
         End Using
-        Dim free As Boolean
-        Dim other As New Threading.Thread(Sub()
-                                              Using masters As New Threading.Mutex(False, "Masters")
-                                                  free = masters.WaitOne(0)
-                                                  If free Then masters.ReleaseMutex()
-                                              End Using
-                                          End Sub)
-        other.Start()
-        other.Join()
-        Assert.True(free)
+        Assert.True(MutexIsFree("Masters"))
     End Sub
 
     <Fact>
@@ -154,6 +161,10 @@ Public Class MetaStockTests
         Dim reopened As Metafile = New Portfolio(folder).Security("X256")
         Assert.Equal({20240102, 20240103, 2}, {reopened.FirstRecordDate, reopened.LastRecordDate, reopened.FileRecordsCount})
         Assert.Equal({20240102, 20240103}, {reopened.FDate, reopened.LDate})
+        Using reader As New FileStream(Path.Combine(folder, "XMASTER"), FileMode.Open, FileAccess.Read, FileShare.Read)
+            Assert.ThrowsAny(Of Exception)(Sub() reopened.Save(True))
+        End Using
+        Assert.True(MutexIsFree("XMaster"))
     End Sub
 
     <Fact>
