@@ -475,23 +475,23 @@ Public Class cls_TickerChart_MetaStock
             'Keep last 15 minutes hitorical price information to calculate the first 15min information very quickly
             Dim tmplastHistoricalMinuteForFifteen, tmplastHistoricalMinuteForThirty As clsLastHistoricalMinuteRecord
 
-            ' Seeds the live bucket cache with the last fetched bar, keyed "Ticker_Market", so the
-            ' first live minutes can merge into it.
+            ' Seeds the live bucket cache with the last fetched bar, keyed "Ticker.Market" as the
+            ' live tickers arrive, so the first live minutes can merge into it.
             If dataType = "900" AndAlso nDataGet > -1 Then
-                If m_htLastHistoricalMinuteFor15.ContainsKey(rowCompany("Ticker") & "_" & marketAbrv) Then
-                    tmplastHistoricalMinuteForFifteen = CType(m_htLastHistoricalMinuteFor15(rowCompany("Ticker") & "_" & marketAbrv), clsLastHistoricalMinuteRecord)
+                If m_htLastHistoricalMinuteFor15.ContainsKey(rowCompany("Ticker") & "." & marketAbrv) Then
+                    tmplastHistoricalMinuteForFifteen = CType(m_htLastHistoricalMinuteFor15(rowCompany("Ticker") & "." & marketAbrv), clsLastHistoricalMinuteRecord)
                     tmplastHistoricalMinuteForFifteen.Update(dataGet(5)(nDataGet), dataGet(0)(nDataGet), dataGet(1)(nDataGet), dataGet(2)(nDataGet), dataGet(3)(nDataGet), dataGet(4)(nDataGet))
                 Else
-                    m_htLastHistoricalMinuteFor15.Add(rowCompany("Ticker") & "_" & marketAbrv, New clsLastHistoricalMinuteRecord(dataGet(5)(nDataGet), dataGet(0)(nDataGet), dataGet(1)(nDataGet), dataGet(2)(nDataGet), dataGet(3)(nDataGet), dataGet(4)(nDataGet)))
+                    m_htLastHistoricalMinuteFor15.Add(rowCompany("Ticker") & "." & marketAbrv, New clsLastHistoricalMinuteRecord(dataGet(5)(nDataGet), dataGet(0)(nDataGet), dataGet(1)(nDataGet), dataGet(2)(nDataGet), dataGet(3)(nDataGet), dataGet(4)(nDataGet)))
                 End If
             End If
 
             If dataType = "1800" AndAlso nDataGet > -1 Then
-                If m_htLastHistoricalMinuteFor30.ContainsKey(rowCompany("Ticker") & "_" & marketAbrv) Then
-                    tmplastHistoricalMinuteForThirty = CType(m_htLastHistoricalMinuteFor30(rowCompany("Ticker") & "_" & marketAbrv), clsLastHistoricalMinuteRecord)
+                If m_htLastHistoricalMinuteFor30.ContainsKey(rowCompany("Ticker") & "." & marketAbrv) Then
+                    tmplastHistoricalMinuteForThirty = CType(m_htLastHistoricalMinuteFor30(rowCompany("Ticker") & "." & marketAbrv), clsLastHistoricalMinuteRecord)
                     tmplastHistoricalMinuteForThirty.Update(dataGet(5)(nDataGet), dataGet(0)(nDataGet), dataGet(1)(nDataGet), dataGet(2)(nDataGet), dataGet(3)(nDataGet), dataGet(4)(nDataGet))
                 Else
-                    m_htLastHistoricalMinuteFor30.Add(rowCompany("Ticker") & "_" & marketAbrv, New clsLastHistoricalMinuteRecord(dataGet(5)(nDataGet), dataGet(0)(nDataGet), dataGet(1)(nDataGet), dataGet(2)(nDataGet), dataGet(3)(nDataGet), dataGet(4)(nDataGet)))
+                    m_htLastHistoricalMinuteFor30.Add(rowCompany("Ticker") & "." & marketAbrv, New clsLastHistoricalMinuteRecord(dataGet(5)(nDataGet), dataGet(0)(nDataGet), dataGet(1)(nDataGet), dataGet(2)(nDataGet), dataGet(3)(nDataGet), dataGet(4)(nDataGet)))
                 End If
             End If
 

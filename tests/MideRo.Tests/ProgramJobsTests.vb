@@ -434,6 +434,36 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
+    Public Sub MetaStockUpdateOfFifteenMinuteDataMergesALiveMinuteIntoTheLastBars()
+        ' Yesterday's 10:15 and 10:30 bars of DEL (market CCC), 100 each; the 15-minute switch alone.
+        Dim day As Date = Date.Today.AddDays(-1)
+        Using AnswerDialogs()
+            Dim main As frm_Main = StartWithIntervals({}, {QuoteLine(day.AddMinutes(615).ToString("yyyy-MM-dd HH:mm:ss"), 100, 50, 60, 40, 51), QuoteLine(day.AddMinutes(630).ToString("yyyy-MM-dd HH:mm:ss"), 100, 51, 61, 41, 52)}, {})
+            Try
+                Dim output As String = IO.Path.Combine(Root, "MetaStock15")
+                IO.Directory.CreateDirectory(output)
+                cls_Globals.RegistryManger.MetaStockOutputDirectory = output
+                cls_Globals.RegistryManger.UpdateMetaStock15minData = True
+                Dim updater As frm_DataUpdater = frm_DataUpdater.Instance(main, "Update Metastock Data")
+                WaitUntil(Function() Not CBool(Field(updater, "m_Running")))
+                updater.Close()
+                ' The live minute of 10:29, as the feed's consumer hands it on, joins the 10:30 bars.
+                GetType(cls_TickerChart_MetaStock).GetMethod("UpdateFullMinute", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(cls_Globals.MetaStockManager, {"DEL.CCC", day.AddMinutes(629).ToOADate().ToString(), "52.5", "53", "52", "52.5", "7", "0"})
+                ' Open and volume of each file's last record (MetaStock's floats: exponent byte last, bias 2 above IEEE's).
+                Dim mbf As Func(Of Byte(), Integer, Single) = Function(b, i) BitConverter.ToSingle({b(i), b(i + 1), CByte((b(i + 2) And &H7F) Or (((b(i + 3) - 2) And 1) << 7)), CByte((b(i + 2) And &H80) Or ((b(i + 3) - 2) >> 1))}, 0)
+                Dim last As Func(Of String, Single()) = Function(folder)
+                                                            Dim b() As Byte = IO.File.ReadAllBytes(CStr(Field(New MiveDex.Portfolio(output & folder).Security("DEL"), "File")).Replace("\", "/"))
+                                                            Return {mbf(b, b.Length - 24), mbf(b, b.Length - 8)}
+                                                        End Function
+                Assert.Equal({51.0!, 107.0!, 50.0!, 207.0!}, last("/900/CCC market").Concat(last("/1800/CCC market")))
+            Finally
+                cls_Globals.RegistryManger.UpdateMetaStock15minData = False
+                FinishIntervals(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TheSettingsDialogReadsAndWritesItsValuesInTheRegistry()
         Dim registry As New cls_Registry With {.ProxyServerName = "proxy.one", .MetaStockUpdateDefaultValue = "="}
         Using dialogs As Timer = AnswerDialogs(), message As Timer = Press("OK")
