@@ -22,9 +22,10 @@ Public Class cls_TickerChart_MetaStock
     Private ReadOnly m_htLastHistoricalMinuteFor30 As Hashtable = New Hashtable()
     ''' <summary>
     ''' Filled by AddFullMinuteRecord and AddFullDayRecord and drained by ProcessMetaStockData. It
-    ''' is emptied at the start of every history update.
+    ''' is emptied at the start of every history update. The live feed's thread and the update
+    ''' worker both reach it, so each call takes the queue's lock.
     ''' </summary>
-    Private ReadOnly queMetaStock As Queue = New Queue()
+    Private ReadOnly queMetaStock As Queue = Queue.Synchronized(New Queue())
     ''' <summary>
     ''' Serializes UpdateData: a second Update starts a worker that blocks here until the running
     ''' one finishes.
