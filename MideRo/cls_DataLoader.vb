@@ -174,7 +174,7 @@ Public Class cls_DataLoader
             Dim sm_Subs_Expy_Date = ""
             Dim sm_Data = ""
             Dim sm_invalidMsg = ""
-            If Mid(socket_msg, 20, 7) = "cf#:020|" Then
+            If Mid(socket_msg, 20, 8) = "cf#:020|" Then
 
                 sm_TimeTagsData = Mid(socket_msg, 1, 17)
                 sm_Logos = Mid(socket_msg, 29, socket_msg.LastIndexOf("cf#:022|") - 2)

@@ -162,6 +162,10 @@ Partial Public Class MideRoTests
                     Assert.Equal(42.24, Quotes(101, ChartControl.cls_Globals.EnumIntervals.Daily)(3).Last(), 2)
                     Assert.Equal(7.54, Quotes(201, ChartControl.cls_Globals.EnumIntervals.Daily)(3).Last(), 2)
                     Assert.Equal(45, Quotes(101, ChartControl.cls_Globals.EnumIntervals.OneMinute)(0).Length)
+                    ' An answer of the message kind ("cf#:020|") shows the server's message.
+                    IO.File.WriteAllText(cls_Globals.pathDataDownloadedFile, "TickerChartTrend|" & vbCrLf & "cf#:020|" & vbLf & "Wrong user name." & vbCrLf & "cf#:022|")
+                    GetType(cls_DataLoader).GetMethod("ProcessData", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Field(updater, "m_Loader"), Nothing)
+                    Assert.Equal("Wrong user name.", updater.Controls(0).Text)
                     updater.Close()
 
                     ' The auto-update timer's update runs hidden, asks for what is newer than the time tags the first one
