@@ -583,7 +583,7 @@ Public Class cls_FlatDB
             ' Walks backwards from the last record, 0-based here, with Seek adding 1.
             Dim lFilePosition As Long = LOF(iFileNumber) - 40
             Dim newQuote As Quote
-            Do While lFilePosition > 0
+            Do While lFilePosition >= 0
 
                 Seek(iFileNumber, lFilePosition + 1)
                 newQuote = New Quote

@@ -93,6 +93,21 @@ Partial Public Class MideRoTests
     End Sub
 
     <Fact>
+    Public Sub AOneMinuteUpdateJoinsTheFifteenMinuteBarOfTheFilesOnlyDay()
+        ' The file holds one minute of today; the next update's minute falls in the same fifteen-minute bar.
+        Using AnswerDialogs()
+            Dim main As frm_Main = StartWithIntervals({}, {}, {QuoteLine(Date.Today.AddMinutes(601).ToString("yyyy-MM-dd HH:mm:ss"), 10, 5, 6, 4, 5)})
+            Try
+                cls_Globals.DB_Manager.InsertIntraday1minData(QuoteLine(Date.Today.AddMinutes(602).ToString("yyyy-MM-dd HH:mm:ss"), 20, 7, 8, 3, 6))
+                ' The bar keeps the first minute's open and adds up both minutes' volumes.
+                Assert.Equal({5.0, 8, 3, 6, 30}, Quotes(31, ChartControl.cls_Globals.EnumIntervals.FifteenMinutes).Take(5).Select(Function(values) values.Single()))
+            Finally
+                FinishIntervals(main)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AOneMonthPeriodOfIntradayQuotesReadsAMonth()
         ' Twenty one-minute quotes a day for sixty days up to today, more than the 300 bars read at least.
         Dim minutes As New List(Of String)
