@@ -1021,15 +1021,15 @@ Public Class cls_FlatDB
             Try
                 Dim sbTable As New System.Text.StringBuilder
                 For Each dr As DataRow In Value.Rows
-                    Dim splitDate As String = dr("temp_date").ToString.Trim
+                    Dim splitDate As String = Convert.ToString(dr("temp_date"), System.Globalization.CultureInfo.InvariantCulture).Trim
                     Dim cpID As String = dr("temp_company_id").ToString.Trim
-                    Dim open As String = dr("temp_P").ToString.Trim
-                    Dim high As String = dr("temp_O").ToString.Trim
-                    Dim low As String = dr("temp_S").ToString.Trim
-                    Dim close As String = dr("temp_F").ToString.Trim
-                    Dim volume As String = dr("temp_L").ToString.Trim
-                    Dim amount As String = dr("temp_volume").ToString.Trim
-                    Dim splitRatio As String = dr("temp_amount").ToString.Trim
+                    Dim open As String = Convert.ToString(dr("temp_P"), System.Globalization.CultureInfo.InvariantCulture).Trim
+                    Dim high As String = Convert.ToString(dr("temp_O"), System.Globalization.CultureInfo.InvariantCulture).Trim
+                    Dim low As String = Convert.ToString(dr("temp_S"), System.Globalization.CultureInfo.InvariantCulture).Trim
+                    Dim close As String = Convert.ToString(dr("temp_F"), System.Globalization.CultureInfo.InvariantCulture).Trim
+                    Dim volume As String = Convert.ToString(dr("temp_L"), System.Globalization.CultureInfo.InvariantCulture).Trim
+                    Dim amount As String = Convert.ToString(dr("temp_volume"), System.Globalization.CultureInfo.InvariantCulture).Trim
+                    Dim splitRatio As String = Convert.ToString(dr("temp_amount"), System.Globalization.CultureInfo.InvariantCulture).Trim
                     If splitDate.Length >= 1 Then
                         sbTable.Append(splitDate).Append(cls_Globals.COLUMN_SEPERATOR)
                         sbTable.Append(cpID).Append(cls_Globals.COLUMN_SEPERATOR)

@@ -166,6 +166,13 @@ Partial Public Class MideRoTests
                     IO.File.WriteAllText(cls_Globals.pathDataDownloadedFile, "TickerChartTrend|" & vbCrLf & "cf#:020|" & vbLf & "Wrong user name." & vbCrLf & "cf#:022|")
                     GetType(cls_DataLoader).GetMethod("ProcessData", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Field(updater, "m_Loader"), Nothing)
                     Assert.Equal("Wrong user name.", updater.Controls(0).Text)
+                    ' A split stored where the decimal separator is a comma (as on the update's own thread there) reads back as sent.
+                    Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                    Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                    cls_Globals.DB_Manager.InsertSplit("2024-03-11|101|1.5|40.5|41|40|40.25|1000|40250|Y")
+                    Threading.Thread.CurrentThread.CurrentCulture = culture
+                    Dim split As Data.DataRow = New cls_DatabaseOperation().GetCompanyDailySplits(101, "DESC")(0)
+                    Assert.Equal({1.5F, 40.5F}, {split("temp_P"), split("temp_O")})
                     updater.Close()
 
                     ' The auto-update timer's update runs hidden, asks for what is newer than the time tags the first one
