@@ -60,6 +60,7 @@ Public Class cls_TcpClient
         Try
             ' This loop runs for the object's whole lifetime; nothing stops it.
             Dim idleThread As New Threading.Thread(AddressOf IsIdle) 'check if client server mode is still alive
+            idleThread.IsBackground = True
             idleThread.Start()
         Catch ex As Exception
             cls_Globals.ErrorLog(ex)
