@@ -76,6 +76,7 @@ Public Class cls_LiveClient
 
             ' start loading trend data every 10 min
             Dim UpdateTrend As New Threading.Thread(AddressOf SendTrendDataRequest)
+            UpdateTrend.IsBackground = True
             UpdateTrend.Start()
         Catch ex As Exception
             ErrorLog(ex)
