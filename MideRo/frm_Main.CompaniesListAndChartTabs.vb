@@ -438,7 +438,7 @@ Partial Public Class frm_Main
             Dim columnMarketID As New DataColumn("Market_ID", GetType(Integer))
             Dim columnCategoryID As New DataColumn("Category_ID", GetType(Integer))
             Dim columnTitleID As New DataColumn("Title_ID", GetType(Integer))
-            Dim columnLink2PDF As New DataColumn("Link2PDF", GetType(cls_serializableFont))
+            Dim columnLink2PDF As New DataColumn("Link2PDF", GetType(System.String))
 
             dtAnnouncement.Columns.AddRange(New DataColumn() {columnStartDate, columnImportanceImage, columnCompanyID, columnMarketID, columnCategoryID, columnTitleID, columnLink2PDF})
 
