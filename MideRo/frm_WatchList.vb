@@ -520,13 +520,15 @@ Public Class frm_WatchList
     End Sub
 
     ''' <summary>
-    ''' "NULL" means a new watchlist, which gets a random ID from 0 to 999. For example, ID 417
-    ''' gives the default name plus "_417".
+    ''' "NULL" means a new watchlist, which gets a random ID from 0 to 999 that no saved watchlist
+    ''' has (a taken ID is drawn again). For example, ID 417 gives the default name plus "_417".
     ''' </summary>
     Private Sub SetWatchListName(ByVal watchlistID As String)
         Try
             If watchlistID = "NULL" Then
-                m_WatchListID = m_RandomNumber.Next(1000).ToString
+                Do
+                    m_WatchListID = m_RandomNumber.Next(1000).ToString
+                Loop While cls_Globals.DB_Manager.WatchListName(m_WatchListID) <> ""
                 txtWatchlistName.Text = cls_TextTranslation.ArabizingFormText("mdi_form_tsdd_watchlists_txtItem_default_value", 0) & "_" & m_WatchListID
             Else
                 m_WatchListID = watchlistID

@@ -252,6 +252,16 @@ Partial Public Class MideRoTests
             Assert.Contains("Tech", lists.Rows.Cast(Of Data.DataRow).Select(Function(r) CStr(r("temp_watchlist_name"))))
             Assert.DoesNotContain(banks, lists.Rows.Cast(Of Data.DataRow).Select(Function(r) "WL:" & CStr(r("temp_watchlist_id"))))
             Finish(main)
+            ' A new list does not take a saved list's id: with every id but 500 saved, it gets 500.
+            Dim taken As Data.DataTable = cls_Globals.DB_Manager.GetAllWatchLists()
+            taken.Clear()
+            For id As Integer = 0 To 999
+                If id <> 500 Then taken.Rows.Add(id.ToString, "L" & id)
+            Next
+            Using f As New frm_WatchList("NULL")
+                Assert.Equal("500", f.CurrentWatchlistID)
+            End Using
+            taken.Clear()
         End Using
         cls_Globals.flatDBPath = sharedDB
         cls_Globals.RegistryManger.SelectedWatchList = "1"
