@@ -380,9 +380,9 @@ Public Class frm_WatchList
     End Sub
 
     ''' <summary>
-    ''' The typed text is read first and then every cell in the row is blanked. The row is filled
-    ''' again only through SelectSuggestion from database values, so raw input never stays in the
-    ''' grid.
+    ''' The typed text is read first and then every cell in the row is blanked and its key cleared.
+    ''' The row is filled again only through SelectSuggestion from database values, so raw input
+    ''' never stays in the grid.
     ''' </summary>
     Private Sub CommitEdit(ByVal rowIndex As Integer)
         Dim _selectedSymbol As String
@@ -393,6 +393,7 @@ Public Class frm_WatchList
             For Each cell In IGrid1.Rows(rowIndex).Cells
                 cell.Value = ""
             Next
+            IGrid1.Rows(rowIndex).Key = Nothing
             ' Blank or whitespace-only input leaves the row empty and free.
             If _selectedSymbol Is Nothing OrElse Trim(_selectedSymbol) = "" Then Exit Sub
 
@@ -499,8 +500,8 @@ Public Class frm_WatchList
     End Sub
 
     ''' <summary>
-    ''' This counts keyed rows only up to the first unkeyed row, then sets the count to that number
-    ''' plus 25. For example, with 3 filled rows Rows.Count becomes 28.
+    ''' This counts rows up to the last keyed row (a row freed by an edit stays counted), then sets
+    ''' the count to that number plus 25. For example, with 3 filled rows Rows.Count becomes 28.
     ''' </summary>
     Private Sub KeepSomeFreeRows()
         Dim assignedNumOfRows As Integer
@@ -509,8 +510,7 @@ Public Class frm_WatchList
         Try
             assignedNumOfRows = 0
             For loopIndex = 0 To IGrid1.Rows.Count - 1
-                If IGrid1.Rows(loopIndex).Key Is Nothing Then Exit For
-                assignedNumOfRows += 1
+                If Not IGrid1.Rows(loopIndex).Key Is Nothing Then assignedNumOfRows = loopIndex + 1
             Next
             newNumOfRows = (assignedNumOfRows + 25)
             IGrid1.Rows.Count = CInt(newNumOfRows)

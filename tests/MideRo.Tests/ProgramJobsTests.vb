@@ -198,6 +198,11 @@ Partial Public Class MideRoTests
                   list As Timer = Answer(Of frm_WatchList)(Sub(f)
                                                f.txtSuggestion.Text = "BET"
                                                f.TSB_Add.PerformClick()
+                                               ' Emptying BET's symbol cell frees its row: GAM takes it and BET is not saved.
+                                               f.IGrid1.CurCell = f.IGrid1.Rows(0).Cells("COL_symbol")
+                                               f.IGrid1.RequestEditCurCell()
+                                               f.IGrid1.EditingControl.Text = ""
+                                               f.IGrid1.PerformAction(TenTec.Windows.iGridLib.iGActions.CommitEdit)
                                                f.TSB_AddBulk.PerformClick()
                                                f.txtWatchlistName.Text = " "
                                                f.btnOk.PerformClick()
@@ -208,7 +213,7 @@ Partial Public Class MideRoTests
             End Using
             Assert.Equal(2, message.Tag)
             Assert.Equal("Tech", main.cmboMarkets.Text)
-            Assert.Equal({"12", "21"}, GridIDs(main))
+            Assert.Equal({"21"}, GridIDs(main))
             Using search As Timer = Answer(Of frm_WatchList_AdvancedSearch)(Sub(f)
                                                               f.cmboMarket.SelectedValue = "1"
                                                               f.btnSearch.PerformClick()
